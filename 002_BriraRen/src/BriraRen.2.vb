@@ -315,10 +315,10 @@ Partial Public Class BriraRen
                         Case COMPPARE.COMP_LES '以下
                             If intComp = 1 Then Exit For
                             If intComp <> 0 Then blnEnd = True
-                        Case COMPPARE.COMP_GTR 'より大きい
+                        Case COMPPARE.COMP_GEQ 'より大きい
                             If intComp = -1 Then Exit For
                             If intComp <> 0 Then blnEnd = True
-                        Case COMPPARE.COMP_LSS 'より小さい
+                        Case COMPPARE.COMP_LEQ 'より小さい
                             If intComp = 1 Then Exit For
                             If intComp <> 0 Then blnEnd = True
                         Case Else
@@ -427,7 +427,7 @@ Partial Public Class BriraRen
                 lngSeekStart = -1
                 lngSeekEnd = -1
                 Select Case uenCompare
-                    Case COMPPARE.COMP_EQU, COMPPARE.COMP_GRE, COMPPARE.COMP_GTR '等しい、以上、より大きい
+                    Case COMPPARE.COMP_EQU, COMPPARE.COMP_GRE, COMPPARE.COMP_GEQ '等しい、以上、より大きい
                         ptr = 0
                         Do
                             If lngCurSeekPos < ptr Then
@@ -516,7 +516,7 @@ Partial Public Class BriraRen
                             End If
                         Loop
 
-                    Case COMPPARE.COMP_LES, COMPPARE.COMP_LSS '以下、より小さい
+                    Case COMPPARE.COMP_LES, COMPPARE.COMP_LEQ '以下、より小さい
                         ' Less conditions mirror the search from the top: last record first, then
                         ' record 0, then halves. A record counts as found only at the last record
                         ' or beside the known upper bound, which gives the last match.
@@ -626,13 +626,13 @@ Partial Public Class BriraRen
                                     RlngDataPosMax = lngTargetSeekPos - 1
                                 End If
 
-                            Case COMPPARE.COMP_GRE, COMPPARE.COMP_GTR '以上、より大きい
+                            Case COMPPARE.COMP_GRE, COMPPARE.COMP_GEQ '以上、より大きい
                                 ' Greater conditions take every record from the first match to the
                                 ' end of the file. Less conditions take every record from record 0
                                 ' to the last match.
                                 RlngDataPosMax = lngTargetSeekPos - 1
 
-                            Case COMPPARE.COMP_LES, COMPPARE.COMP_LSS '以下、より小さい
+                            Case COMPPARE.COMP_LES, COMPPARE.COMP_LEQ '以下、より小さい
                                 RlngDataPosMin = 0
 
                             Case Else

@@ -69,6 +69,21 @@ Partial Public Class BriraRen
     End Enum
 
     ''' <summary>
+    ''' テーブルロック位置(TABLE_INFO_WRITE/READ)
+    ''' </summary>
+    Private Enum ERW_TABLE As UShort
+        EWT_WRITE = TABLE_INFO_WRITE
+        EWT_READ = TABLE_INFO_READ
+    End Enum
+
+    ''' <summary>
+    ''' DBロック位置(DB_INFO_LOCK)
+    ''' </summary>
+    Private Enum DBINF_IO_FLAG As UShort
+        INPUT_AND_LOCK = DB_INFO_LOCK
+    End Enum
+
+    ''' <summary>
     ''' プライマリキー
     ''' </summary>
     ''' <remarks></remarks>

@@ -160,15 +160,15 @@ Partial Public Class BriraRen
           ErrMessage = ""
         Case ERR_STATUS.ERR_SYSTEM
           ErrMessage = "AmsDBシステムで異常が発生しました。(" & MstrExErr.Message & ")"
-        Case ERR_STATUS.ERR_SEARCH_TYPE
+        Case ERR_STATUS.ERR_PARA_COMPPARE
           ErrMessage = "比較タイプが異常です。"
-        Case ERR_STATUS.ERR_READ_MODE
+        Case ERR_STATUS.ERR_PARA_READMODE
           ErrMessage = "読み出しモードが異常です。"
         Case ERR_STATUS.ERR_DIR_PATH
           ErrMessage = "AmsDBフォルダが未設定か、フォルダがありません。"
         Case ERR_STATUS.ERR_DB_NOT_EXIST
           ErrMessage = "AmsDBがありません。"
-        Case ERR_STATUS.ERR_DB_ALLREADY_EXIST
+        Case ERR_STATUS.ERR_DB_EXIST
           ErrMessage = "すでにAmsDBは作成されています。"
         Case ERR_STATUS.ERR_DB_TYPE
           ErrMessage = "AmsDBのではありません。"
@@ -178,27 +178,27 @@ Partial Public Class BriraRen
           ErrMessage = "このAmsDBはデータ変換が必要です。"
         Case ERR_STATUS.ERR_TABLENAME
           ErrMessage = "テーブル名が異常です。"
-        Case ERR_STATUS.ERR_TABLE_ALLREADY_EXIST
+        Case ERR_STATUS.ERR_TABLE_EXIST
           ErrMessage = "すでにこのテーブルは作成されています。"
         Case ERR_STATUS.ERR_TABLE_NOT_EXIST
           ErrMessage = "テーブルがありません。"
-        Case ERR_STATUS.ERR_INDEX_ALLREADY_EXIST
+        Case ERR_STATUS.ERR_INDEX_EXIST
           ErrMessage = "すでにこのインデックスは作成されています。"
         Case ERR_STATUS.ERR_INDEX_NOT_EXIST
           ErrMessage = "このインデックスはありません。"
         Case ERR_STATUS.ERR_INDEX_NOT_DELETE
           ErrMessage = "このインデックスは削除できません。"
-        Case ERR_STATUS.ERR_FILE_NO_DATA
+        Case ERR_STATUS.ERR_DATA_NOT_FOUND
           ErrMessage = "データが見つかりません。"
-        Case ERR_STATUS.ERR_FIELD_INFO
+        Case ERR_STATUS.ERR_FIELDINFO
           ErrMessage = "フィールド情報が異常です。"
-        Case ERR_STATUS.ERR_FIELD_NO_PRIMARY_KEY
+        Case ERR_STATUS.ERR_FIELD_NOT_PRIMARY
           ErrMessage = "データフィールド情報に主キーがありません。"
-        Case ERR_STATUS.ERR_FIELD_SIZE
+        Case ERR_STATUS.ERR_WRITE_SIZE
           ErrMessage = "書き込みデータサイズが異常です。"
-        Case ERR_STATUS.ERR_FIELD_SAME_PRIMARY_KEY
+        Case ERR_STATUS.ERR_WRITE_DATA_FOUND
           ErrMessage = "すでに同じ主キーのデータが存在します。"
-        Case ERR_STATUS.ERR_FIELD_SAME_DATA
+        Case ERR_STATUS.ERR_WRITE_DATA_SAME
           ErrMessage = "すでに同じ内容のデータが存在します。"
         Case ERR_STATUS.ERR_LOCK_DB
           ErrMessage = "データベースがロック中です。"
