@@ -11,7 +11,7 @@ Public Class AMSToolStripLabel
         InitializeComponent()
 
         '初期化を InitializeComponent() 呼び出しの後で追加します。
-        Me.Font = AMSCtrlCmn.CtrlFont
+        Me.Font = DRADEREXCtrlCmn.CtrlFont
         _ClickFlg = False
 
         AddHandler MouseDown, AddressOf MouseDownHandler

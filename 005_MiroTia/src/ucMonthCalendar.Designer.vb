@@ -24,56 +24,56 @@ Partial Class ucMonthCalendar
     Private Sub InitializeComponent()
         Me.components = New System.ComponentModel.Container()
         Me.tlpCalendar = New MiroTia.AMSTableLayoutPanel(Me.components)
-        Me.lblDay76 = New MiroTia.AMSLabel(Me.components)
-        Me.lblDay66 = New MiroTia.AMSLabel(Me.components)
-        Me.lblDay56 = New MiroTia.AMSLabel(Me.components)
-        Me.lblDay46 = New MiroTia.AMSLabel(Me.components)
-        Me.lblDay36 = New MiroTia.AMSLabel(Me.components)
-        Me.lblDay26 = New MiroTia.AMSLabel(Me.components)
-        Me.lblDay16 = New MiroTia.AMSLabel(Me.components)
-        Me.lblDay75 = New MiroTia.AMSLabel(Me.components)
-        Me.lblDay65 = New MiroTia.AMSLabel(Me.components)
-        Me.lblDay55 = New MiroTia.AMSLabel(Me.components)
-        Me.lblDay45 = New MiroTia.AMSLabel(Me.components)
-        Me.lblDay35 = New MiroTia.AMSLabel(Me.components)
-        Me.lblDay25 = New MiroTia.AMSLabel(Me.components)
-        Me.lblDay15 = New MiroTia.AMSLabel(Me.components)
-        Me.lblDay74 = New MiroTia.AMSLabel(Me.components)
-        Me.lblDay64 = New MiroTia.AMSLabel(Me.components)
-        Me.lblDay54 = New MiroTia.AMSLabel(Me.components)
-        Me.lblDay44 = New MiroTia.AMSLabel(Me.components)
-        Me.lblDay34 = New MiroTia.AMSLabel(Me.components)
-        Me.lblDay24 = New MiroTia.AMSLabel(Me.components)
-        Me.lblDay14 = New MiroTia.AMSLabel(Me.components)
-        Me.lblDay73 = New MiroTia.AMSLabel(Me.components)
-        Me.lblDay63 = New MiroTia.AMSLabel(Me.components)
-        Me.lblDay53 = New MiroTia.AMSLabel(Me.components)
-        Me.lblDay43 = New MiroTia.AMSLabel(Me.components)
-        Me.lblDay33 = New MiroTia.AMSLabel(Me.components)
-        Me.lblDay23 = New MiroTia.AMSLabel(Me.components)
-        Me.lblDay13 = New MiroTia.AMSLabel(Me.components)
-        Me.lblDay72 = New MiroTia.AMSLabel(Me.components)
-        Me.lblDay62 = New MiroTia.AMSLabel(Me.components)
-        Me.lblDay52 = New MiroTia.AMSLabel(Me.components)
-        Me.lblDay42 = New MiroTia.AMSLabel(Me.components)
-        Me.lblDay32 = New MiroTia.AMSLabel(Me.components)
-        Me.lblDay22 = New MiroTia.AMSLabel(Me.components)
-        Me.lblDay12 = New MiroTia.AMSLabel(Me.components)
-        Me.lblDay71 = New MiroTia.AMSLabel(Me.components)
-        Me.lblDay61 = New MiroTia.AMSLabel(Me.components)
-        Me.lblDay51 = New MiroTia.AMSLabel(Me.components)
-        Me.lblDay41 = New MiroTia.AMSLabel(Me.components)
-        Me.lblDay31 = New MiroTia.AMSLabel(Me.components)
-        Me.lblDay21 = New MiroTia.AMSLabel(Me.components)
-        Me.lblDay11 = New MiroTia.AMSLabel(Me.components)
-        Me.lblWeek7 = New MiroTia.AMSLabel(Me.components)
-        Me.lblWeek6 = New MiroTia.AMSLabel(Me.components)
-        Me.lblWeek5 = New MiroTia.AMSLabel(Me.components)
-        Me.lblWeek4 = New MiroTia.AMSLabel(Me.components)
-        Me.lblWeek3 = New MiroTia.AMSLabel(Me.components)
-        Me.lblWeek2 = New MiroTia.AMSLabel(Me.components)
-        Me.lblYearMonth = New MiroTia.AMSLabel(Me.components)
-        Me.lblWeek1 = New MiroTia.AMSLabel(Me.components)
+        Me.lblDay76 = New MiroTia.DRADEREXLabel(Me.components)
+        Me.lblDay66 = New MiroTia.DRADEREXLabel(Me.components)
+        Me.lblDay56 = New MiroTia.DRADEREXLabel(Me.components)
+        Me.lblDay46 = New MiroTia.DRADEREXLabel(Me.components)
+        Me.lblDay36 = New MiroTia.DRADEREXLabel(Me.components)
+        Me.lblDay26 = New MiroTia.DRADEREXLabel(Me.components)
+        Me.lblDay16 = New MiroTia.DRADEREXLabel(Me.components)
+        Me.lblDay75 = New MiroTia.DRADEREXLabel(Me.components)
+        Me.lblDay65 = New MiroTia.DRADEREXLabel(Me.components)
+        Me.lblDay55 = New MiroTia.DRADEREXLabel(Me.components)
+        Me.lblDay45 = New MiroTia.DRADEREXLabel(Me.components)
+        Me.lblDay35 = New MiroTia.DRADEREXLabel(Me.components)
+        Me.lblDay25 = New MiroTia.DRADEREXLabel(Me.components)
+        Me.lblDay15 = New MiroTia.DRADEREXLabel(Me.components)
+        Me.lblDay74 = New MiroTia.DRADEREXLabel(Me.components)
+        Me.lblDay64 = New MiroTia.DRADEREXLabel(Me.components)
+        Me.lblDay54 = New MiroTia.DRADEREXLabel(Me.components)
+        Me.lblDay44 = New MiroTia.DRADEREXLabel(Me.components)
+        Me.lblDay34 = New MiroTia.DRADEREXLabel(Me.components)
+        Me.lblDay24 = New MiroTia.DRADEREXLabel(Me.components)
+        Me.lblDay14 = New MiroTia.DRADEREXLabel(Me.components)
+        Me.lblDay73 = New MiroTia.DRADEREXLabel(Me.components)
+        Me.lblDay63 = New MiroTia.DRADEREXLabel(Me.components)
+        Me.lblDay53 = New MiroTia.DRADEREXLabel(Me.components)
+        Me.lblDay43 = New MiroTia.DRADEREXLabel(Me.components)
+        Me.lblDay33 = New MiroTia.DRADEREXLabel(Me.components)
+        Me.lblDay23 = New MiroTia.DRADEREXLabel(Me.components)
+        Me.lblDay13 = New MiroTia.DRADEREXLabel(Me.components)
+        Me.lblDay72 = New MiroTia.DRADEREXLabel(Me.components)
+        Me.lblDay62 = New MiroTia.DRADEREXLabel(Me.components)
+        Me.lblDay52 = New MiroTia.DRADEREXLabel(Me.components)
+        Me.lblDay42 = New MiroTia.DRADEREXLabel(Me.components)
+        Me.lblDay32 = New MiroTia.DRADEREXLabel(Me.components)
+        Me.lblDay22 = New MiroTia.DRADEREXLabel(Me.components)
+        Me.lblDay12 = New MiroTia.DRADEREXLabel(Me.components)
+        Me.lblDay71 = New MiroTia.DRADEREXLabel(Me.components)
+        Me.lblDay61 = New MiroTia.DRADEREXLabel(Me.components)
+        Me.lblDay51 = New MiroTia.DRADEREXLabel(Me.components)
+        Me.lblDay41 = New MiroTia.DRADEREXLabel(Me.components)
+        Me.lblDay31 = New MiroTia.DRADEREXLabel(Me.components)
+        Me.lblDay21 = New MiroTia.DRADEREXLabel(Me.components)
+        Me.lblDay11 = New MiroTia.DRADEREXLabel(Me.components)
+        Me.lblWeek7 = New MiroTia.DRADEREXLabel(Me.components)
+        Me.lblWeek6 = New MiroTia.DRADEREXLabel(Me.components)
+        Me.lblWeek5 = New MiroTia.DRADEREXLabel(Me.components)
+        Me.lblWeek4 = New MiroTia.DRADEREXLabel(Me.components)
+        Me.lblWeek3 = New MiroTia.DRADEREXLabel(Me.components)
+        Me.lblWeek2 = New MiroTia.DRADEREXLabel(Me.components)
+        Me.lblYearMonth = New MiroTia.DRADEREXLabel(Me.components)
+        Me.lblWeek1 = New MiroTia.DRADEREXLabel(Me.components)
         Me.tlpCalendar.SuspendLayout()
         Me.SuspendLayout()
         '
@@ -925,55 +925,55 @@ Partial Class ucMonthCalendar
 
     End Sub
     Friend WithEvents tlpCalendar As AMSTableLayoutPanel
-    Friend WithEvents lblDay76 As AMSLabel
-    Friend WithEvents lblDay66 As AMSLabel
-    Friend WithEvents lblDay56 As AMSLabel
-    Friend WithEvents lblDay46 As AMSLabel
-    Friend WithEvents lblDay36 As AMSLabel
-    Friend WithEvents lblDay26 As AMSLabel
-    Friend WithEvents lblDay16 As AMSLabel
-    Friend WithEvents lblDay75 As AMSLabel
-    Friend WithEvents lblDay65 As AMSLabel
-    Friend WithEvents lblDay55 As AMSLabel
-    Friend WithEvents lblDay45 As AMSLabel
-    Friend WithEvents lblDay35 As AMSLabel
-    Friend WithEvents lblDay25 As AMSLabel
-    Friend WithEvents lblDay15 As AMSLabel
-    Friend WithEvents lblDay74 As AMSLabel
-    Friend WithEvents lblDay64 As AMSLabel
-    Friend WithEvents lblDay54 As AMSLabel
-    Friend WithEvents lblDay44 As AMSLabel
-    Friend WithEvents lblDay34 As AMSLabel
-    Friend WithEvents lblDay24 As AMSLabel
-    Friend WithEvents lblDay14 As AMSLabel
-    Friend WithEvents lblDay73 As AMSLabel
-    Friend WithEvents lblDay63 As AMSLabel
-    Friend WithEvents lblDay53 As AMSLabel
-    Friend WithEvents lblDay43 As AMSLabel
-    Friend WithEvents lblDay33 As AMSLabel
-    Friend WithEvents lblDay23 As AMSLabel
-    Friend WithEvents lblDay13 As AMSLabel
-    Friend WithEvents lblDay72 As AMSLabel
-    Friend WithEvents lblDay62 As AMSLabel
-    Friend WithEvents lblDay52 As AMSLabel
-    Friend WithEvents lblDay42 As AMSLabel
-    Friend WithEvents lblDay32 As AMSLabel
-    Friend WithEvents lblDay22 As AMSLabel
-    Friend WithEvents lblDay12 As AMSLabel
-    Friend WithEvents lblDay71 As AMSLabel
-    Friend WithEvents lblDay61 As AMSLabel
-    Friend WithEvents lblDay51 As AMSLabel
-    Friend WithEvents lblDay41 As AMSLabel
-    Friend WithEvents lblDay31 As AMSLabel
-    Friend WithEvents lblDay21 As AMSLabel
-    Friend WithEvents lblDay11 As AMSLabel
-    Friend WithEvents lblWeek7 As AMSLabel
-    Friend WithEvents lblWeek6 As AMSLabel
-    Friend WithEvents lblWeek5 As AMSLabel
-    Friend WithEvents lblWeek4 As AMSLabel
-    Friend WithEvents lblWeek3 As AMSLabel
-    Friend WithEvents lblWeek2 As AMSLabel
-    Friend WithEvents lblYearMonth As AMSLabel
-    Friend WithEvents lblWeek1 As AMSLabel
+    Friend WithEvents lblDay76 As DRADEREXLabel
+    Friend WithEvents lblDay66 As DRADEREXLabel
+    Friend WithEvents lblDay56 As DRADEREXLabel
+    Friend WithEvents lblDay46 As DRADEREXLabel
+    Friend WithEvents lblDay36 As DRADEREXLabel
+    Friend WithEvents lblDay26 As DRADEREXLabel
+    Friend WithEvents lblDay16 As DRADEREXLabel
+    Friend WithEvents lblDay75 As DRADEREXLabel
+    Friend WithEvents lblDay65 As DRADEREXLabel
+    Friend WithEvents lblDay55 As DRADEREXLabel
+    Friend WithEvents lblDay45 As DRADEREXLabel
+    Friend WithEvents lblDay35 As DRADEREXLabel
+    Friend WithEvents lblDay25 As DRADEREXLabel
+    Friend WithEvents lblDay15 As DRADEREXLabel
+    Friend WithEvents lblDay74 As DRADEREXLabel
+    Friend WithEvents lblDay64 As DRADEREXLabel
+    Friend WithEvents lblDay54 As DRADEREXLabel
+    Friend WithEvents lblDay44 As DRADEREXLabel
+    Friend WithEvents lblDay34 As DRADEREXLabel
+    Friend WithEvents lblDay24 As DRADEREXLabel
+    Friend WithEvents lblDay14 As DRADEREXLabel
+    Friend WithEvents lblDay73 As DRADEREXLabel
+    Friend WithEvents lblDay63 As DRADEREXLabel
+    Friend WithEvents lblDay53 As DRADEREXLabel
+    Friend WithEvents lblDay43 As DRADEREXLabel
+    Friend WithEvents lblDay33 As DRADEREXLabel
+    Friend WithEvents lblDay23 As DRADEREXLabel
+    Friend WithEvents lblDay13 As DRADEREXLabel
+    Friend WithEvents lblDay72 As DRADEREXLabel
+    Friend WithEvents lblDay62 As DRADEREXLabel
+    Friend WithEvents lblDay52 As DRADEREXLabel
+    Friend WithEvents lblDay42 As DRADEREXLabel
+    Friend WithEvents lblDay32 As DRADEREXLabel
+    Friend WithEvents lblDay22 As DRADEREXLabel
+    Friend WithEvents lblDay12 As DRADEREXLabel
+    Friend WithEvents lblDay71 As DRADEREXLabel
+    Friend WithEvents lblDay61 As DRADEREXLabel
+    Friend WithEvents lblDay51 As DRADEREXLabel
+    Friend WithEvents lblDay41 As DRADEREXLabel
+    Friend WithEvents lblDay31 As DRADEREXLabel
+    Friend WithEvents lblDay21 As DRADEREXLabel
+    Friend WithEvents lblDay11 As DRADEREXLabel
+    Friend WithEvents lblWeek7 As DRADEREXLabel
+    Friend WithEvents lblWeek6 As DRADEREXLabel
+    Friend WithEvents lblWeek5 As DRADEREXLabel
+    Friend WithEvents lblWeek4 As DRADEREXLabel
+    Friend WithEvents lblWeek3 As DRADEREXLabel
+    Friend WithEvents lblWeek2 As DRADEREXLabel
+    Friend WithEvents lblYearMonth As DRADEREXLabel
+    Friend WithEvents lblWeek1 As DRADEREXLabel
 
 End Class

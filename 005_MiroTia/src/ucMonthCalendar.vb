@@ -1,6 +1,3 @@
-Imports AMSCommon
-Imports AMSConst
-
 ''' <summary>
 ''' 月カレンダー
 ''' </summary>
