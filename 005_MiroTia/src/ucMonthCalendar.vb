@@ -50,6 +50,16 @@ Public Class ucMonthCalendar
         InitializeComponent()
 
         ' InitializeComponent() 呼び出しの後で初期化を追加します。
+        ' Weekday names come from the designer's header labels (lblWeek1 is Sunday); the day cells
+        ' are lblDay<column><week>, taken week by week.
+        ctrlWeeks = {lblWeek1, lblWeek2, lblWeek3, lblWeek4, lblWeek5, lblWeek6, lblWeek7}
+        strWeeks = ctrlWeeks.Select(Function(lbl) lbl.Text).ToArray()
+        ctrlDays = {lblDay11, lblDay21, lblDay31, lblDay41, lblDay51, lblDay61, lblDay71,
+                    lblDay12, lblDay22, lblDay32, lblDay42, lblDay52, lblDay62, lblDay72,
+                    lblDay13, lblDay23, lblDay33, lblDay43, lblDay53, lblDay63, lblDay73,
+                    lblDay14, lblDay24, lblDay34, lblDay44, lblDay54, lblDay64, lblDay74,
+                    lblDay15, lblDay25, lblDay35, lblDay45, lblDay55, lblDay65, lblDay75,
+                    lblDay16, lblDay26, lblDay36, lblDay46, lblDay56, lblDay66, lblDay76}
         If SetYearMonth.Trim <> "" Then
             Me.YearMonth = SetYearMonth
         End If
@@ -88,6 +98,11 @@ Public Class ucMonthCalendar
             Return dtmYearMonth.ToString("yyyyMM")
         End Get
         Set(ByVal value As String)
+            dtmYearMonth = Date.ParseExact(value, "yyyyMM", Globalization.CultureInfo.InvariantCulture)
+            If flgDisp Then
+                ' Redrawn as on Load: the layout, then marks, then the current date.
+                Call ucMonthCalendar_Load(Me, EventArgs.Empty)
+            End If
         End Set
     End Property
 
