@@ -365,63 +365,42 @@ Public Class AxJVLink
 
     Private Sub RaiseNamedEvent(ByVal kind As String, ByVal key As String)
         Select Case kind.ToUpperInvariant()
-            Case "PAY" : RaiseEvent JVEvtPay(Me, New _IJVLinkEvents_JVEvtPayEvent(key))
-            Case "WEATHER" : RaiseEvent JVEvtWeather(Me, New _IJVLinkEvents_JVEvtWeatherEvent(key))
-            Case "AVOID" : RaiseEvent JVEvtAvoid(Me, New _IJVLinkEvents_JVEvtAvoidEvent(key))
-            Case "COURSECHANGE" : RaiseEvent JVEvtCourseChange(Me, New _IJVLinkEvents_JVEvtCourseChangeEvent(key))
-            Case "JOCKEYCHANGE" : RaiseEvent JVEvtJockeyChange(Me, New _IJVLinkEvents_JVEvtJockeyChangeEvent(key))
-            Case "TIMECHANGE" : RaiseEvent JVEvtTimeChange(Me, New _IJVLinkEvents_JVEvtTimeChangeEvent(key))
-            Case "WEIGHT" : RaiseEvent JVEvtWeight(Me, New _IJVLinkEvents_JVEvtWeightEvent(key))
+            Case "PAY" : RaiseEvent JVEvtPay(Me, New _IJVLinkEvents_JVEvtPayEvent With {.bstr = key})
+            Case "WEATHER" : RaiseEvent JVEvtWeather(Me, New _IJVLinkEvents_JVEvtWeatherEvent With {.bstr = key})
+            Case "AVOID" : RaiseEvent JVEvtAvoid(Me, New _IJVLinkEvents_JVEvtAvoidEvent With {.bstr = key})
+            Case "COURSECHANGE" : RaiseEvent JVEvtCourseChange(Me, New _IJVLinkEvents_JVEvtCourseChangeEvent With {.bstr = key})
+            Case "JOCKEYCHANGE" : RaiseEvent JVEvtJockeyChange(Me, New _IJVLinkEvents_JVEvtJockeyChangeEvent With {.bstr = key})
+            Case "TIMECHANGE" : RaiseEvent JVEvtTimeChange(Me, New _IJVLinkEvents_JVEvtTimeChangeEvent With {.bstr = key})
+            Case "WEIGHT" : RaiseEvent JVEvtWeight(Me, New _IJVLinkEvents_JVEvtWeightEvent With {.bstr = key})
         End Select
     End Sub
 End Class
 
-''' <summary>Event data of JVEvtPay: the key in bstr.</summary>
+''' <summary>Event data of the JVEvt events: the key in bstr.</summary>
 Public Class _IJVLinkEvents_JVEvtPayEvent
     Public bstr As String
-    Public Sub New(ByVal bstr As String)
-        Me.bstr = bstr
-    End Sub
 End Class
 
 Public Class _IJVLinkEvents_JVEvtWeatherEvent
     Public bstr As String
-    Public Sub New(ByVal bstr As String)
-        Me.bstr = bstr
-    End Sub
 End Class
 
 Public Class _IJVLinkEvents_JVEvtAvoidEvent
     Public bstr As String
-    Public Sub New(ByVal bstr As String)
-        Me.bstr = bstr
-    End Sub
 End Class
 
 Public Class _IJVLinkEvents_JVEvtCourseChangeEvent
     Public bstr As String
-    Public Sub New(ByVal bstr As String)
-        Me.bstr = bstr
-    End Sub
 End Class
 
 Public Class _IJVLinkEvents_JVEvtJockeyChangeEvent
     Public bstr As String
-    Public Sub New(ByVal bstr As String)
-        Me.bstr = bstr
-    End Sub
 End Class
 
 Public Class _IJVLinkEvents_JVEvtTimeChangeEvent
     Public bstr As String
-    Public Sub New(ByVal bstr As String)
-        Me.bstr = bstr
-    End Sub
 End Class
 
 Public Class _IJVLinkEvents_JVEvtWeightEvent
     Public bstr As String
-    Public Sub New(ByVal bstr As String)
-        Me.bstr = bstr
-    End Sub
 End Class
