@@ -7,9 +7,8 @@ using System.Windows.Media;
 using System.Windows.Media.Imaging;
 using System.Windows.Interop;
 using System.Runtime.InteropServices;
-using AnalyzeUma;
 
-namespace AnalyzeUma
+namespace AMSMessage
 {
     public partial class MsgWindow : Window
     {
@@ -21,6 +20,10 @@ namespace AnalyzeUma
         public static extern bool DeleteObject(IntPtr hObject);
 
         private const string XamlvbCrLf = "&#xa;";
+
+        // アプリ終了フラグと例外表示（呼出し側のアプリが設定する）
+        public static bool AppClose = false;
+        public static Action<Exception> ExceptionMessage = null;
 
         // メッセージタイトル
         public string MsgTitle
@@ -281,7 +284,7 @@ namespace AnalyzeUma
         {
             try
             {
-                if (Common.AppClose == false)
+                if (AppClose == false)
                 {
                     e.Cancel = true;
                     this.Visibility = System.Windows.Visibility.Hidden;
@@ -304,7 +307,7 @@ namespace AnalyzeUma
             }
             catch (Exception ex)
             {
-                Common.LM.ExceptionMessage(ex);
+                ExceptionMessage?.Invoke(ex);
             }
         }
 
@@ -324,7 +327,7 @@ namespace AnalyzeUma
             }
             catch (Exception ex)
             {
-                Common.LM.ExceptionMessage(ex);
+                ExceptionMessage?.Invoke(ex);
             }
         }
 
@@ -345,7 +348,7 @@ namespace AnalyzeUma
             }
             catch (Exception ex)
             {
-                Common.LM.ExceptionMessage(ex);
+                ExceptionMessage?.Invoke(ex);
             }
         }
     }
