@@ -964,17 +964,9 @@ Partial Public Class AmsPrint
                     ' This runs only between the count pass and the print pass, when the mode has
                     ' just become PRINT_MODE and mintNowPage is 0. With WarningPageCnt left at 0
                     ' and WarningPageCheck on, the condition is always true, so every run asks.
-                    Dim mWin = New MsgWindow
-                    mWin.MsgTitle = "続行確認"
-                    mWin.MsgNaiyou = mintTotalPage & "ページ出力されます。" & Environment.NewLine & "このまま続行してよろしいですか？"
-                    mWin.MsgIcon = System.Windows.MessageBoxImage.Question
-                    mWin.MsgButton = System.Windows.MessageBoxButton.YesNo
-                    mWin.MsgInit()
-                    mWin.ShowDialog()
-
                     ' A No answer leaves CANCEL in mErrCode. PrintMain then returns False, and
                     ' PrintOut deletes this document's .tmp files and returns Nothing.
-                    If mWin.MsgResult = System.Windows.MessageBoxResult.No Then
+                    If MfnWarningPageNo() Then
                         mErrCode = ERR_STATUS.CANCEL
                         Exit Do
                     End If
@@ -1020,6 +1012,21 @@ Partial Public Class AmsPrint
             End If
         End Try
         Return blnRet
+    End Function
+
+    ''' <summary>
+    ''' The WPF lines of PrintMain's pass loop: shows the page-count confirmation and tells whether
+    ''' the answer was No. Kept apart so that the loop compiles under Mono, where WPF does not run.
+    ''' </summary>
+    Private Function MfnWarningPageNo() As Boolean
+        Dim mWin = New MsgWindow
+        mWin.MsgTitle = "続行確認"
+        mWin.MsgNaiyou = mintTotalPage & "ページ出力されます。" & Environment.NewLine & "このまま続行してよろしいですか？"
+        mWin.MsgIcon = System.Windows.MessageBoxImage.Question
+        mWin.MsgButton = System.Windows.MessageBoxButton.YesNo
+        mWin.MsgInit()
+        mWin.ShowDialog()
+        Return mWin.MsgResult = System.Windows.MessageBoxResult.No
     End Function
 
     Private Sub mPrintDocument_BeginPrint(ByVal sender As Object, ByVal e As PrintEventArgs)
@@ -2329,6 +2336,31 @@ Partial Public Class AmsPrint
     End Sub
 
     ''' <summary>
+    ''' Resets the page, row and column counters and the break flags before a pass. True also clears
+    ''' the total page count; False keeps the count pass's total for the print pass.
+    ''' </summary>
+    Private Sub MsbInitParameter(ByVal PblnTotalClear As Boolean)
+        Try
+            If PblnTotalClear Then
+                mintTotalPage = 0
+            End If
+            mintNowPage = 0
+            mintNowDataRow = 0
+            mintNowDataCol = 0
+            mintStartDataRow = 0
+            mintStartDataCol = 0
+            mblnNewPageFlag = False
+            mblnNewPageTateFlag = False
+            mblnNewPageYokoFlag = False
+            mLintWidthDiff = 0
+            mLintHeightDiff = 0
+        Catch ex As Exception
+            mErrCode = ERR_STATUS.ERR_SYSTEM
+            mException = ex
+        End Try
+    End Sub
+
+    ''' <summary>
     ''' Dispatches one item by its two-character control code. Boxed kinds draw their frame first,
     ''' and their content is skipped when the frame set a page-break flag, so frame and content go
     ''' to the next page together.
@@ -2426,6 +2458,154 @@ Partial Public Class AmsPrint
 
             End If
 
+
+        Catch ex As Exception
+            mErrCode = ERR_STATUS.ERR_SYSTEM
+            mException = ex
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Frame of a boxed item: converts its place to pixels, checks for overflow as MsbDrawLine does,
+    ''' then fills it when Fill is set and draws the frame when the line width is above 0. The pen
+    ''' width is kept in mLintPenWitdh for the image inset and the text wrap.
+    ''' </summary>
+    Private Sub MsbDrawRect(ByRef e As PrintPageEventArgs, ByVal VIsRowHeader As Boolean, ByVal VIsColHeader As Boolean, ByVal VFrozenRow As Integer, ByVal VFrozenCol As Integer)
+        Try
+            mLColor = Color.FromArgb(mLintLineColorA, _
+                                mLintLineColorR, _
+                                mLintLineColorG, _
+                                mLintLineColorB)
+
+            mLintPenWitdh = mLsngLineBold
+            mLPen = New Pen(mLColor, mLsngLineBold)
+            mLPen.DashStyle = CType(MfnCInt(mLstcItem.LineId), Drawing2D.DashStyle)
+
+            mLintX1 = ConvPosMMtoPixel(mLintLeft, mGrp.DpiX)
+            mLintY1 = ConvPosMMtoPixel(mLintTop, mGrp.DpiY)
+            mLintWidth = ConvPosMMtoPixel(mLintRight, mGrp.DpiX) - mLintX1
+            mLintHeight = ConvPosMMtoPixel(mLintBottom, mGrp.DpiY) - mLintY1
+
+            ' Unlike a line, a frame is checked even when it has no width, so that a boxed item
+            ' that does not fit breaks the page.
+            If (mLintY1 + mLintHeight) > ConvPosInchtoPixel(e.MarginBounds.Y + e.MarginBounds.Height, mGrp.DpiY) Then
+                mblnNewPageTateFlag = True
+                If CheckNewPage() Then
+                    Exit Sub
+                End If
+            End If
+
+            If (mLintX1 + mLintWidth) > ConvPosInchtoPixel((e.MarginBounds.X + e.MarginBounds.Width), mGrp.DpiX) Then
+                mblnNewPageYokoFlag = True
+                If CheckNewPage() Then
+                    Exit Sub
+                End If
+            End If
+
+            If MfnCInt(mLstcItem.Fill) <> 0 Then
+                mLBrush = New SolidBrush(Color.FromArgb(mLintFillColorA, _
+                                mLintFillColorR, _
+                                mLintFillColorG, _
+                                mLintFillColorB))
+                mGrp.FillRectangle(mLBrush, mLintX1, mLintY1, mLintWidth, mLintHeight)
+            End If
+
+            If mLsngLineBold > 0 Then
+                mGrp.DrawRectangle(mLPen, mLintX1, mLintY1, mLintWidth, mLintHeight)
+            End If
+
+        Catch ex As Exception
+            mErrCode = ERR_STATUS.ERR_SYSTEM
+            mException = ex
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Text of an item, drawn in its place. 08 and 09 give the current and total page. Otherwise
+    ''' the text is the header of the cell's column or row (the corner keeps TextString), the list
+    ''' value of a repeating item (vertical: row and DataField, horizontal: row block and DataField,
+    ''' matrix: cell, frozen row or column when given), or the print data of the item's name, and
+    ''' TextString where none of them applies or the print data is blank. Dates (06) and numbers
+    ''' (07) are formatted by StringFormat. AutoCrlf 1 wraps the text to the frame; StringWidth and
+    ''' StringHeight align it (0 near, 1 centre, 2 far).
+    ''' </summary>
+    Private Sub MsbDrawString(ByRef e As PrintPageEventArgs, ByVal VIsRowHeader As Boolean, ByVal VIsColHeader As Boolean, ByVal VFrozenRow As Integer, ByVal VFrozenCol As Integer)
+        Dim intRow As Integer = If(VFrozenRow >= 0, VFrozenRow, mintNowDataRow)
+        Dim intCol As Integer = If(VFrozenCol >= 0, VFrozenCol, mintNowDataCol)
+        Dim strData As String = ""
+        Try
+            mLstrValue = mLstcItem.TextString.Trim
+
+            Select Case mLstcItem.ControlId.Trim
+                Case OBJECT_ID_08_NOW_PAGE
+                    mLstrValue = mintNowPage.ToString
+                Case OBJECT_ID_09_TOTAL_PAGE
+                    mLstrValue = mintTotalPage.ToString
+                Case Else
+                    If VIsRowHeader AndAlso VIsColHeader Then
+                        '角のセルは項目の文字列
+                    ElseIf VIsColHeader Then
+                        mLstrValue = MfnCStrEx(mdtColHeaderData.Rows(intCol)(0))
+                    ElseIf VIsRowHeader Then
+                        mLstrValue = MfnCStrEx(mdtRowHeaderData.Rows(intRow)(0))
+                    ElseIf MfnCInt(mLstcItem.Repeat) <> 0 AndAlso mdtPrintListData IsNot Nothing Then
+                        Select Case mintReportType
+                            Case 1
+                                If mLstcItem.DataField.Trim <> "" Then
+                                    mLstrValue = MfnGetPrintDataVertical(mintNowDataRow, mLstcItem.DataField.Trim)
+                                End If
+                            Case 2
+                                If mLstcItem.DataField.Trim <> "" Then
+                                    mLstrValue = MfnGetPrintDataHorizontal(mLstcItem.DataField.Trim, mintNowDataRow)
+                                End If
+                            Case 3
+                                mLstrValue = MfnCStrEx(mdtPrintListData.Rows(intRow)(intCol))
+                        End Select
+                    ElseIf mdtPrintData IsNot Nothing Then
+                        strData = MfnGetPrintData(mLstcItem.ControlName)
+                        If strData <> "" Then
+                            mLstrValue = strData
+                        End If
+                    End If
+            End Select
+
+            Select Case mLstcItem.ControlId.Trim
+                Case OBJECT_ID_06_DATE
+                    mLstrValue = MfnChangeDate(mLstrValue, mLintStringFormatNo)
+                Case OBJECT_ID_07_NUM
+                    mLstrValue = MfnChangeNumeric(mLstrValue, mLintStringFormatNo)
+            End Select
+
+            msf = New StringFormat(StringFormat.GenericTypographic)
+            msf.FormatFlags = StringFormatFlags.MeasureTrailingSpaces Or StringFormatFlags.NoWrap
+            msf.Alignment = CType(MfnCInt(mLstcItem.StringWidth), StringAlignment)
+            msf.LineAlignment = CType(MfnCInt(mLstcItem.StringHeight), StringAlignment)
+
+            '自動改行
+            If mLintAutoCrlf = 1 Then
+                If MfnInjiStringEdit(mLstrValue, mLintAutoCrlf, mLstrValueCrlf, e, mLstcItem, mLintPenWitdh) AndAlso _
+                   mLstrValueCrlf IsNot Nothing Then
+                    ' Bottom alignment keeps the last lines, stored last-first.
+                    If MfnCInt(mLstcItem.StringHeight) = 2 Then
+                        Array.Reverse(mLstrValueCrlf)
+                    End If
+                    mLstrValue = String.Join(vbCrLf, mLstrValueCrlf)
+                End If
+            End If
+
+            mLColor = Color.FromArgb(mLintForeColorA, _
+                                mLintForeColorR, _
+                                mLintForeColorG, _
+                                mLintForeColorB)
+            mLBrush = New SolidBrush(mLColor)
+            MsbCheckFont(mLstrFontName)
+            mLFont = New Font(mLstrFontName, mLsngFontSize, mLFontStyle)
+
+            mDrawPoint = New Point(ConvPosMMtoPixel(mLintLeft, mGrp.DpiX), ConvPosMMtoPixel(mLintTop, mGrp.DpiY))
+            mSizArea = New Size(ConvPosMMtoPixel(mLintRight, mGrp.DpiX) - mDrawPoint.X, ConvPosMMtoPixel(mLintBottom, mGrp.DpiY) - mDrawPoint.Y)
+            mLRect = New Rectangle(mDrawPoint, mSizArea)
+
+            mGrp.DrawString(mLstrValue, mLFont, mLBrush, mLRect, msf)
 
         Catch ex As Exception
             mErrCode = ERR_STATUS.ERR_SYSTEM
