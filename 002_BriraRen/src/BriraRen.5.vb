@@ -7,7 +7,288 @@ Partial Public Class BriraRen
 	Implements IDisposable
 
 	'=== Index=====================================================================================================
+
+	''' <summary>
+	''' Returns the field names of an index as selection items with empty search values.
+	''' </summary>
+	Public Function IndexFieldInfoGet(ByVal VstrTableName As String, ByVal VshtIndexNumber As UInt16, ByRef RstcIndexSelectInfo() As SelectInfo) As Boolean
+
+		Dim blnSetInf As Boolean = False
+		Dim strDatFileName As String = ""
+		Dim strIdxFileName As String = ""
+		Dim strTableFlag As String = ""
+
+		IndexFieldInfoGet = False
+		RstcIndexSelectInfo = Nothing
+		Try
+			If Not (MfnLockTableInfoFlag(VstrTableName, ERW_TABLE.EWT_READ, True)) Then
+				Exit Try
+			End If
+			blnSetInf = True
+			MsbInit("IndexFieldInfoGet")
+			' A blank slot reports ERR_INDEX_NOT_EXIST, a number past the table's last slot
+			' ERR_TABLE_NOT_EXIST.
+			If Not (MfnCheckTableIndex(VstrTableName, VshtIndexNumber, strDatFileName, strIdxFileName, strTableFlag, False)) Then
+				Exit Try
+			End If
+			If Not (GetIndexFieldInfo(strIdxFileName)) Then
+				Exit Try
+			End If
+			ReDim RstcIndexSelectInfo(MarlIndexItem.Count - 1)
+			For intItem As Integer = 0 To MarlIndexItem.Count - 1
+				RstcIndexSelectInfo(intItem).strFiledName = Trim(MidB(MarlIndexItem(intItem), 1, 50))
+				RstcIndexSelectInfo(intItem).strFindStr = ""
+			Next
+
+			MstrErrCode = ERR_STATUS.NO_ERR
+			IndexFieldInfoGet = True
+
+		Catch ExErr As Exception
+			MstrErrCode = ERR_STATUS.ERR_SYSTEM
+			MstrExErr = ExErr
+		Finally
+			If blnSetInf Then
+				IndexFieldInfoGet = MfnLockTableInfoFlagFinally(VstrTableName, ERW_TABLE.EWT_READ, False, IndexFieldInfoGet)
+			End If
+		End Try
+
+	End Function
+
+	''' <summary>
+	''' Rebuilds a secondary index from the records listed in index 0, sorts it and clears its sort
+	''' flag. Index number 0 rebuilds every secondary index of the table.
+	''' </summary>
+	Public Function RemakeExIndex(ByVal VstrTableName As String, ByVal VshtIndexNumber As UInt16, Optional ByVal VblnConvertFlg As Boolean = False) As Boolean
+
+		Dim blnSetInf As Boolean = False
+		Dim fioAmsIdxRead As FileStream = Nothing
+		Dim sbAmsTD As StreamWriter = Nothing
+		Dim arlPosSiz As New List(Of String)
+		Dim bytRead() As Byte
+		Dim shtIdx As UShort
+		Dim strDatFileName As String = ""
+		Dim strIdxFileName As String = ""
+		Dim strTableFlag As String = ""
+		Dim strReadData As String
+		Dim strIndex As String = ""
+
+		RemakeExIndex = False
+		Try
+			If Not (MfnLockTableInfoFlag(VstrTableName, ERW_TABLE.EWT_WRITE, True)) Then
+				Exit Try
+			End If
+			blnSetInf = True
+			' Clears the write state, whose field layout is loaded below for the key building.
+			MsbInit("RemakeExIndex")
+			If Not (MfnCheckTableIndex(VstrTableName, 0, strDatFileName, strIdxFileName, strTableFlag, VblnConvertFlg)) Then
+				Exit Try
+			End If
+			If Not (MfnGetFieldInfo(strDatFileName, MhtWriteFiledOffset, MhtWriteFiledSize, MhtWriteFiledPrimaryKey, MlngWriteDataSize)) Then
+				Exit Try
+			End If
+			If Not (GetIndexFieldSize(strIdxFileName)) Then
+				Exit Try
+			End If
+			' Offset and size (10 + 10) of every live record, as index 0 lists them.
+			fioAmsIdxRead = New FileStream(MstrBriraRenPath & strIdxFileName & IDXDATA_EXT, FileMode.Open, FileAccess.Read)
+			bytRead = New Byte((MlngIdxDataSize + 10 + 10 + 1) - 1) {}
+			While fioAmsIdxRead.Read(bytRead, 0, bytRead.Length) = bytRead.Length
+				arlPosSiz.Add(MidB(DEF_Encoding.GetString(bytRead), MlngIdxDataSize + 1, 20))
+			End While
+			fioAmsIdxRead.Close()
+
+			shtIdx = IIf(VshtIndexNumber = 0, 1, VshtIndexNumber)
+			Do
+				If Not (MfnCheckTableIndex(VstrTableName, shtIdx, strDatFileName, strIdxFileName, strTableFlag, VblnConvertFlg)) Then
+					' Rebuilding all skips blank slots and ends after the table's last slot.
+					If VshtIndexNumber <> 0 OrElse (MstrErrCode <> ERR_STATUS.ERR_TABLE_NOT_EXIST AndAlso MstrErrCode <> ERR_STATUS.ERR_INDEX_NOT_EXIST) Then
+						Exit Try
+					End If
+					If MstrErrCode = ERR_STATUS.ERR_TABLE_NOT_EXIST Then
+						Exit Do
+					End If
+				Else
+					If Not (GetIndexFieldInfo(strIdxFileName)) Then
+						Exit Try
+					End If
+					fioAmsIdxRead = New FileStream(MstrBriraRenPath & strDatFileName & TBLDATA_EXT, FileMode.Open, FileAccess.Read)
+					sbAmsTD = New StreamWriter(MstrBriraRenPath & IDXDATA_TMP, False, DEF_Encoding)
+					For Each strPosSiz As String In arlPosSiz
+						bytRead = New Byte((CLng(MidB(strPosSiz, 11, 10))) - 1) {}
+						fioAmsIdxRead.Seek(CLng(MidB(strPosSiz, 1, 10)), SeekOrigin.Begin)
+						fioAmsIdxRead.Read(bytRead, 0, bytRead.Length)
+						strReadData = ""
+						If Not (MfnDecompressData(bytRead, strReadData)) Then
+							Exit Try
+						End If
+						If Not (MakeSearchIndexFieldInfo(strReadData, strIndex)) Then
+							Exit Try
+						End If
+						sbAmsTD.Write(strIndex & strPosSiz & ControlChars.Cr)
+					Next
+					fioAmsIdxRead.Close()
+					sbAmsTD.Close()
+					System.IO.File.Delete(MstrBriraRenPath & strIdxFileName & IDXDATA_EXT)
+					System.IO.File.Move(MstrBriraRenPath & IDXDATA_TMP, MstrBriraRenPath & strIdxFileName & IDXDATA_EXT)
+					If Not (IndexSortWrite(strIdxFileName, MlngIdxDataSize + 10 + 10 + 1)) Then
+						Exit Try
+					End If
+					If Not (MfnSetTableInfoFlag(VstrTableName, shtIdx, 10, "0")) Then
+						Exit Try
+					End If
+				End If
+				If VshtIndexNumber <> 0 Then
+					Exit Do
+				End If
+				shtIdx = shtIdx + 1
+			Loop
+
+			MstrErrCode = ERR_STATUS.NO_ERR
+			RemakeExIndex = True
+
+		Catch ExErr As Exception
+			MstrErrCode = ERR_STATUS.ERR_SYSTEM
+			MstrExErr = ExErr
+		Finally
+			If blnSetInf Then
+				RemakeExIndex = MfnLockTableInfoFlagFinally(VstrTableName, ERW_TABLE.EWT_WRITE, False, RemakeExIndex)
+			End If
+			If Not IsNothing(fioAmsIdxRead) Then
+				fioAmsIdxRead.Close()
+				fioAmsIdxRead.Dispose()
+			End If
+			If Not IsNothing(sbAmsTD) Then
+				sbAmsTD.Close()
+				sbAmsTD.Dispose()
+			End If
+			System.IO.File.Delete(MstrBriraRenPath & IDXDATA_TMP)
+		End Try
+
+	End Function
+
 	'=== Read=====================================================================================================
+
+	''' <summary>
+	''' Reads one record through an index. FIRST and LAST search the index as DataSelectCount does;
+	''' NEXT and PREV step from the current record within the range found. For COMP_NEQ the range
+	''' is every record outside the run of equal keys.
+	''' </summary>
+	''' <param name="RobjReadData">Record data; its type (String or Byte array) selects the form returned</param>
+	Public Function DataSelect(ByVal VstrTableName As String, ByVal VshtIndexNumber As UInt16, ByVal VstcIndexSelectInfo() As SelectInfo, ByRef RobjReadData As Object, ByVal VenuCompare As COMPPARE, ByVal VenuReadMode As READMODE) As Boolean
+
+		Dim fioAmsIdxRead As FileStream = Nothing
+		Dim blnSetInf As Boolean = False
+		Dim blnForward As Boolean
+		Dim bytRead() As Byte
+		Dim lngAllSize As Long
+		Dim lngCount As Long
+		Dim lngPos As Long
+		Dim strReadLine As String
+		Dim strTableFlag As String = ""
+
+		DataSelect = False
+		Try
+			If VenuReadMode > READMODE.READ_PREV Then
+				MstrErrCode = ERR_STATUS.ERR_PARA_READMODE
+				Exit Try
+			End If
+			' Without a current record of this table and index, NEXT and PREV start like FIRST and
+			' LAST.
+			If MlngDataPos = -1 OrElse MstrReadTableName <> VstrTableName OrElse MshtDataPosIdxNo <> VshtIndexNumber Then
+				If VenuReadMode = READMODE.READ_NEXT Then VenuReadMode = READMODE.READ_FIRST
+				If VenuReadMode = READMODE.READ_PREV Then VenuReadMode = READMODE.READ_LAST
+			End If
+			blnForward = (VenuReadMode = READMODE.READ_FIRST OrElse VenuReadMode = READMODE.READ_NEXT)
+
+			If VenuReadMode = READMODE.READ_FIRST OrElse VenuReadMode = READMODE.READ_LAST Then
+				' A new search reloads the index layout and finds the range of matching slots.
+				MsbInit("DataSelect-Clear")
+				If Not (DataSelectCount(VstrTableName, VshtIndexNumber, VstcIndexSelectInfo, VenuCompare, lngCount)) Then
+					Exit Try
+				End If
+				MstrErrCode = ERR_STATUS.ERR_DATA_NOT_FOUND
+				If lngCount <= 0 Then
+					Exit Try
+				End If
+				lngPos = IIf(blnForward, MlngDataPosMin, MlngDataPosMax)
+				If VenuCompare = COMPPARE.COMP_NEQ Then
+					lngPos = IIf(blnForward, IIf(MlngDataPosMin > 0, 0, MlngDataPosMax + 1), IIf(MlngDataPosMax < MlngReadIndexCnt - 1, MlngReadIndexCnt - 1, MlngDataPosMin - 1))
+				End If
+			End If
+
+			If Not (MfnLockTableInfoFlag(VstrTableName, ERW_TABLE.EWT_READ, True)) Then
+				Exit Try
+			End If
+			blnSetInf = True
+
+			If VenuReadMode = READMODE.READ_NEXT OrElse VenuReadMode = READMODE.READ_PREV Then
+				MsbInit("DataSelect")
+				If Not (MfnGetTableInfoFlag(VstrTableName, VshtIndexNumber, strTableFlag)) Then
+					Exit Try
+				End If
+				' Flag 8 is set by writes and deletes since the search; the slots may have moved.
+				If MblnDataUpdateNotice AndAlso Mid(strTableFlag, 8, 1) = "1" Then
+					MstrErrCode = ERR_STATUS.ERR_DATA_UPDATE
+					Exit Try
+				End If
+				' A write in between may have loaded another index layout.
+				If Not (GetIndexFieldSize(MstrReadIdxFileName)) Then
+					Exit Try
+				End If
+				lngPos = MlngDataPos + IIf(blnForward, 1, -1)
+				MstrErrCode = ERR_STATUS.ERR_DATA_NOT_FOUND
+				If VenuCompare = COMPPARE.COMP_NEQ Then
+					If lngPos >= MlngDataPosMin AndAlso lngPos <= MlngDataPosMax Then
+						lngPos = IIf(blnForward, MlngDataPosMax + 1, MlngDataPosMin - 1)
+					End If
+					If lngPos < 0 OrElse lngPos >= MlngReadIndexCnt Then
+						Exit Try
+					End If
+				ElseIf lngPos < MlngDataPosMin OrElse lngPos > MlngDataPosMax Then
+					Exit Try
+				End If
+			End If
+
+			' The index entry gives the record's offset and compressed size in the data file.
+			lngAllSize = MlngIdxDataSize + 10 + 10 + 1
+			bytRead = New Byte((lngAllSize) - 1) {}
+			fioAmsIdxRead = New FileStream(MstrBriraRenPath & MstrReadIdxFileName & IDXDATA_EXT, FileMode.Open, FileAccess.Read)
+			fioAmsIdxRead.Seek(lngPos * lngAllSize, SeekOrigin.Begin)
+			fioAmsIdxRead.Read(bytRead, 0, bytRead.Length)
+			fioAmsIdxRead.Close()
+			strReadLine = DEF_Encoding.GetString(bytRead).TrimEnd(ControlChars.NullChar)
+
+			bytRead = New Byte((CLng(MidB(strReadLine, MlngIdxDataSize + 10 + 1, 10))) - 1) {}
+			fioAmsIdxRead = New FileStream(MstrBriraRenPath & MstrReadDatFileName & TBLDATA_EXT, FileMode.Open, FileAccess.Read)
+			fioAmsIdxRead.Seek(CLng(MidB(strReadLine, MlngIdxDataSize + 1, 10)), SeekOrigin.Begin)
+			fioAmsIdxRead.Read(bytRead, 0, bytRead.Length)
+			fioAmsIdxRead.Close()
+			If Not (MfnDecompressData(bytRead, RobjReadData)) Then
+				Exit Try
+			End If
+
+			' The slot read becomes the current record for NEXT, PREV and DataDelete.
+			MshtDataPosIdxNo = CShort(VshtIndexNumber)
+			MlngDataPos = lngPos
+			MstrErrCode = ERR_STATUS.NO_ERR
+			DataSelect = True
+			Exit Try
+
+		Catch ExErr As Exception
+			MstrErrCode = ERR_STATUS.ERR_SYSTEM
+			MstrExErr = ExErr
+		Finally
+			If blnSetInf Then
+				DataSelect = MfnLockTableInfoFlagFinally(VstrTableName, ERW_TABLE.EWT_READ, False, DataSelect)
+			End If
+			If Not IsNothing(fioAmsIdxRead) Then
+				fioAmsIdxRead.Close()
+				fioAmsIdxRead.Dispose()
+			End If
+		End Try
+
+	End Function
+
 	'=== Write=====================================================================================================
 	'------Unit--------------------------------------------------------------------------------
 
