@@ -3,12 +3,13 @@
 Module Program
     Function Main(args As String()) As Integer
         If args.Length = 0 Then
-            Console.Error.WriteLine("usage: Example COMMAND [ARGS]   (commands: log, codes)")
+            Console.Error.WriteLine("usage: Example COMMAND [ARGS]   (commands: log, controls, codes)")
             Return 2
         End If
         Dim rest() As String = args.Skip(1).ToArray()
         Select Case args(0)
             Case "log" : Return CmdLog.Run(rest)
+            Case "controls" : Return CmdControls.Run(rest)
             Case "codes" : Return CmdCodes.Run(rest)
         End Select
         Console.Error.WriteLine("unknown command: " & args(0))
