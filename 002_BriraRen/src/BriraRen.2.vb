@@ -643,6 +643,9 @@ Partial Public Class BriraRen
                 End If
             End If
 
+            ' Not-equal with no equal record: an empty equal run past the end, so every record is out
+            ' of it.
+            If VenuCompare = COMPPARE.COMP_NEQ AndAlso blnFind = False AndAlso lngTargetSeekPos > 0 Then RlngDataPosMin = lngTargetSeekPos : RlngDataPosMax = lngTargetSeekPos - 1
             ' Nothing above sets the bounds when no record matches. This check therefore relies on
             ' the caller passing -1 in for both.
             If RlngDataPosMin = -1 OrElse RlngDataPosMax = -1 Then

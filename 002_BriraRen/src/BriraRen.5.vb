@@ -192,11 +192,11 @@ Partial Public Class BriraRen
 				MstrErrCode = ERR_STATUS.ERR_PARA_READMODE
 				Exit Try
 			End If
-			' Without a current record of this table and index, NEXT and PREV start like FIRST and
-			' LAST.
-			If MlngDataPos = -1 OrElse MstrReadTableName <> VstrTableName OrElse MshtDataPosIdxNo <> VshtIndexNumber Then
-				If VenuReadMode = READMODE.READ_NEXT Then VenuReadMode = READMODE.READ_FIRST
-				If VenuReadMode = READMODE.READ_PREV Then VenuReadMode = READMODE.READ_LAST
+			' NEXT and PREV need a current record of this table and index. A write or delete by this
+			' object clears it.
+			If (VenuReadMode = READMODE.READ_NEXT OrElse VenuReadMode = READMODE.READ_PREV) AndAlso (MlngDataPos = -1 OrElse MstrReadTableName <> VstrTableName OrElse MshtDataPosIdxNo <> VshtIndexNumber) Then
+				MstrErrCode = ERR_STATUS.ERR_DATA_NOT_FOUND
+				Exit Try
 			End If
 			blnForward = (VenuReadMode = READMODE.READ_FIRST OrElse VenuReadMode = READMODE.READ_NEXT)
 
@@ -491,6 +491,7 @@ Partial Public Class BriraRen
 							ReDim bytTDBuffRead(lngIdxPosEnd - 1)
 							bytTDBuffRead = MbytTDBuffRead
 							MbytTDBuffRead = bytWrite
+							MstrRdTblData = ""
 						Else
 							' Different size: append
 							blnDupe = True
@@ -590,10 +591,10 @@ Partial Public Class BriraRen
 							ElseIf MstrErrCode <> ERR_STATUS.ERR_INDEX_NOT_EXIST Then
 								Exit Try
 							End If
-						Else
-							ReDim Preserve MstrWriteExIdxFileName(CInt(MlngExIdxCnt))
-							MstrWriteExIdxFileName(CInt(MlngExIdxCnt)) = strExIdxFileName
+							strExIdxFileName = ""
 						End If
+						ReDim Preserve MstrWriteExIdxFileName(CInt(MlngExIdxCnt))
+						MstrWriteExIdxFileName(CInt(MlngExIdxCnt)) = strExIdxFileName
 					Loop
 					If MlngExIdxCnt > 0 Then
 						ReDim MarlWriteExIdxData(CInt(MlngExIdxCnt))
@@ -942,6 +943,8 @@ Partial Public Class BriraRen
 					If Not (IndexSortWrite(MstrReadIdxFileName, lngAllSize)) Then
 						Exit Try
 					End If
+					' The sort moves slots, so DataWrite must reload its cached slot numbers.
+					MstrWriteTableName = ""
 					If Not (MfnSetTableInfoFlag(VstrTableName, VshtIndexNumber, 10, "0")) Then
 						Exit Try
 					End If

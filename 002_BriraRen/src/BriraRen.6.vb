@@ -388,7 +388,7 @@ Partial Public Class BriraRen
                     If Not IndexSortWrite(strIdxName, lngWriteIdxDataSize) Then Exit Function
 
                     ' ソートフラグをOFF
-                    If Not MfnSetTableInfoFlag(strIdxName, _
+                    If Not MfnSetTableInfoFlag(VstrTableName, _
                                         shtIndex, _
                                         10, _
                                         "0") Then Exit Function

@@ -1,0 +1,61 @@
+Imports System.IO
+Imports BriraRen.BriraRen
+Imports Xunit
+
+''' <summary>
+''' Faults found on the jobs' path, each kept by the test that showed it.
+''' </summary>
+Public Class BriraRenFaultTest
+    <Fact>
+    Public Sub UpdateAfterCountKeepsTheOtherKeys()
+        Dim db As BriraRen.BriraRen = NewDb()
+        Dim count As Long
+        Write(db, Rec("B", "bbbbbbbbbbbbbbbbbbbb"), Rec("A", "aaaaaaaaaaaaaaaaaaaa"))
+        ' The count sorts the index, which moves A's slot under the writer's cached slot numbers.
+        Assert.True(db.DataSelectCount("T", 0, Sel("Key", ""), COMPPARE.COMP_EQU, count))
+        Write(db, Rec("A", "q7x9k2m4z1p8w3r6t5y0"))
+        Assert.Equal("A B", Keys(db, 0, Sel("Key", "")))
+    End Sub
+
+    <Fact>
+    Public Sub SecondInPlaceUpdateKeepsTheSecondaryIndex()
+        Dim db As BriraRen.BriraRen = NewDb()
+        Assert.True(db.TableAddIndex("T", 1, {New FieldInfo With {.strFiledName = "Val", .lngSize = 20}}))
+        Write(db, Rec("A", "v1"), Rec("A", "v2"), Rec("A", "v3"))
+        Assert.Equal("A", Keys(db, 1, Sel("Val", "v3")))
+        Assert.Equal("", Keys(db, 1, Sel("Val", "v2")))
+    End Sub
+
+    <Fact>
+    Public Sub WriteAfterADeletedIndexSlot()
+        Dim db As BriraRen.BriraRen = NewDb()
+        Assert.True(db.TableCreate("U", {Field("Key", 4, PRIMARY_KEY.PRIMARY_KEY)}))
+        Assert.True(db.TableAddIndex("T", 1, {New FieldInfo With {.strFiledName = "Val", .lngSize = 20}}))
+        Assert.True(db.TableDelIndex("T", 1))
+        Write(db, Rec("A", "1"))
+        Assert.Equal("A", Keys(db, 0, Sel("Key", "")))
+    End Sub
+
+    <Fact>
+    Public Sub GarbageCollectionClearsTheSecondarySortFlag()
+        Dim db As BriraRen.BriraRen = NewDb()
+        Assert.True(db.TableAddIndex("T", 1, {New FieldInfo With {.strFiledName = "Val", .lngSize = 20}}))
+        Write(db, Rec("A", "2"), Rec("B", "1"))
+        Assert.True(db.TableGarbageCollection("T"))
+        ' TBLNM.adtl: 160-byte records, header first, then T's index 0 and index 1; column 160 is
+        ' the sort flag.
+        Dim catalogue As String = File.ReadAllText(Path.Combine(db.BriraRenPath.TrimEnd("\"c), "TBLNM.adtl"))
+        Assert.Equal("T01", catalogue.Substring(2 * 160 + 100, 50).Trim())
+        Assert.Equal("0"c, catalogue(3 * 160 - 1))
+    End Sub
+
+    <Fact>
+    Public Sub NotEqualWithoutAnEqualRecordSelectsAll()
+        Dim db As BriraRen.BriraRen = NewDb()
+        Dim count As Long
+        Write(db, Rec("A", "1"), Rec("B", "2"))
+        Assert.True(db.DataSelectCount("T", 0, Sel("Key", "C"), COMPPARE.COMP_NEQ, count))
+        Assert.Equal(2L, count)
+        Assert.Equal("A B", Keys(db, 0, Sel("Key", "C"), COMPPARE.COMP_NEQ))
+    End Sub
+End Class
