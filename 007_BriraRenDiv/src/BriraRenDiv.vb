@@ -187,7 +187,7 @@ Public Class BriraRenDiv
 
         Try
 
-            MstrErrCode = BriraRen.BriraRen.ERR_STATUS.ERR_SUCCESS
+            MstrErrCode = BriraRen.BriraRen.ERR_STATUS.NO_ERR
             MstrErrMessage = ""
 
             ' DataSelect,DataDelete,DataSelectCount以外の場合に処理する
@@ -235,7 +235,7 @@ Public Class BriraRenDiv
             End If
 
         Catch ex As Exception
-            MstrErrCode = BriraRen.BriraRen.ERR_STATUS.ERR_EXCEPTION
+            MstrErrCode = BriraRen.BriraRen.ERR_STATUS.ERR_SYSTEM
             MstrExErr = ex
         End Try
 
@@ -253,12 +253,12 @@ Public Class BriraRenDiv
             MstrErrCode = MyBase.ErrCode
             ' Only exception messages are copied, because the other status codes map to fixed
             ' texts in ErrMessage.
-            If MstrErrCode = BriraRen.BriraRen.ERR_STATUS.ERR_EXCEPTION Then
+            If MstrErrCode = BriraRen.BriraRen.ERR_STATUS.ERR_SYSTEM Then
                 MstrErrMessage = MyBase.ErrMessage
             End If
 
         Catch ex As Exception
-            MstrErrCode = BriraRen.BriraRen.ERR_STATUS.ERR_EXCEPTION
+            MstrErrCode = BriraRen.BriraRen.ERR_STATUS.ERR_SYSTEM
             MstrErrMessage = ""
             MstrExErr = ex
         End Try
@@ -284,7 +284,7 @@ Public Class BriraRenDiv
                 If blnRet = False Then
                     Exit Do
                 End If
-                If Not MyBase.ErrCode = BriraRen.BriraRen.ERR_STATUS.ERR_SUCCESS Then
+                If Not MyBase.ErrCode = BriraRen.BriraRen.ERR_STATUS.NO_ERR Then
                     Exit Do
                 End If
 
@@ -303,7 +303,7 @@ Public Class BriraRenDiv
             Loop
 
         Catch ex As Exception
-            MstrErrCode = BriraRen.BriraRen.ERR_STATUS.ERR_EXCEPTION
+            MstrErrCode = BriraRen.BriraRen.ERR_STATUS.ERR_SYSTEM
             MstrExErr = ex
 
         Finally
@@ -350,7 +350,7 @@ Public Class BriraRenDiv
             blnRet = True
 
         Catch ex As Exception
-            MstrErrCode = BriraRen.BriraRen.ERR_STATUS.ERR_EXCEPTION
+            MstrErrCode = BriraRen.BriraRen.ERR_STATUS.ERR_SYSTEM
             MstrExErr = ex
         End Try
 
@@ -393,7 +393,7 @@ Public Class BriraRenDiv
             End Select
 
         Catch ex As Exception
-            MstrErrCode = BriraRen.BriraRen.ERR_STATUS.ERR_EXCEPTION
+            MstrErrCode = BriraRen.BriraRen.ERR_STATUS.ERR_SYSTEM
             MstrExErr = ex
         End Try
 
@@ -455,74 +455,74 @@ Public Class BriraRenDiv
     Public ReadOnly Property ErrMessage() As String
         Get
             Select Case MstrErrCode
-                Case BriraRen.BriraRen.ERR_STATUS.ERR_SUCCESS
+                Case BriraRen.BriraRen.ERR_STATUS.NO_ERR
                     ErrMessage = ""                                     ' 正常
 
-                Case BriraRen.BriraRen.ERR_STATUS.ERR_EXCEPTION
+                Case BriraRen.BriraRen.ERR_STATUS.ERR_SYSTEM
                     If MstrErrMessage = "" Then
                         ErrMessage = "BriraRenDivシステムで異常が発生しました。(" & MstrExErr.Message & ")"       ' わからないシステムエラー発生
                     Else
                         ErrMessage = MstrErrMessage
                     End If
 
-                Case BriraRen.BriraRen.ERR_STATUS.ERR_COMP_PARSE
+                Case BriraRen.BriraRen.ERR_STATUS.ERR_PARA_COMPPARE
                     ErrMessage = "比較タイプが異常です。"               ' 比較タイプが異常
 
-                Case BriraRen.BriraRen.ERR_STATUS.ERR_READ_PARSE
+                Case BriraRen.BriraRen.ERR_STATUS.ERR_PARA_READMODE
                     ErrMessage = "読み出しモードが異常です。"           ' 読み出しモードが異常
 
-                Case BriraRen.BriraRen.ERR_STATUS.ERR_DB_DIR_NONEXISTENT
+                Case BriraRen.BriraRen.ERR_STATUS.ERR_DIR_PATH
                     ErrMessage = "AmsDBフォルダが未設定か、フォルダがありません。"    ' AMSデータベースの場所が異常
 
-                Case BriraRen.BriraRen.ERR_STATUS.ERR_DB_NOT_CREATE
+                Case BriraRen.BriraRen.ERR_STATUS.ERR_DB_NOT_EXIST
                     ErrMessage = "AmsDBがありません。"          ' AMSデータベースは作成されていません
 
-                Case BriraRen.BriraRen.ERR_STATUS.ERR_DB_ALREADY
+                Case BriraRen.BriraRen.ERR_STATUS.ERR_DB_EXIST
                     ErrMessage = "すでにAmsDBは作成されています。"  ' すでにAmsDBは作成済みです。
 
-                Case BriraRen.BriraRen.ERR_STATUS.ERR_DB_VERSION_NG
+                Case BriraRen.BriraRen.ERR_STATUS.ERR_DB_TYPE
                     ErrMessage = "AmsDBのではありません。"  ' 異常なデータベース
 
-                Case BriraRen.BriraRen.ERR_STATUS.ERR_DB_VERSION_OLD
+                Case BriraRen.BriraRen.ERR_STATUS.ERR_DB_VERSION
                     ErrMessage = "このAmsDBは扱えないバージョンです。"  ' 古いデータベース
 
-                Case BriraRen.BriraRen.ERR_STATUS.ERR_DB_VERSION_CONVERT
+                Case BriraRen.BriraRen.ERR_STATUS.ERR_DB_CONVERT
                     ErrMessage = "このAmsDBはデータ変換が必要です。"    ' データ変換が必要
 
-                Case BriraRen.BriraRen.ERR_STATUS.ERR_TBLNAME_NG
+                Case BriraRen.BriraRen.ERR_STATUS.ERR_TABLENAME
                     ErrMessage = "テーブル名が異常です。"    ' 異常なテーブル名
 
-                Case BriraRen.BriraRen.ERR_STATUS.ERR_TABLE_ALREADY
+                Case BriraRen.BriraRen.ERR_STATUS.ERR_TABLE_EXIST
                     ErrMessage = "すでにこのテーブルは作成されています。"
 
-                Case BriraRen.BriraRen.ERR_STATUS.ERR_TABLE_NONEXISTENT
+                Case BriraRen.BriraRen.ERR_STATUS.ERR_TABLE_NOT_EXIST
                     ErrMessage = "テーブルがありません。"
 
-                Case BriraRen.BriraRen.ERR_STATUS.ERR_INDEX_ALREADY
+                Case BriraRen.BriraRen.ERR_STATUS.ERR_INDEX_EXIST
                     ErrMessage = "すでにこのインデックスは作成されています。"
 
-                Case BriraRen.BriraRen.ERR_STATUS.ERR_INDEX_NONEXISTENT
+                Case BriraRen.BriraRen.ERR_STATUS.ERR_INDEX_NOT_EXIST
                     ErrMessage = "このインデックスはありません。"
 
-                Case BriraRen.BriraRen.ERR_STATUS.ERR_INDEX_DEL_NOT
+                Case BriraRen.BriraRen.ERR_STATUS.ERR_INDEX_NOT_DELETE
                     ErrMessage = "このインデックスは削除できません。"
 
-                Case BriraRen.BriraRen.ERR_STATUS.ERR_DATA_NOTHING
+                Case BriraRen.BriraRen.ERR_STATUS.ERR_DATA_NOT_FOUND
                     ErrMessage = "データが見つかりません。"
 
-                Case BriraRen.BriraRen.ERR_STATUS.ERR_FIELDINFO_NOTHING
+                Case BriraRen.BriraRen.ERR_STATUS.ERR_FIELDINFO
                     ErrMessage = "フィールド情報が異常です。"     ' フィールド情報が異常
 
-                Case BriraRen.BriraRen.ERR_STATUS.ERR_PRIMARYKEY
+                Case BriraRen.BriraRen.ERR_STATUS.ERR_FIELD_NOT_PRIMARY
                     ErrMessage = "データフィールド情報に主キーがありません。"
 
-                Case BriraRen.BriraRen.ERR_STATUS.ERR_DATASIZE_NG
+                Case BriraRen.BriraRen.ERR_STATUS.ERR_WRITE_SIZE
                     ErrMessage = "書き込みデータサイズが異常です。"
 
-                Case BriraRen.BriraRen.ERR_STATUS.ERR_DATA_ALREADY
+                Case BriraRen.BriraRen.ERR_STATUS.ERR_WRITE_DATA_FOUND
                     ErrMessage = "すでに同じ主キーのデータが存在します。"
 
-                Case BriraRen.BriraRen.ERR_STATUS.ERR_DATAWRITE_NOTHING
+                Case BriraRen.BriraRen.ERR_STATUS.ERR_WRITE_DATA_SAME
                     ErrMessage = "すでに同じ内容のデータが存在します。"
 
                 Case BriraRen.BriraRen.ERR_STATUS.ERR_LOCK_DB
@@ -531,7 +531,7 @@ Public Class BriraRenDiv
                 Case BriraRen.BriraRen.ERR_STATUS.ERR_LOCK_TABLE
                     ErrMessage = "テーブルがロック中です。"         ' テーブルがロック中
 
-                Case BriraRen.BriraRen.ERR_STATUS.ERR_UPDATED
+                Case BriraRen.BriraRen.ERR_STATUS.ERR_DATA_UPDATE
                     ErrMessage = "データが更新されました。再度読み直してください。"          ' データ更新された
 
                 Case Else
@@ -571,7 +571,7 @@ Public Class BriraRenDiv
             MsbSetPropertyBriraRen()
 
         Catch ex As Exception
-            MstrErrCode = BriraRen.BriraRen.ERR_STATUS.ERR_EXCEPTION
+            MstrErrCode = BriraRen.BriraRen.ERR_STATUS.ERR_SYSTEM
             MstrErrMessage = ""
             MstrExErr = ex
 
@@ -596,7 +596,7 @@ Public Class BriraRenDiv
             MsbSetPropertyBriraRen()
 
         Catch ex As Exception
-            MstrErrCode = BriraRen.BriraRen.ERR_STATUS.ERR_EXCEPTION
+            MstrErrCode = BriraRen.BriraRen.ERR_STATUS.ERR_SYSTEM
             MstrErrMessage = ""
             MstrExErr = ex
 
@@ -622,7 +622,7 @@ Public Class BriraRenDiv
             MsbSetPropertyBriraRen()
 
         Catch ex As Exception
-            MstrErrCode = BriraRen.BriraRen.ERR_STATUS.ERR_EXCEPTION
+            MstrErrCode = BriraRen.BriraRen.ERR_STATUS.ERR_SYSTEM
             MstrErrMessage = ""
             MstrExErr = ex
 
@@ -650,7 +650,7 @@ Public Class BriraRenDiv
             strTblnm = Nothing
             blnRet = MyBase.TableNameGet(strTblnm)
             If blnRet And
-                 MyBase.ErrCode = BriraRen.BriraRen.ERR_STATUS.ERR_SUCCESS Then
+                 MyBase.ErrCode = BriraRen.BriraRen.ERR_STATUS.NO_ERR Then
 
                 '分割している場合は全てのテーブルを削除する。
                 For lngCounter = 0 To strTblnm.Count - 1
@@ -660,7 +660,7 @@ Public Class BriraRenDiv
                        strTblnm(lngCounter).Equals(VstrTableName) Then
                         blnRet = MyBase.TableDelete(strTblnm(lngCounter))
                         If blnRet = False Or
-                             Not MyBase.ErrCode = BriraRen.BriraRen.ERR_STATUS.ERR_SUCCESS Then
+                             Not MyBase.ErrCode = BriraRen.BriraRen.ERR_STATUS.NO_ERR Then
                             Exit For
                         End If
                     End If
@@ -669,7 +669,7 @@ Public Class BriraRenDiv
             MsbSetPropertyBriraRen()
 
         Catch ex As Exception
-            MstrErrCode = BriraRen.BriraRen.ERR_STATUS.ERR_EXCEPTION
+            MstrErrCode = BriraRen.BriraRen.ERR_STATUS.ERR_SYSTEM
             MstrErrMessage = ""
             MstrExErr = ex
 
@@ -700,7 +700,7 @@ Public Class BriraRenDiv
             MsbInit("TableNameGet")
             blnRet = MyBase.TableNameGet(strTblnm)
             If blnRet And
-                 MyBase.ErrCode = BriraRen.BriraRen.ERR_STATUS.ERR_SUCCESS Then
+                 MyBase.ErrCode = BriraRen.BriraRen.ERR_STATUS.NO_ERR Then
 
                 '分割したテーブルは除き、元のテーブル名のみを返す。
                 For lngCounter = 0 To strTblnm.Count - 1
@@ -716,7 +716,7 @@ Public Class BriraRenDiv
             MsbSetPropertyBriraRen()
 
         Catch ex As Exception
-            MstrErrCode = BriraRen.BriraRen.ERR_STATUS.ERR_EXCEPTION
+            MstrErrCode = BriraRen.BriraRen.ERR_STATUS.ERR_SYSTEM
             MstrErrMessage = ""
             MstrExErr = ex
 
@@ -742,7 +742,7 @@ Public Class BriraRenDiv
             MsbSetPropertyBriraRen()
 
         Catch ex As Exception
-            MstrErrCode = BriraRen.BriraRen.ERR_STATUS.ERR_EXCEPTION
+            MstrErrCode = BriraRen.BriraRen.ERR_STATUS.ERR_SYSTEM
             MstrErrMessage = ""
             MstrExErr = ex
 
@@ -774,7 +774,7 @@ Public Class BriraRenDiv
             strTblnm = Nothing
             blnRet = MyBase.TableNameGet(strTblnm)
             If blnRet And
-                 MyBase.ErrCode = BriraRen.BriraRen.ERR_STATUS.ERR_SUCCESS Then
+                 MyBase.ErrCode = BriraRen.BriraRen.ERR_STATUS.NO_ERR Then
 
                 '分割しているテーブルは全てのテーブルにインデックスを作成します。
                 For lngCounter = 0 To strTblnm.Count - 1
@@ -784,7 +784,7 @@ Public Class BriraRenDiv
                        strTblnm(lngCounter).Equals(VstrTableName) Then
                         blnRet = MyBase.TableAddIndex(strTblnm(lngCounter), VshtIndexNumber, VstcIndexFieldInfo)
                         If blnRet = False Or
-                             Not MyBase.ErrCode = BriraRen.BriraRen.ERR_STATUS.ERR_SUCCESS Then
+                             Not MyBase.ErrCode = BriraRen.BriraRen.ERR_STATUS.NO_ERR Then
                             Exit For
                         End If
                     End If
@@ -793,7 +793,7 @@ Public Class BriraRenDiv
             MsbSetPropertyBriraRen()
 
         Catch ex As Exception
-            MstrErrCode = BriraRen.BriraRen.ERR_STATUS.ERR_EXCEPTION
+            MstrErrCode = BriraRen.BriraRen.ERR_STATUS.ERR_SYSTEM
             MstrErrMessage = ""
             MstrExErr = ex
 
@@ -822,7 +822,7 @@ Public Class BriraRenDiv
             strTblnm = Nothing
             blnRet = MyBase.TableNameGet(strTblnm)
             If blnRet And
-                 MyBase.ErrCode = BriraRen.BriraRen.ERR_STATUS.ERR_SUCCESS Then
+                 MyBase.ErrCode = BriraRen.BriraRen.ERR_STATUS.NO_ERR Then
 
                 '分割しているテーブルは全てのテーブルからインデックスを削除します。
                 For lngCounter = 0 To strTblnm.Count - 1
@@ -832,7 +832,7 @@ Public Class BriraRenDiv
                        strTblnm(lngCounter).Equals(VstrTableName) Then
                         blnRet = MyBase.TableDelIndex(strTblnm(lngCounter), VshtIndexNumber)
                         If blnRet = False Or
-                             Not MyBase.ErrCode = BriraRen.BriraRen.ERR_STATUS.ERR_SUCCESS Then
+                             Not MyBase.ErrCode = BriraRen.BriraRen.ERR_STATUS.NO_ERR Then
                             Exit For
                         End If
                     End If
@@ -841,7 +841,7 @@ Public Class BriraRenDiv
             MsbSetPropertyBriraRen()
 
         Catch ex As Exception
-            MstrErrCode = BriraRen.BriraRen.ERR_STATUS.ERR_EXCEPTION
+            MstrErrCode = BriraRen.BriraRen.ERR_STATUS.ERR_SYSTEM
             MstrErrMessage = ""
             MstrExErr = ex
 
@@ -873,7 +873,7 @@ Public Class BriraRenDiv
             strTblnm = Nothing
             blnRet = MyBase.TableNameGet(strTblnm)
             If blnRet And
-                 MyBase.ErrCode = BriraRen.BriraRen.ERR_STATUS.ERR_SUCCESS Then
+                 MyBase.ErrCode = BriraRen.BriraRen.ERR_STATUS.NO_ERR Then
 
                 '分割しているテーブルは全てのテーブルのインデックスを再構築します。
                 For lngCounter = 0 To strTblnm.Count - 1
@@ -883,7 +883,7 @@ Public Class BriraRenDiv
                        strTblnm(lngCounter).Equals(VstrTableName) Then
                         blnRet = MyBase.RemakeExIndex(strTblnm(lngCounter), VshtIndexNumber, VblnConvertFlg)
                         If blnRet = False Or
-                             Not MyBase.ErrCode = BriraRen.BriraRen.ERR_STATUS.ERR_SUCCESS Then
+                             Not MyBase.ErrCode = BriraRen.BriraRen.ERR_STATUS.NO_ERR Then
                             Exit For
                         End If
                     End If
@@ -892,7 +892,7 @@ Public Class BriraRenDiv
             MsbSetPropertyBriraRen()
 
         Catch ex As Exception
-            MstrErrCode = BriraRen.BriraRen.ERR_STATUS.ERR_EXCEPTION
+            MstrErrCode = BriraRen.BriraRen.ERR_STATUS.ERR_SYSTEM
             MstrErrMessage = ""
             MstrExErr = ex
 
@@ -921,7 +921,7 @@ Public Class BriraRenDiv
             MsbSetPropertyBriraRen()
 
         Catch ex As Exception
-            MstrErrCode = BriraRen.BriraRen.ERR_STATUS.ERR_EXCEPTION
+            MstrErrCode = BriraRen.BriraRen.ERR_STATUS.ERR_SYSTEM
             MstrErrMessage = ""
             MstrExErr = ex
 
@@ -976,14 +976,14 @@ Public Class BriraRenDiv
                 strTblnm = Nothing
                 blnRet = MyBase.TableNameGet(strTblnm)
                 If blnRet = False Or
-                     Not MyBase.ErrCode = BriraRen.BriraRen.ERR_STATUS.ERR_SUCCESS Then
+                     Not MyBase.ErrCode = BriraRen.BriraRen.ERR_STATUS.NO_ERR Then
                     MsbSetPropertyBriraRen()
                     Exit Try
                 End If
 
                 'テーブル名の存在チェック
                 If Not strTblnm.Contains(VstrTableName) Then
-                    MstrErrCode = BriraRen.BriraRen.ERR_STATUS.ERR_TABLE_NONEXISTENT
+                    MstrErrCode = BriraRen.BriraRen.ERR_STATUS.ERR_TABLE_NOT_EXIST
                     Exit Try
                 End If
 
@@ -1023,7 +1023,7 @@ Public Class BriraRenDiv
                     ' sub-table.
                     blnRet = MyBase.TableFieldInfoGet(VstrTableName, stcFieldInfo)
                     If blnRet = False Or
-                        Not MyBase.ErrCode = BriraRen.BriraRen.ERR_STATUS.ERR_SUCCESS Then
+                        Not MyBase.ErrCode = BriraRen.BriraRen.ERR_STATUS.NO_ERR Then
                         MsbSetPropertyBriraRen()
                         Exit Try
                     End If
@@ -1074,8 +1074,8 @@ Public Class BriraRenDiv
                 ' テーブル分割時のみ、READMODEのFIRST/LASTの処理を行う
                 If MstrReadTableDivFlag Then
                     Select Case VenuReadMode
-                        Case BriraRen.BriraRen.READMODE.FIRST,
-                             BriraRen.BriraRen.READMODE.LAST
+                        Case BriraRen.BriraRen.READMODE.READ_FIRST,
+                             BriraRen.BriraRen.READMODE.READ_LAST
 
                             '内部変数のクリア
                             MlngSelectTblPos = -1
@@ -1113,7 +1113,7 @@ Public Class BriraRenDiv
                                                  VenuCompare,
                                                  VenuReadMode)
 
-                            If .ErrCode = BriraRen.BriraRen.ERR_STATUS.ERR_SUCCESS Then
+                            If .ErrCode = BriraRen.BriraRen.ERR_STATUS.NO_ERR Then
 
                                 ' Trailing NUL characters are trimmed before the index fields are
                                 ' cut out by byte position.
@@ -1136,7 +1136,7 @@ Public Class BriraRenDiv
                                 MstcSelectTblInf(lngLayerCount).strSortKey.Append(lngLayerCount.ToString("000"))
                                 MarlReadData.Add(MstcSelectTblInf(lngLayerCount).strSortKey.ToString())
 
-                            ElseIf Not .ErrCode = BriraRen.BriraRen.ERR_STATUS.ERR_DATA_NOTHING Then
+                            ElseIf Not .ErrCode = BriraRen.BriraRen.ERR_STATUS.ERR_DATA_NOT_FOUND Then
                                 MstrErrCode = .ErrCode
                                 MstrErrMessage = .ErrMessage
                                 Exit Try
@@ -1169,7 +1169,7 @@ Public Class BriraRenDiv
                                              VenuCompare,
                                              VenuReadMode)
 
-                        If .ErrCode = BriraRen.BriraRen.ERR_STATUS.ERR_SUCCESS Then
+                        If .ErrCode = BriraRen.BriraRen.ERR_STATUS.NO_ERR Then
 
                             strWord = DEF_Encoding.GetString(MstcSelectTblInf(lngLayerCount).bytReadData).TrimEnd(Chr(0))
 
@@ -1182,7 +1182,7 @@ Public Class BriraRenDiv
                             MstcSelectTblInf(lngLayerCount).strSortKey.Append(lngLayerCount.ToString("000"))
                             MarlReadData.Add(MstcSelectTblInf(lngLayerCount).strSortKey.ToString())
 
-                        ElseIf Not .ErrCode = BriraRen.BriraRen.ERR_STATUS.ERR_DATA_NOTHING Then
+                        ElseIf Not .ErrCode = BriraRen.BriraRen.ERR_STATUS.ERR_DATA_NOT_FOUND Then
                             MstrErrCode = .ErrCode
                             MstrErrMessage = .ErrMessage
                             Exit Try
@@ -1195,7 +1195,7 @@ Public Class BriraRenDiv
 
                 'アイテム数が0か調べる
                 If MarlReadData.Count = 0 Then
-                    MstrErrCode = BriraRen.BriraRen.ERR_STATUS.ERR_DATA_NOTHING
+                    MstrErrCode = BriraRen.BriraRen.ERR_STATUS.ERR_DATA_NOT_FOUND
                     MstrErrMessage = ""
                     Exit Try
                 End If
@@ -1209,18 +1209,18 @@ Public Class BriraRenDiv
                     ' FIRST/NEXT take the smallest queued key and LAST/PREVIOUS take the largest.
                     ' The taken key is removed, so the next call replaces it with that sub-table's
                     ' following record.
-                    Case BriraRen.BriraRen.READMODE.FIRST, BriraRen.BriraRen.READMODE.NEXT
+                    Case BriraRen.BriraRen.READMODE.READ_FIRST, BriraRen.BriraRen.READMODE.READ_NEXT
                         strReadPosNo = MarlReadData(0)
                         MarlReadData.RemoveAt(0)
 
-                    Case BriraRen.BriraRen.READMODE.LAST, BriraRen.BriraRen.READMODE.PREVIOUS
+                    Case BriraRen.BriraRen.READMODE.READ_LAST, BriraRen.BriraRen.READMODE.READ_PREV
                         strReadPosNo = MarlReadData(MarlReadData.Count - 1)
                         MarlReadData.RemoveAt(MarlReadData.Count - 1)
 
                     ' Any other read mode has no meaning for a merge across sub-tables and is
                     ' reported as no data.
                     Case Else
-                        MstrErrCode = BriraRen.BriraRen.ERR_STATUS.ERR_DATA_NOTHING
+                        MstrErrCode = BriraRen.BriraRen.ERR_STATUS.ERR_DATA_NOT_FOUND
                         MstrErrMessage = ""
                         Exit Try
                 End Select
@@ -1229,7 +1229,7 @@ Public Class BriraRenDiv
                 ' It is converted to the caller's type (String or Byte array) only at this point.
                 Dim lngTblNo As Integer = Integer.Parse(Right(strReadPosNo, 3))
                 If Not MfnConvByteToObj(MstcSelectTblInf(lngTblNo).bytReadData, RobjReadData) Then
-                    MstrErrCode = BriraRen.BriraRen.ERR_STATUS.ERR_EXCEPTION
+                    MstrErrCode = BriraRen.BriraRen.ERR_STATUS.ERR_SYSTEM
                     MstrErrMessage = ""
                     Exit Try
                 End If
@@ -1251,7 +1251,7 @@ Public Class BriraRenDiv
             End If
 
         Catch ex As Exception
-            MstrErrCode = BriraRen.BriraRen.ERR_STATUS.ERR_EXCEPTION
+            MstrErrCode = BriraRen.BriraRen.ERR_STATUS.ERR_SYSTEM
             MstrErrMessage = ""
             MstrExErr = ex
         End Try
@@ -1312,7 +1312,7 @@ Public Class BriraRenDiv
                 ' The division value is cut from the string image of the record. A Byte array
                 ' record is decoded with Shift_JIS, and byte offsets count Shift_JIS bytes.
                 If Not MfnConvObjToString(RobjWriteData, strWriteData) Then
-                    MstrErrCode = BriraRen.BriraRen.ERR_STATUS.ERR_EXCEPTION
+                    MstrErrCode = BriraRen.BriraRen.ERR_STATUS.ERR_SYSTEM
                     MstrErrMessage = "BriraRenDivシステムで異常が発生しました。"
                     Exit Try
                 End If
@@ -1346,7 +1346,7 @@ Public Class BriraRenDiv
 
                         If Ayy.Count < 2 Then
 
-                            MstrErrCode = BriraRen.BriraRen.ERR_STATUS.ERR_EXCEPTION
+                            MstrErrCode = BriraRen.BriraRen.ERR_STATUS.ERR_SYSTEM
                             MstrErrMessage = "BriraRenDivシステムで異常が発生しました。(パラメータ異常)"
                             Exit Try
 
@@ -1370,7 +1370,7 @@ Public Class BriraRenDiv
                             blnRet = MyBase.IndexFieldInfoGet(VstrTableName, shtIdxNo, arrstcSelectIndexInfo)
                             If Not blnRet Then
                                 ' インデックスが存在しない場合、正常終了とする
-                                If MyBase.ErrCode = BriraRen.BriraRen.ERR_STATUS.ERR_TABLE_NONEXISTENT Then
+                                If MyBase.ErrCode = BriraRen.BriraRen.ERR_STATUS.ERR_TABLE_NOT_EXIST OrElse MyBase.ErrCode = BriraRen.BriraRen.ERR_STATUS.ERR_INDEX_NOT_EXIST Then
                                     blnRet = True
                                 End If
                                 Exit Do
@@ -1383,7 +1383,7 @@ Public Class BriraRenDiv
                                 Ayy = dicFieldData(arrstcSelectIndexInfo(CounterA).strFiledName.Trim).Split(",")
 
                                 If Ayy.Count < 2 Then
-                                    MstrErrCode = BriraRen.BriraRen.ERR_STATUS.ERR_EXCEPTION
+                                    MstrErrCode = BriraRen.BriraRen.ERR_STATUS.ERR_SYSTEM
                                     MstrErrMessage = "BriraRenDivシステムで異常が発生しました。(パラメータ異常)"
                                     Exit Try
                                 End If
@@ -1443,7 +1443,7 @@ Public Class BriraRenDiv
                         ' use one layout for all sub-tables.
                         blnRet = MyBase.TableCreate(strDivTableName, MstcWriteFieldInfo)
 
-                        If blnRet Or MyBase.ErrCode = BriraRen.BriraRen.ERR_STATUS.ERR_SUCCESS Then
+                        If blnRet Or MyBase.ErrCode = BriraRen.BriraRen.ERR_STATUS.NO_ERR Then
 
                             shtIdxNo = 0
                             ' The counter is raised before use, so index k gets definition k-1 and
@@ -1452,7 +1452,7 @@ Public Class BriraRenDiv
                             Do While shtIdxNo <= MstrExIdxFieldInfo.Count - 1
                                 shtIdxNo += 1
                                 blnRet = MyBase.TableAddIndex(strDivTableName, shtIdxNo, MstrExIdxFieldInfo(shtIdxNo - 1))
-                                If blnRet Or MyBase.ErrCode = BriraRen.BriraRen.ERR_STATUS.ERR_SUCCESS Then
+                                If blnRet Or MyBase.ErrCode = BriraRen.BriraRen.ERR_STATUS.NO_ERR Then
 
                                 Else
                                     Exit Do
@@ -1472,7 +1472,7 @@ Public Class BriraRenDiv
             MsbSetPropertyBriraRen()
 
         Catch ex As Exception
-            MstrErrCode = BriraRen.BriraRen.ERR_STATUS.ERR_EXCEPTION
+            MstrErrCode = BriraRen.BriraRen.ERR_STATUS.ERR_SYSTEM
             MstrExErr = ex
         Finally
 
@@ -1511,7 +1511,7 @@ Public Class BriraRenDiv
             MsbSetPropertyBriraRen()
 
         Catch ex As Exception
-            MstrErrCode = BriraRen.BriraRen.ERR_STATUS.ERR_EXCEPTION
+            MstrErrCode = BriraRen.BriraRen.ERR_STATUS.ERR_SYSTEM
             MstrErrMessage = ""
             MstrExErr = ex
 
@@ -1555,14 +1555,14 @@ Public Class BriraRenDiv
             strTblnm = Nothing
             blnRet = MyBase.TableNameGet(strTblnm)
             If blnRet = False Or
-                    Not MyBase.ErrCode = BriraRen.BriraRen.ERR_STATUS.ERR_SUCCESS Then
+                    Not MyBase.ErrCode = BriraRen.BriraRen.ERR_STATUS.NO_ERR Then
                 MsbSetPropertyBriraRen()
                 Exit Try
             End If
 
             ' テーブル名の存在チェック
             If Not strTblnm.Contains(VstrTableName) Then
-                MstrErrCode = BriraRen.BriraRen.ERR_STATUS.ERR_TABLE_NONEXISTENT
+                MstrErrCode = BriraRen.BriraRen.ERR_STATUS.ERR_TABLE_NOT_EXIST
                 Exit Try
             End If
 
@@ -1581,8 +1581,8 @@ Public Class BriraRenDiv
 
                     ' A sub-table with no matching records is skipped. Any other error stops the
                     ' loop with that status.
-                    If Not MyBase.ErrCode = BriraRen.BriraRen.ERR_STATUS.ERR_SUCCESS Then
-                        If Not MyBase.ErrCode = BriraRen.BriraRen.ERR_STATUS.ERR_DATA_NOTHING Then
+                    If Not MyBase.ErrCode = BriraRen.BriraRen.ERR_STATUS.NO_ERR Then
+                        If Not MyBase.ErrCode = BriraRen.BriraRen.ERR_STATUS.ERR_DATA_NOT_FOUND Then
                             Exit For
                         End If
                     Else
@@ -1600,9 +1600,9 @@ Public Class BriraRenDiv
                     ' If no sub-table had a match, the call reports ERR_DATA_NOTHING and returns
                     ' False with a count of 0.
                     If blnDataFlg Then
-                        MstrErrCode = BriraRen.BriraRen.ERR_STATUS.ERR_SUCCESS
+                        MstrErrCode = BriraRen.BriraRen.ERR_STATUS.NO_ERR
                     Else
-                        MstrErrCode = BriraRen.BriraRen.ERR_STATUS.ERR_DATA_NOTHING
+                        MstrErrCode = BriraRen.BriraRen.ERR_STATUS.ERR_DATA_NOT_FOUND
                         blnRet = False
                         Exit Try
                     End If
@@ -1618,7 +1618,7 @@ Public Class BriraRenDiv
             End If
 
         Catch ex As Exception
-            MstrErrCode = BriraRen.BriraRen.ERR_STATUS.ERR_EXCEPTION
+            MstrErrCode = BriraRen.BriraRen.ERR_STATUS.ERR_SYSTEM
             MstrErrMessage = ""
             MstrExErr = ex
         End Try
@@ -1643,7 +1643,7 @@ Public Class BriraRenDiv
             MsbSetPropertyBriraRen()
 
         Catch ex As Exception
-            MstrErrCode = BriraRen.BriraRen.ERR_STATUS.ERR_EXCEPTION
+            MstrErrCode = BriraRen.BriraRen.ERR_STATUS.ERR_SYSTEM
             MstrErrMessage = ""
             MstrExErr = ex
 
@@ -1671,7 +1671,7 @@ Public Class BriraRenDiv
             strTblnm = Nothing
             blnRet = MyBase.TableNameGet(strTblnm)
             If blnRet And
-                 MyBase.ErrCode = BriraRen.BriraRen.ERR_STATUS.ERR_SUCCESS Then
+                 MyBase.ErrCode = BriraRen.BriraRen.ERR_STATUS.NO_ERR Then
 
                 '分割しているテーブルは全てのガベージコレクションを行います。
                 For lngCounter = 0 To strTblnm.Count - 1
@@ -1681,7 +1681,7 @@ Public Class BriraRenDiv
                        strTblnm(lngCounter).Equals(VstrTableName) Then
                         blnRet = MyBase.TableGarbageCollection(strTblnm(lngCounter))
                         If blnRet = False Or
-                             Not MyBase.ErrCode = BriraRen.BriraRen.ERR_STATUS.ERR_SUCCESS Then
+                             Not MyBase.ErrCode = BriraRen.BriraRen.ERR_STATUS.NO_ERR Then
                             Exit For
                         End If
                     End If
@@ -1690,7 +1690,7 @@ Public Class BriraRenDiv
             MsbSetPropertyBriraRen()
 
         Catch ex As Exception
-            MstrErrCode = BriraRen.BriraRen.ERR_STATUS.ERR_EXCEPTION
+            MstrErrCode = BriraRen.BriraRen.ERR_STATUS.ERR_SYSTEM
             MstrErrMessage = ""
             MstrExErr = ex
 
@@ -1715,7 +1715,7 @@ Public Class BriraRenDiv
             MsbSetPropertyBriraRen()
 
         Catch ex As Exception
-            MstrErrCode = BriraRen.BriraRen.ERR_STATUS.ERR_EXCEPTION
+            MstrErrCode = BriraRen.BriraRen.ERR_STATUS.ERR_SYSTEM
             MstrErrMessage = ""
             MstrExErr = ex
 
@@ -1748,7 +1748,7 @@ Public Class BriraRenDiv
             strTblnm = Nothing
             blnRet = MyBase.TableNameGet(strTblnm)
             If blnRet And
-                 MyBase.ErrCode = BriraRen.BriraRen.ERR_STATUS.ERR_SUCCESS Then
+                 MyBase.ErrCode = BriraRen.BriraRen.ERR_STATUS.NO_ERR Then
 
                 '分割しているテーブルは全てのインデックスをソートします。
                 For lngCounter = 0 To strTblnm.Count - 1
@@ -1758,7 +1758,7 @@ Public Class BriraRenDiv
                        strTblnm(lngCounter).Equals(VstrTableName) Then
                         blnRet = MyBase.IndexSort(strTblnm(lngCounter), VshtIndexNumber, VblnConvertFlg)
                         If blnRet = False Or
-                             Not MyBase.ErrCode = BriraRen.BriraRen.ERR_STATUS.ERR_SUCCESS Then
+                             Not MyBase.ErrCode = BriraRen.BriraRen.ERR_STATUS.NO_ERR Then
                             Exit For
                         End If
                     End If
@@ -1767,7 +1767,7 @@ Public Class BriraRenDiv
             MsbSetPropertyBriraRen()
 
         Catch ex As Exception
-            MstrErrCode = BriraRen.BriraRen.ERR_STATUS.ERR_EXCEPTION
+            MstrErrCode = BriraRen.BriraRen.ERR_STATUS.ERR_SYSTEM
             MstrErrMessage = ""
             MstrExErr = ex
 
@@ -1792,7 +1792,7 @@ Public Class BriraRenDiv
             MsbSetPropertyBriraRen()
 
         Catch ex As Exception
-            MstrErrCode = BriraRen.BriraRen.ERR_STATUS.ERR_EXCEPTION
+            MstrErrCode = BriraRen.BriraRen.ERR_STATUS.ERR_SYSTEM
             MstrErrMessage = ""
             MstrExErr = ex
 
@@ -1817,7 +1817,7 @@ Public Class BriraRenDiv
             MsbSetPropertyBriraRen()
 
         Catch ex As Exception
-            MstrErrCode = BriraRen.BriraRen.ERR_STATUS.ERR_EXCEPTION
+            MstrErrCode = BriraRen.BriraRen.ERR_STATUS.ERR_SYSTEM
             MstrErrMessage = ""
             MstrExErr = ex
 
