@@ -360,7 +360,7 @@ Public Class AMSDatabase
                 Select Case GfnDataSelect
                     ' These status codes are returned to the caller without a log entry; every
                     ' other failure code is returned and also logged.
-                    Case ERR_STATUS.ERR_STS_NOTABLE, ERR_STATUS.ERR_STS_EOF, ERR_STATUS.ERR_STS_NOMATCH, ERR_STATUS.ERR_STS_NOPRIMARY, ERR_STATUS.ERR_STS_NOREAD
+                    Case ERR_STATUS.ERR_TABLE_NOT_EXIST, ERR_STATUS.ERR_DATA_NOT_FOUND, ERR_STATUS.ERR_DATA_NOT_FOUND, ERR_STATUS.ERR_FIELD_NOT_PRIMARY, ERR_STATUS.ERR_DATA_UPDATE
                     Case Else
                         GsErrLog(0, MclsBriraRen.ErrMessage)
                 End Select
@@ -398,7 +398,7 @@ Public Class AMSDatabase
             If MclsBriraRen.DataSelect(VstrTblName, VintIndexNo, VstcIndexSelectInfo, RbytReadData, VenmCompPara, VenmReadMode) = False Then
                 GfnDataSelect = MclsBriraRen.ErrCode
                 Select Case GfnDataSelect
-                    Case ERR_STATUS.ERR_STS_NOTABLE, ERR_STATUS.ERR_STS_EOF, ERR_STATUS.ERR_STS_NOMATCH, ERR_STATUS.ERR_STS_NOPRIMARY, ERR_STATUS.ERR_STS_NOREAD
+                    Case ERR_STATUS.ERR_TABLE_NOT_EXIST, ERR_STATUS.ERR_DATA_NOT_FOUND, ERR_STATUS.ERR_DATA_NOT_FOUND, ERR_STATUS.ERR_FIELD_NOT_PRIMARY, ERR_STATUS.ERR_DATA_UPDATE
                     Case Else
                         GsErrLog(0, MclsBriraRen.ErrMessage)
                 End Select
@@ -549,7 +549,7 @@ Public Class AMSDatabase
             If Not MclsBriraRen.TableCreate(VstrTableName, VstcDataFieldInfo) Then
                 ' ERR_STS_DNODV counts as success and is not logged; any other failure returns
                 ' False and is logged.
-                If ERR_STATUS.ERR_STS_DNODV = MclsBriraRen.ErrCode Then
+                If ERR_STATUS.ERR_TABLE_EXIST = MclsBriraRen.ErrCode Then
                 Else
                     GfnTableCreate = False
                     ' システムエラーログ記録
@@ -615,7 +615,7 @@ Public Class AMSDatabase
     
                 '---- インデックス追加失敗
                   
-                If MclsBriraRen.ErrCode = ERR_STATUS.ERR_STS_DXDEF Then
+                If MclsBriraRen.ErrCode = ERR_STATUS.ERR_INDEX_EXIST Then
                     '----- 既に定義済み
                 Else
                     GfnTableAddIndex = MclsBriraRen.ErrCode
