@@ -3,6 +3,7 @@ using System.Data;
 using System.Collections.Generic;
 
 using UmaJVData;
+using JVData_Struct = JvLinkConnect.JVLink_Stluct;
 
 namespace AnalyzeUma
 {

@@ -4,6 +4,7 @@ using System.Linq;
 using System.Text;
 
 using System.Data;
+using JVData_Struct = JvLinkConnect.JVLink_Stluct;
 
 namespace AnalyzeUma
 {
@@ -144,8 +145,8 @@ namespace AnalyzeUma
                 {
                     switch (Common.AppJRAVAN.BriraRenErrStatus)
                     {
-                        case BriraRen.BriraRen.ERR_STATUS.ERR_STATUS_NORMAL:
-                        case BriraRen.BriraRen.ERR_STATUS.ERR_STATUS_NODATA:
+                        case BriraRen.BriraRen.ERR_STATUS.NO_ERR:
+                        case BriraRen.BriraRen.ERR_STATUS.ERR_DATA_NOT_FOUND:
                             _NoDataFlag = true;
                             break;
                         default:
@@ -291,11 +292,11 @@ namespace AnalyzeUma
                 Common.OutputFilePaths = Common.APrint.PrintOut();
                 switch (Common.APrint.ErrCode)
                 {
-                    case AmsPrint.AmsPrint.ERR_STATUS.ERR_STATUS_NORMAL:
+                    case AmsPrint.AmsPrint.ERR_STATUS.NO_ERR:
                         bres = true;
                         Common.OutputFileOtherCreate = Common.APrint.OtherFileCreate;
                         break;
-                    case AmsPrint.AmsPrint.ERR_STATUS.ERR_STATUS_CANCEL:
+                    case AmsPrint.AmsPrint.ERR_STATUS.CANCEL:
                         _CancelFlag = true;
                         bres = false;
                         break;

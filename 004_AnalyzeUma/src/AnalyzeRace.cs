@@ -1,5 +1,6 @@
 using System;
 using System.Collections.Generic;
+using JVData_Struct = JvLinkConnect.JVLink_Stluct;
 
 namespace AnalyzeUma
 {
@@ -153,12 +154,12 @@ namespace AnalyzeUma
             try
             {
 
-                if (Common.AppJRAVAN.GfnGetJvSeRaceUmaData(this._RaceId, out tmpJV_SE_DATA) == false)
+                if (Common.AppJRAVAN.GfnGetJvSeRaceUmaData(this._RaceId, ref tmpJV_SE_DATA) == false)
                 {
                     switch (Common.AppJRAVAN.BriraRenErrStatus)
                     {
-                        case BriraRen.BriraRen.ERR_STATUS.COMPLETE:
-                        case BriraRen.BriraRen.ERR_STATUS.NOT_EXIST:
+                        case BriraRen.BriraRen.ERR_STATUS.NO_ERR:
+                        case BriraRen.BriraRen.ERR_STATUS.ERR_DATA_NOT_FOUND:
                             this._NoDataFlag = true;
                             break;
                         default:
@@ -202,12 +203,12 @@ namespace AnalyzeUma
                         tmpJV_SE_Data = null;
                     }
 
-                    if (aCom.GfnGetJvSeRaceData(tmpYear.ToString("0000"), "0101", this._RaceId.Year, this._RaceId.MonthDay, raceData, out tmpJV_SE_Data) == false)
+                    if (aCom.GfnGetJvSeRaceData(tmpYear.ToString("0000"), "0101", this._RaceId.Year, this._RaceId.MonthDay, raceData, ref tmpJV_SE_Data, false) == false)
                     {
                         switch (Common.AppJRAVAN.BriraRenErrStatus)
                         {
-                            case BriraRen.BriraRen.ERR_STATUS.COMPLETE:
-                            case BriraRen.BriraRen.ERR_STATUS.NOT_EXIST:
+                            case BriraRen.BriraRen.ERR_STATUS.NO_ERR:
+                            case BriraRen.BriraRen.ERR_STATUS.ERR_DATA_NOT_FOUND:
                                 break;
                             default:
                                 this._NoDataFlag = false;

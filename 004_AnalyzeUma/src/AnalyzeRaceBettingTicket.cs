@@ -3,6 +3,7 @@ using System.Collections.Generic;
 using System.Linq;
 using System.Text;
 using System.Data;
+using JVData_Struct = JvLinkConnect.JVLink_Stluct;
 
 namespace AnalyzeUma
 {
@@ -93,8 +94,8 @@ namespace AnalyzeUma
                 {
                     switch (Common.AppJRAVAN.BriraRenErrStatus)
                     {
-                        case BriraRen.BriraRen.ERR_STATUS.RECORD_NOTFOUND:
-                        case BriraRen.BriraRen.ERR_STATUS.NOT_EXIST:
+                        case BriraRen.BriraRen.ERR_STATUS.NO_ERR:
+                        case BriraRen.BriraRen.ERR_STATUS.ERR_DATA_NOT_FOUND:
                             this._NoDataFlag = true;
                             break;
                         default:
@@ -179,11 +180,11 @@ namespace AnalyzeUma
                 Common.OutputFilePaths = Common.APrint.PrintOut();
                 switch (Common.APrint.ErrCode)
                 {
-                    case AmsPrint.AmsPrint.ERR_STATUS.ERR_NON:
+                    case AmsPrint.AmsPrint.ERR_STATUS.NO_ERR:
                         blnReturn = true;
                         Common.OutputFileOtherCreate = Common.APrint.OtherFileCreate;
                         break;
-                    case AmsPrint.AmsPrint.ERR_STATUS.ERR_CANCEL:
+                    case AmsPrint.AmsPrint.ERR_STATUS.CANCEL:
                         _CancelFlag = true;
                         blnReturn = false;
                         break;

@@ -8,6 +8,7 @@ using System.Windows.Forms;
 using System.Text.RegularExpressions;
 using AmsPrint;
 using BriraRen;
+using JVData_Struct = JvLinkConnect.JVLink_Stluct;
 
 namespace AnalyzeUma
 {
@@ -119,7 +120,7 @@ namespace AnalyzeUma
 			{
 				if (!AnalyzeUma.Common.AppJRAVAN.GfnGetJvRaRaceData(_DateFrom, _DateTo, _JyoCd, ref lstJV_RA_RACE))
 				{
-					if (AnalyzeUma.Common.AppJRAVAN.BriraRenErrStatus == BriraRen.BriraRen.ERR_STATUS.NORMAL || AnalyzeUma.Common.AppJRAVAN.BriraRenErrStatus == BriraRen.BriraRen.ERR_STATUS.NODATA)
+					if (AnalyzeUma.Common.AppJRAVAN.BriraRenErrStatus == BriraRen.BriraRen.ERR_STATUS.NO_ERR || AnalyzeUma.Common.AppJRAVAN.BriraRenErrStatus == BriraRen.BriraRen.ERR_STATUS.ERR_DATA_NOT_FOUND)
 					{
 						_NoDataFlag = true;
 					}
@@ -152,7 +153,7 @@ namespace AnalyzeUma
 					}
 					else
 					{
-						if (AnalyzeUma.Common.AppJRAVAN.BriraRenErrStatus == BriraRen.BriraRen.ERR_STATUS.NORMAL || AnalyzeUma.Common.AppJRAVAN.BriraRenErrStatus == BriraRen.BriraRen.ERR_STATUS.NODATA)
+						if (AnalyzeUma.Common.AppJRAVAN.BriraRenErrStatus == BriraRen.BriraRen.ERR_STATUS.NO_ERR || AnalyzeUma.Common.AppJRAVAN.BriraRenErrStatus == BriraRen.BriraRen.ERR_STATUS.ERR_DATA_NOT_FOUND)
 						{
 							continue;
 						}
@@ -213,11 +214,11 @@ namespace AnalyzeUma
 
 				switch (AnalyzeUma.Common.APrint.ErrCode)
 				{
-					case AmsPrint.AmsPrint.ERR_STATUS.NORMAL:
+					case AmsPrint.AmsPrint.ERR_STATUS.NO_ERR:
 						RtnFlag = true;
 						AnalyzeUma.Common.OutputFileOtherCreate = AnalyzeUma.Common.APrint.OtherFileCreate;
 						break;
-					case AmsPrint.AmsPrint.ERR_STATUS.USER_QUIT:
+					case AmsPrint.AmsPrint.ERR_STATUS.CANCEL:
 						_CancelFlag = true;
 						RtnFlag = false;
 						break;

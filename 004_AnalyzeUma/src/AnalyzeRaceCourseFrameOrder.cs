@@ -4,6 +4,7 @@ using System.Collections.Generic;
 using System.Linq;
 using System.Text;
 using System.Data;
+using JVData_Struct = JvLinkConnect.JVLink_Stluct;
 
 namespace AnalyzeUma
 {
@@ -136,12 +137,12 @@ namespace AnalyzeUma
             try
             {
                 if (Common.AppJRAVAN.GfnGetJvRaRaceData(this._DateFrom, this._DateTo, this._JyoCd,
-                                                      out tmpJV_RA_Data) == false)
+                                                      ref tmpJV_RA_Data) == false)
                 {
                     switch (Common.AppJRAVAN.BriraRenErrStatus)
                     {
-                        case BriraRen.BriraRen.ERR_STATUS.COMPLETE:
-                        case BriraRen.BriraRen.ERR_STATUS.NOT_EXIST:
+                        case BriraRen.BriraRen.ERR_STATUS.NO_ERR:
+                        case BriraRen.BriraRen.ERR_STATUS.ERR_DATA_NOT_FOUND:
                             this._NoDataFlag = true;
                             break;
                         default:
@@ -172,7 +173,7 @@ namespace AnalyzeUma
                         return ret;
                     }
 
-                    if (Common.AppJRAVAN.GfnGetJvSeRaceUmaData(tmpJV_RA_Data[i].id, out tmpJV_SE_Data) == true)
+                    if (Common.AppJRAVAN.GfnGetJvSeRaceUmaData(tmpJV_RA_Data[i].id, ref tmpJV_SE_Data) == true)
                     {
                         DataAggregate(aCom, ref tmpJV_SE_Data);
                     }
@@ -180,8 +181,8 @@ namespace AnalyzeUma
                     {
                         switch (Common.AppJRAVAN.BriraRenErrStatus)
                         {
-                            case BriraRen.BriraRen.ERR_STATUS.COMPLETE:
-                            case BriraRen.BriraRen.ERR_STATUS.NOT_EXIST:
+                            case BriraRen.BriraRen.ERR_STATUS.NO_ERR:
+                            case BriraRen.BriraRen.ERR_STATUS.ERR_DATA_NOT_FOUND:
                                 break;
                             default:
                                 this._NoDataFlag = false;
@@ -197,7 +198,7 @@ namespace AnalyzeUma
                     return ret;
                 }
 
-                if (aCom.GetFrameOrderDataTable(out dtTemp).Equals(false))
+                if (aCom.GetFrameOrderDataTable(ref dtTemp).Equals(false))
                 {
                     return false;
                 }
@@ -281,26 +282,20 @@ namespace AnalyzeUma
                 // 出力エラー時のメッセージを表示
                 switch (Common.APrint.ErrCode)
                 {
-                    case AmsPrint.AmsPrint.ERR_STATUS.SUCCESS:
+                    case AmsPrint.AmsPrint.ERR_STATUS.NO_ERR:
                         // 印刷終了後の処理
                         ret = true;
                         Common.OutputFileOtherCreate = Common.APrint.OtherFileCreate;
                         break;
 
                     // キャンセル時
-                    case AmsPrint.AmsPrint.ERR_STATUS.DIALOG_CANCEL:
+                    case AmsPrint.AmsPrint.ERR_STATUS.CANCEL:
                         this._CancelFlag = true;
                         ret = false;
                         break;
 
-                    case AmsPrint.AmsPrint.ERR_STATUS.EXCEPTION_ERR:   //続行不能な例外エラーの場合
+                    case AmsPrint.AmsPrint.ERR_STATUS.ERR_SYSTEM:   //続行不能な例外エラーの場合
                     // 継続可能
-                    case AmsPrint.AmsPrint.ERR_STATUS.CONTINUATION:    //画像出力でファイル重複した場合
-                    case AmsPrint.AmsPrint.ERR_STATUS.STOP:            //帳票出力で強制ページ超過した場合
-                    case AmsPrint.AmsPrint.ERR_STATUS.INPUTPARAM_ERR:  //オプションの設定エラーの場合
-                    case AmsPrint.AmsPrint.ERR_STATUS.INSTANCE_ERR:    //印刷クラスがインスタンス生成されない場合
-                    case AmsPrint.AmsPrint.ERR_STATUS.INITIALIZE_ERR:  //印刷クラスが初期化されない場合
-                    case AmsPrint.AmsPrint.ERR_STATUS.PRINT_ERR:       //印刷クラスの印刷処理の場合
                     default:
                         if (Common.APrint.Exception == null)
                         {

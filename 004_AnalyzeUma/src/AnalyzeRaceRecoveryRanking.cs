@@ -1,3 +1,5 @@
+using JVData_Struct = JvLinkConnect.JVLink_Stluct;
+
 namespace AnalyzeUma
 {
     /// <summary>
@@ -141,8 +143,8 @@ namespace AnalyzeUma
                 if (!Common.AppJRAVAN.GfnGetJvSeRaceUmaYearMonthDataCheck(_DateFrom.Substring(0, 4), _DateFrom.Substring(4, 4),
                                                                           _DateTo.Substring(0, 4), _DateTo.Substring(4, 4)))
                 {
-                    if (Common.AppJRAVAN.BriraRenErrStatus == BriraRen.BriraRen.ERR_STATUS.ERR_SUCCESS ||
-                        Common.AppJRAVAN.BriraRenErrStatus == BriraRen.BriraRen.ERR_STATUS.NOT_FOUND)
+                    if (Common.AppJRAVAN.BriraRenErrStatus == BriraRen.BriraRen.ERR_STATUS.NO_ERR ||
+                        Common.AppJRAVAN.BriraRenErrStatus == BriraRen.BriraRen.ERR_STATUS.ERR_DATA_NOT_FOUND)
                     {
                         _NoDataFlag = true;
                     }
@@ -179,8 +181,8 @@ namespace AnalyzeUma
 
                 switch (Common.AppJRAVAN.BriraRenErrStatus)
                 {
-                    case BriraRen.BriraRen.ERR_STATUS.ERR_SUCCESS:
-                    case BriraRen.BriraRen.ERR_STATUS.NOT_FOUND:
+                    case BriraRen.BriraRen.ERR_STATUS.NO_ERR:
+                    case BriraRen.BriraRen.ERR_STATUS.ERR_DATA_NOT_FOUND:
                         if (CancelCheck())
                         {
                             return RetBool;
@@ -283,13 +285,13 @@ namespace AnalyzeUma
 
                         switch (Common.APrint.ErrCode)
                         {
-                            case AmsPrint.AmsPrint.ERR_STATUS.ERR_SUCCESS:
+                            case AmsPrint.AmsPrint.ERR_STATUS.NO_ERR:
                                 // 終了処理
                                 RetBool = true;
                                 Common.OutputFileOtherCreate = Common.APrint.OtherFileCreate;
                                 break;
 
-                            case AmsPrint.AmsPrint.ERR_STATUS.ERR_PRINTCANCEL:
+                            case AmsPrint.AmsPrint.ERR_STATUS.CANCEL:
                                 _CancelFlag = true;
                                 RetBool = false;
                                 break;
@@ -352,7 +354,7 @@ namespace AnalyzeUma
                 // ************************
                 // 競走馬マスタ情報取得
                 // ************************
-                if (!Common.AppJRAVAN.GfnGetJvUmaCdNmData(BriraRen.BriraRen.READMODE.IN_USER_INTERACTIVE, "", ref UmaInfo))
+                if (!Common.AppJRAVAN.GfnGetJvUmaCdNmData(BriraRen.BriraRen.READMODE.READ_FIRST, "", ref UmaInfo))
                 {
                     return;
                 }
@@ -487,8 +489,8 @@ namespace AnalyzeUma
                             {
                                 switch (Common.AppJRAVAN.BriraRenErrStatus)
                                 {
-                                    case BriraRen.BriraRen.ERR_STATUS.ERR_SUCCESS:
-                                    case BriraRen.BriraRen.ERR_STATUS.NOT_FOUND:
+                                    case BriraRen.BriraRen.ERR_STATUS.NO_ERR:
+                                    case BriraRen.BriraRen.ERR_STATUS.ERR_DATA_NOT_FOUND:
                                         break;
 
                                     default:
@@ -501,8 +503,8 @@ namespace AnalyzeUma
                     {
                         switch (Common.AppJRAVAN.BriraRenErrStatus)
                         {
-                            case BriraRen.BriraRen.ERR_STATUS.ERR_SUCCESS:
-                            case BriraRen.BriraRen.ERR_STATUS.NOT_FOUND:
+                            case BriraRen.BriraRen.ERR_STATUS.NO_ERR:
+                            case BriraRen.BriraRen.ERR_STATUS.ERR_DATA_NOT_FOUND:
                                 break;
 
                             default:
@@ -569,7 +571,7 @@ namespace AnalyzeUma
                 // ************************
                 // 騎手マスタ情報取得
                 // ************************
-                if (!Common.AppJRAVAN.GfnGetJvKisyuCdNmData(BriraRen.BriraRen.READMODE.IN_USER_INTERACTIVE, "", ref KisyuInfo))
+                if (!Common.AppJRAVAN.GfnGetJvKisyuCdNmData(BriraRen.BriraRen.READMODE.READ_FIRST, "", ref KisyuInfo))
                 {
                     return;
                 }
@@ -704,8 +706,8 @@ namespace AnalyzeUma
                             {
                                 switch (Common.AppJRAVAN.BriraRenErrStatus)
                                 {
-                                    case BriraRen.BriraRen.ERR_STATUS.ERR_SUCCESS:
-                                    case BriraRen.BriraRen.ERR_STATUS.NOT_FOUND:
+                                    case BriraRen.BriraRen.ERR_STATUS.NO_ERR:
+                                    case BriraRen.BriraRen.ERR_STATUS.ERR_DATA_NOT_FOUND:
                                         break;
 
                                     default:
@@ -718,8 +720,8 @@ namespace AnalyzeUma
                     {
                         switch (Common.AppJRAVAN.BriraRenErrStatus)
                         {
-                            case BriraRen.BriraRen.ERR_STATUS.ERR_SUCCESS:
-                            case BriraRen.BriraRen.ERR_STATUS.NOT_FOUND:
+                            case BriraRen.BriraRen.ERR_STATUS.NO_ERR:
+                            case BriraRen.BriraRen.ERR_STATUS.ERR_DATA_NOT_FOUND:
                                 break;
 
                             default:
@@ -786,7 +788,7 @@ namespace AnalyzeUma
                 // ************************
                 // 調教師マスタ情報取得
                 // ************************
-                if (!Common.AppJRAVAN.GfnGetJvChokyoshiCdNmData(BriraRen.BriraRen.READMODE.IN_USER_INTERACTIVE, "", ref ChokyoshiInfo))
+                if (!Common.AppJRAVAN.GfnGetJvChokyoshiCdNmData(BriraRen.BriraRen.READMODE.READ_FIRST, "", ref ChokyoshiInfo))
                 {
                     return;
                 }
@@ -921,8 +923,8 @@ namespace AnalyzeUma
                             {
                                 switch (Common.AppJRAVAN.BriraRenErrStatus)
                                 {
-                                    case BriraRen.BriraRen.ERR_STATUS.ERR_SUCCESS:
-                                    case BriraRen.BriraRen.ERR_STATUS.NOT_FOUND:
+                                    case BriraRen.BriraRen.ERR_STATUS.NO_ERR:
+                                    case BriraRen.BriraRen.ERR_STATUS.ERR_DATA_NOT_FOUND:
                                         break;
 
                                     default:
@@ -935,8 +937,8 @@ namespace AnalyzeUma
                     {
                         switch (Common.AppJRAVAN.BriraRenErrStatus)
                         {
-                            case BriraRen.BriraRen.ERR_STATUS.ERR_SUCCESS:
-                            case BriraRen.BriraRen.ERR_STATUS.NOT_FOUND:
+                            case BriraRen.BriraRen.ERR_STATUS.NO_ERR:
+                            case BriraRen.BriraRen.ERR_STATUS.ERR_DATA_NOT_FOUND:
                                 break;
 
                             default:

@@ -6,7 +6,8 @@ using System.Data;
 using System.Collections;
 using BriraRen;
 using AmsPrint;
-using JVData_Struct;
+using static JvLinkConnect.JVLink_Stluct;
+using JVData_Struct = JvLinkConnect.JVLink_Stluct;
 using System.Windows;
 using AnalyzeUma.Properties;
 
@@ -150,8 +151,8 @@ namespace AnalyzeUma
             {
                 if (Common.AppJRAVAN.GfnGetJvSeRaceUmaData(_RaceId, ref ListJvSeUma) == false)
                 {
-                    if (Common.AppJRAVAN.BriraRenErrStatus == BriraRen.BriraRen.ERR_STATUS.STATUS_NORMAL_NORECORD
-                        || Common.AppJRAVAN.BriraRenErrStatus == BriraRen.BriraRen.ERR_STATUS.STATUS_NODATA)
+                    if (Common.AppJRAVAN.BriraRenErrStatus == BriraRen.BriraRen.ERR_STATUS.NO_ERR
+                        || Common.AppJRAVAN.BriraRenErrStatus == BriraRen.BriraRen.ERR_STATUS.ERR_DATA_NOT_FOUND)
                     {
                         _NoDataFlag = true;
                         return false;
@@ -204,8 +205,8 @@ namespace AnalyzeUma
                         {
                             switch (Common.AppJRAVAN.BriraRenErrStatus)
                             {
-                                case BriraRen.BriraRen.ERR_STATUS.STATUS_NORMAL_NORECORD:
-                                case BriraRen.BriraRen.ERR_STATUS.STATUS_NODATA:
+                                case BriraRen.BriraRen.ERR_STATUS.NO_ERR:
+                                case BriraRen.BriraRen.ERR_STATUS.ERR_DATA_NOT_FOUND:
                                     //データなし
                                     break;
                                 default:
@@ -328,8 +329,8 @@ namespace AnalyzeUma
                                         {
                                             switch (Common.AppJRAVAN.BriraRenErrStatus)
                                             {
-                                                case BriraRen.BriraRen.ERR_STATUS.STATUS_NORMAL_NORECORD:
-                                                case BriraRen.BriraRen.ERR_STATUS.STATUS_NODATA:
+                                                case BriraRen.BriraRen.ERR_STATUS.NO_ERR:
+                                                case BriraRen.BriraRen.ERR_STATUS.ERR_DATA_NOT_FOUND:
                                                     //データなし　
                                                     break;
                                                 default:
@@ -444,11 +445,11 @@ namespace AnalyzeUma
 
                         switch (Common.APrint.ErrCode)
                         {
-                            case AmsPrint.AmsPrint.ERR_STATUS.STATUS_NORMAL:
+                            case AmsPrint.AmsPrint.ERR_STATUS.NO_ERR:
                                 mfnAnalyzeRaceRecoveryRate_RTN = true;
                                 Common.OutputFileOtherCreate = Common.APrint.OtherFileCreate;
                                 break;
-                            case AmsPrint.AmsPrint.ERR_STATUS.STATUS_PRINT_CANCEL:
+                            case AmsPrint.AmsPrint.ERR_STATUS.CANCEL:
                                 _CancelFlag = true;
                                 mfnAnalyzeRaceRecoveryRate_RTN = false;
                                 break;

@@ -45,11 +45,9 @@ namespace AnalyzeUma
             {
                 switch (briraRenApp.ErrCode)
                 {
-                    case BriraRen.BriraRen.ERR_STATUS.NO_RESULT:
-                    case BriraRen.BriraRen.ERR_STATUS.CONNECT_NULL:
-                    case BriraRen.BriraRen.ERR_STATUS.CONNECTED:
-                    case BriraRen.BriraRen.ERR_STATUS.NOT_UPDATEABLE:
-                    case BriraRen.BriraRen.ERR_STATUS.NOT_DELETEABLE:
+                    case BriraRen.BriraRen.ERR_STATUS.ERR_DATA_NOT_FOUND:
+                    case BriraRen.BriraRen.ERR_STATUS.NO_ERR:
+                    case BriraRen.BriraRen.ERR_STATUS.ERR_WRITE_DATA_SAME:
                         //ｴﾗｰｺｰﾄﾞが該当ｴﾗｰの場合はtrueを戻す
                         return true;
                     default:
@@ -96,7 +94,7 @@ namespace AnalyzeUma
                         return false;
                     } else {
                         //構造変更が在るのでｺﾝﾊﾞｰﾄ処理実行
-                        if (briraRenApp.ErrCode == BriraRen.BriraRen.ERR_STATUS.NOT_CONVERTED) {
+                        if (briraRenApp.ErrCode == BriraRen.BriraRen.ERR_STATUS.ERR_DB_CONVERT) {
                             //ｽﾌﾟﾗｯｼｭｳｨﾝﾄﾞｳを表示
                             Common.SplashWindowVisibilityFlg = true;
 
@@ -116,7 +114,7 @@ namespace AnalyzeUma
                                 Common.SplashWindowForceCloseFlg = true;
 
                                 //ｴﾗｰﾒｯｾｰｼﾞ出力
-                                if (briraRenApp.ErrCode != BriraRen.BriraRen.ERR_STATUS.SUCCESS) {
+                                if (briraRenApp.ErrCode != BriraRen.BriraRen.ERR_STATUS.NO_ERR) {
                                     //ｴﾗｰﾛｸﾞ出力
                                     Common.LM.ErrLog(briraRenApp.ErrMessage);
                                 }
@@ -136,9 +134,9 @@ namespace AnalyzeUma
                     switch (briraRenApp.ErrCode)
                     {
                         //ﾏｽﾀｲﾝﾃﾞｯｸｽｱｸｾｽ失敗
-                        case BriraRen.BriraRen.ERR_STATUS.MASTERINDEX_ACCESS:
+                        case BriraRen.BriraRen.ERR_STATUS.ERR_DB_NOT_EXIST:
                         //ｵｰﾌﾟﾝ状態がNULL
-                        case BriraRen.BriraRen.ERR_STATUS.OPEN_NULL:
+                        case BriraRen.BriraRen.ERR_STATUS.ERR_DIR_PATH:
 
                             //分析ＵＭＡﾃﾞｰﾀﾍﾞｰｽの作成
                             if (MfnAnalyzeUmaAppDbCreate() == false)
@@ -241,7 +239,7 @@ namespace AnalyzeUma
 
                 if (blnRes == false) {
                     //ｴﾗｰﾒｯｾｰｼﾞ出力
-                    if (briraRenApp.ErrCode != BriraRen.BriraRen.ERR_STATUS.SUCCESS) {
+                    if (briraRenApp.ErrCode != BriraRen.BriraRen.ERR_STATUS.NO_ERR) {
                         //ｴﾗｰﾛｸﾞ出力
                         Common.LM.ErrLog(briraRenApp.ErrMessage);
                     }
@@ -270,7 +268,7 @@ namespace AnalyzeUma
                 //分析ＵＭＡ環境設定ﾃｰﾌﾞﾙの作成
                 //ﾃｰﾌﾞﾙ作成済みの場合は処理をｽｷｯﾌﾟする
                 if (briraRenApp.TableCreate(stcTable.TBL_APP_CONFIG, stcTable.GfnGetFieldsAPP_CONFIG()) == false
-                    && briraRenApp.ErrCode.Equals(BriraRen.BriraRen.ERR_STATUS.TABLE_EXISTED) == false) {
+                    && briraRenApp.ErrCode.Equals(BriraRen.BriraRen.ERR_STATUS.ERR_TABLE_EXIST) == false) {
                     //ｴﾗｰﾛｸﾞ出力
                     Common.LM.ErrLog(briraRenApp.ErrMessage);
                     return false;
@@ -278,7 +276,7 @@ namespace AnalyzeUma
 
                 //分析ＵＭＡお気に入りﾃｰﾌﾞﾙの作成
                 if (briraRenApp.TableCreate(stcTable.TBL_APP_FAVORITE, stcTable.GfnGetFieldsAPP_FAVORITE()) == false
-                    && briraRenApp.ErrCode.Equals(BriraRen.BriraRen.ERR_STATUS.TABLE_EXISTED) == false) {
+                    && briraRenApp.ErrCode.Equals(BriraRen.BriraRen.ERR_STATUS.ERR_TABLE_EXIST) == false) {
                     //ｴﾗｰﾛｸﾞ出力
                     Common.LM.ErrLog(briraRenApp.ErrMessage);
                     return false;
@@ -286,7 +284,7 @@ namespace AnalyzeUma
 
                 //分析ＵＭＡお気に入り詳細ﾃｰﾌﾞﾙの作成
                 if (briraRenApp.TableCreate(stcTable.TBL_APP_FAVORITEDTL, stcTable.GfnGetFieldsAPP_FAVORITEDTL()) == false
-                    && briraRenApp.ErrCode.Equals(BriraRen.BriraRen.ERR_STATUS.TABLE_EXISTED) == false) {
+                    && briraRenApp.ErrCode.Equals(BriraRen.BriraRen.ERR_STATUS.ERR_TABLE_EXIST) == false) {
                     //ｴﾗｰﾛｸﾞ出力
                     Common.LM.ErrLog(briraRenApp.ErrMessage);
                     return false;
@@ -294,7 +292,7 @@ namespace AnalyzeUma
 
                 //分析ＵＭＡ検索条件ﾃｰﾌﾞﾙの作成
                 if (briraRenApp.TableCreate(stcTable.TBL_APP_FO_SEARCHCONDITIONS, stcTable.GfnGetFieldsAPP_FO_SEARCHCONDITIONS()) == false
-                    && briraRenApp.ErrCode.Equals(BriraRen.BriraRen.ERR_STATUS.TABLE_EXISTED) == false) {
+                    && briraRenApp.ErrCode.Equals(BriraRen.BriraRen.ERR_STATUS.ERR_TABLE_EXIST) == false) {
                     //ｴﾗｰﾛｸﾞ出力
                     Common.LM.ErrLog(briraRenApp.ErrMessage);
                     return false;
@@ -359,8 +357,8 @@ namespace AnalyzeUma
                         (ushort)0,
                         stcIndex0.stcIndexInfo,
                         ref wkvntData,
-                        BriraRen.BriraRen.COMPPARE.EQUAL,
-                        BriraRen.BriraRen.READMODE.ER_P_0
+                        BriraRen.BriraRen.COMPPARE.COMP_EQU,
+                        BriraRen.BriraRen.READMODE.READ_FIRST
                         );
 
                     if (blnRes == true) {
@@ -504,8 +502,8 @@ namespace AnalyzeUma
 
                 switch (briraRenApp.ErrCode)
                 {
-                    case BriraRen.BriraRen.ERR_STATUS.SUCCESS:
-                    case BriraRen.BriraRen.ERR_STATUS.NO_RESULT:
+                    case BriraRen.BriraRen.ERR_STATUS.NO_ERR:
+                    case BriraRen.BriraRen.ERR_STATUS.ERR_DATA_NOT_FOUND:
                         //ｷｰ番号が100以上の場合は登録しない
                         if (intKeyNo >= 100)
                         {
@@ -538,8 +536,8 @@ namespace AnalyzeUma
                         Common.AppUma.FO_SEARCHCONDITIONSDataWrite(pFo_Param);
 
                         switch (briraRenApp.ErrCode) {
-                            case BriraRen.BriraRen.ERR_STATUS.SUCCESS:
-                            case BriraRen.BriraRen.ERR_STATUS.NO_RESULT:
+                            case BriraRen.BriraRen.ERR_STATUS.NO_ERR:
+                            case BriraRen.BriraRen.ERR_STATUS.ERR_DATA_NOT_FOUND:
                                 return blnRes;
                             default:
                                 return false;
@@ -585,8 +583,8 @@ namespace AnalyzeUma
                                                       (ushort)0,
                                                       stcIndex.stcIndexInfo,
                                                       ref wkvntData,
-                                                      BriraRen.BriraRen.COMPPARE.LESS_EQUAL,
-                                                      BriraRen.BriraRen.READMODE.ER_P_1);
+                                                      BriraRen.BriraRen.COMPPARE.COMP_LES,
+                                                      BriraRen.BriraRen.READMODE.READ_LAST);
 
                 //最終キー番号の取得
                 if (blnRes == true)
@@ -639,7 +637,7 @@ namespace AnalyzeUma
                 AnalyzeUmaAppTable.APP_FAVORITE stcData;
                 stcData = new AnalyzeUmaAppTable.APP_FAVORITE();
 
-                BriraRen.BriraRen.READMODE wkOdr =  BriraRen.BriraRen.READMODE.ER_P_0;
+                BriraRen.BriraRen.READMODE wkOdr =  BriraRen.BriraRen.READMODE.READ_FIRST;
 
                 stcIndex.Initialize();
                 stcIndex.KeyNo = "";
@@ -651,9 +649,9 @@ namespace AnalyzeUma
                                                             (ushort)0,
                                                             stcIndex.stcIndexInfo,
                                                             ref wkvntData,
-                                                            BriraRen.BriraRen.COMPPARE.GREATER_EQUAL,
+                                                            BriraRen.BriraRen.COMPPARE.COMP_GRE,
                                                             wkOdr);
-                    wkOdr = BriraRen.BriraRen.READMODE.ER_P_X;
+                    wkOdr = BriraRen.BriraRen.READMODE.READ_NEXT;
 
                     if (blnRes == false)
                     {
@@ -729,7 +727,7 @@ namespace AnalyzeUma
                 AnalyzeUmaAppTable.APP_FAVORITE stcData;
                 stcData = new AnalyzeUmaAppTable.APP_FAVORITE();
 
-                BriraRen.BriraRen.READMODE wkOdr = BriraRen.BriraRen.READMODE.ER_P_0;
+                BriraRen.BriraRen.READMODE wkOdr = BriraRen.BriraRen.READMODE.READ_FIRST;
 
                 stcIndex.Initialize();
                 stcIndex.KeyNo = "0";
@@ -742,7 +740,7 @@ namespace AnalyzeUma
                                                             (ushort)0,
                                                             stcIndex.stcIndexInfo,
                                                             ref wkvntData,
-                                                            BriraRen.BriraRen.COMPPARE.GREATER_EQUAL,
+                                                            BriraRen.BriraRen.COMPPARE.COMP_GRE,
                                                             wkOdr);
 
                     if (blnRes == false)
@@ -750,7 +748,7 @@ namespace AnalyzeUma
                         BriraRen.BriraRen.ERR_STATUS wkAmsstus = briraRenApp.ErrCode;
                         switch (wkAmsstus)
                         {
-                            case BriraRen.BriraRen.ERR_STATUS.NO_RESULT:
+                            case BriraRen.BriraRen.ERR_STATUS.ERR_DATA_NOT_FOUND:
                                 //ﾃﾞｰﾀがありません
                                 //処理を抜けます
                                 blnRes = true;
@@ -807,7 +805,7 @@ namespace AnalyzeUma
                     }
 
                     //2件目以降はSeekを使わない
-                    wkOdr = BriraRen.BriraRen.READMODE.ER_P_X;
+                    wkOdr = BriraRen.BriraRen.READMODE.READ_NEXT;
                 } //while
 
                 //優先順位順に並べ替える
@@ -864,7 +862,7 @@ namespace AnalyzeUma
                 AnalyzeUmaAppTable.APP_FAVORITE stcData;
                 stcData = new AnalyzeUmaAppTable.APP_FAVORITE();
 
-                BriraRen.BriraRen.READMODE wkOdr = BriraRen.BriraRen.READMODE.ER_P_0;
+                BriraRen.BriraRen.READMODE wkOdr = BriraRen.BriraRen.READMODE.READ_FIRST;
 
                 stcIndex.Initialize();
                 stcIndex.KeyNo = "0";
@@ -876,7 +874,7 @@ namespace AnalyzeUma
                                                             (ushort)0,
                                                             stcIndex.stcIndexInfo,
                                                             ref wkvntData,
-                                                            BriraRen.BriraRen.COMPPARE.GREATER_EQUAL,
+                                                            BriraRen.BriraRen.COMPPARE.COMP_GRE,
                                                             wkOdr);
 
                     //ﾃﾞｰﾀがなくなったら終了
@@ -900,7 +898,7 @@ namespace AnalyzeUma
                     }
 
                     intLoopBh++;
-                    wkOdr = BriraRen.BriraRen.READMODE.ER_P_X;
+                    wkOdr = BriraRen.BriraRen.READMODE.READ_NEXT;
                 } //while
 
                 return true;
@@ -943,7 +941,7 @@ namespace AnalyzeUma
                 AnalyzeUmaAppTable.APP_FO_SEARCHCONDITIONS stcData2 = new AnalyzeUmaAppTable.APP_FO_SEARCHCONDITIONS();
                 AnalyzeUmaAppTable.APP_FO_SEARCHCONDITIONS[] stcTmpData = new AnalyzeUmaAppTable.APP_FO_SEARCHCONDITIONS[0];
 
-                BriraRen.BriraRen.READMODE wkOdr = BriraRen.BriraRen.READMODE.ER_P_0;
+                BriraRen.BriraRen.READMODE wkOdr = BriraRen.BriraRen.READMODE.READ_FIRST;
 
                 //該当する検索条件の1行目を探す
                 stcIndex.Initialize();
@@ -962,7 +960,7 @@ namespace AnalyzeUma
                                                                (ushort)0,
                                                                stcIndex.stcIndexInfo,
                                                                ref wkvntData,
-                                                               BriraRen.BriraRen.COMPPARE.GREATER_EQUAL,
+                                                               BriraRen.BriraRen.COMPPARE.COMP_GRE,
                                                                wkOdr
                                                                );
 
@@ -993,7 +991,7 @@ namespace AnalyzeUma
                         }
                         else
                         {
-                            if (briraRenApp.ErrCode == BriraRen.BriraRen.ERR_STATUS.NO_RESULT)
+                            if (briraRenApp.ErrCode == BriraRen.BriraRen.ERR_STATUS.ERR_DATA_NOT_FOUND)
                             {
                                 //ﾃﾞｰﾀがありません
                                 break;
@@ -1003,7 +1001,7 @@ namespace AnalyzeUma
                         }
 
                         //2件目以降はSeekを使わない
-                        wkOdr = BriraRen.BriraRen.READMODE.ER_P_X;
+                        wkOdr = BriraRen.BriraRen.READMODE.READ_NEXT;
                     }
 
                     //区分内の検索条件を削除する
@@ -1018,13 +1016,13 @@ namespace AnalyzeUma
                                                (ushort)0,
                                                stcIndex.stcIndexInfo,
                                                ref wkvntData,
-                                               BriraRen.BriraRen.COMPPARE.EQUAL,
-                                               BriraRen.BriraRen.READMODE.ER_P_0
+                                               BriraRen.BriraRen.COMPPARE.COMP_EQU,
+                                               BriraRen.BriraRen.READMODE.READ_FIRST
                                                );
 
                         if (blnRes == false)
                         {
-                            if (briraRenApp.ErrCode == BriraRen.BriraRen.ERR_STATUS.NO_RESULT)
+                            if (briraRenApp.ErrCode == BriraRen.BriraRen.ERR_STATUS.ERR_DATA_NOT_FOUND)
                             {
                                 //ﾃﾞｰﾀがありません
                                 break;
@@ -1137,7 +1135,7 @@ namespace AnalyzeUma
                 AnalyzeUmaAppTable.APP_FO_SEARCHCONDITIONS[] stcData1;
                 stcData1 = new AnalyzeUmaAppTable.APP_FO_SEARCHCONDITIONS[0];
 
-                BriraRen.BriraRen.READMODE wkOdr = BriraRen.BriraRen.READMODE.ER_P_0;
+                BriraRen.BriraRen.READMODE wkOdr = BriraRen.BriraRen.READMODE.READ_FIRST;
                 stcIndex.Initialize();
                 stcIndex.KeyKbn = KeyKbn;
                 stcIndex.KeyNo = KeyNo;
@@ -1152,7 +1150,7 @@ namespace AnalyzeUma
                                                         (ushort)0,
                                                         stcIndex.stcIndexInfo,
                                                         ref wkvntData,
-                                                        BriraRen.BriraRen.COMPPARE.GREATER_EQUAL,
+                                                        BriraRen.BriraRen.COMPPARE.COMP_GRE,
                                                         wkOdr);
 
                     //ﾃﾞｰﾀがなくなったら終了
@@ -1181,7 +1179,7 @@ namespace AnalyzeUma
                     stcData1[intData].JokenId = stcDataTmp.JokenId;
                     stcData1[intData].JokenValue = stcDataTmp.JokenValue;
                     //2件目以降はSeekを使わない
-                    wkOdr = BriraRen.BriraRen.READMODE.ER_P_X;
+                    wkOdr = BriraRen.BriraRen.READMODE.READ_NEXT;
 
                     intData++;
 
@@ -1226,8 +1224,8 @@ namespace AnalyzeUma
                                                         (ushort)0,
                                                         stcIndex.stcIndexInfo,
                                                         ref wkvntData,
-                                                        BriraRen.BriraRen.COMPPARE.LESS_EQUAL,
-                                                        BriraRen.BriraRen.READMODE.ER_P_1);
+                                                        BriraRen.BriraRen.COMPPARE.COMP_LES,
+                                                        BriraRen.BriraRen.READMODE.READ_LAST);
 
                 //最終キー番号の取得
                 if (blnRes == true)
@@ -1289,7 +1287,7 @@ namespace AnalyzeUma
                 stcData = new AnalyzeUmaAppTable.APP_FO_SEARCHCONDITIONS();
 
                 //読込モードの初期化
-                BriraRen.BriraRen.READMODE wkOdr = BriraRen.BriraRen.READMODE.ER_P_0;
+                BriraRen.BriraRen.READMODE wkOdr = BriraRen.BriraRen.READMODE.READ_FIRST;
 
                 blnChkFlg = false;
 
@@ -1308,7 +1306,7 @@ namespace AnalyzeUma
                                                         (ushort)0,
                                                         stcIndex0.stcIndexInfo,
                                                         ref wkvntData,
-                                                        BriraRen.BriraRen.COMPPARE.GREATER_EQUAL,
+                                                        BriraRen.BriraRen.COMPPARE.COMP_GRE,
                                                         wkOdr);
 
                     if (blnRes == false)
@@ -1318,7 +1316,7 @@ namespace AnalyzeUma
 
                         switch (wkAmsstus)
                         {
-                            case BriraRen.BriraRen.ERR_STATUS.NO_RESULT:
+                            case BriraRen.BriraRen.ERR_STATUS.ERR_DATA_NOT_FOUND:
                                 //ﾃﾞｰﾀがありません
                                 //処理を抜けます
                                 blnRes = true;
@@ -1360,7 +1358,7 @@ namespace AnalyzeUma
                     }
 
                     //2件目以降はSeekを使わない
-                    wkOdr = BriraRen.BriraRen.READMODE.ER_P_X;
+                    wkOdr = BriraRen.BriraRen.READMODE.READ_NEXT;
                 }
 
                 return true;
@@ -1408,8 +1406,8 @@ namespace AnalyzeUma
                                                     (ushort)0,
                                                     stcIndex0.stcIndexInfo,
                                                     ref wkvntData,
-                                                    BriraRen.BriraRen.COMPPARE.EQUAL,
-                                                    BriraRen.BriraRen.READMODE.ER_P_0);
+                                                    BriraRen.BriraRen.COMPPARE.COMP_EQU,
+                                                    BriraRen.BriraRen.READMODE.READ_FIRST);
 
                 if (blnRes == true)
                 {
@@ -1513,13 +1511,13 @@ namespace AnalyzeUma
                 stcData.ConfigKey = "画像ファイル出力形式";
                 switch (pGazouOutKbn)
                 {
-                    case AmsPrint.AmsPrint.PRINT_MODE.PDF:
+                    case AmsPrint.AmsPrint.PRINT_MODE.FILE_BMP:
                         stcData.ConfigValue = "1";
                         break;
-                    case AmsPrint.AmsPrint.PRINT_MODE.JPEG:
+                    case AmsPrint.AmsPrint.PRINT_MODE.FILE_JPG:
                         stcData.ConfigValue = "2";
                         break;
-                    case AmsPrint.AmsPrint.PRINT_MODE.PNG:
+                    case AmsPrint.AmsPrint.PRINT_MODE.FILE_PNG:
                         stcData.ConfigValue = "3";
                         break;
                     default:
@@ -1541,6 +1539,74 @@ namespace AnalyzeUma
                     Common.LM.ErrLog("データの書き込みに失敗");
                     Common.LM.ErrLog(wkstrDt);
                     return false;
+                }
+
+                return true;
+            }
+            catch (Exception ex)
+            {
+                throw ex;
+            }
+        }
+
+        /// <summary>
+        /// 環境設定用　分析結果画像ﾌｧｲﾙ出力形式を取得する
+        /// </summary>
+        /// <param name="pGazouOutKbn">P(出力)  AmsPrint.AmsPrint.PRINT_MODE 出力形式</param>
+        /// <returns>True:正常,False:異常</returns>
+        public bool GfnGetConfigGazoKbn(ref AmsPrint.AmsPrint.PRINT_MODE pGazouOutKbn)
+        {
+            bool blnRes = false;
+            object wkvntData = "";
+
+            try
+            {
+                AnalyzeUmaAppTable.APP_CONFIG_INDEX_0 stcIndex0 = new AnalyzeUmaAppTable.APP_CONFIG_INDEX_0();
+                AnalyzeUmaAppTable stcTable = new AnalyzeUmaAppTable();
+                AnalyzeUmaAppTable.APP_CONFIG stcData = new AnalyzeUmaAppTable.APP_CONFIG();
+
+                //ｲﾝﾃﾞｯｸｽの設定
+                stcIndex0.Initialize();
+                stcIndex0.Program = "環境設定";
+                stcIndex0.Section = "分析結果出力";
+                stcIndex0.ConfigKey = "画像ファイル出力形式";
+                stcIndex0.SetIndex();
+
+                //ﾃﾞｰﾀの取得
+                blnRes = briraRenApp.DataSelect(stcTable.TBL_APP_CONFIG,
+                                                    (ushort)0,
+                                                    stcIndex0.stcIndexInfo,
+                                                    ref wkvntData,
+                                                    BriraRen.BriraRen.COMPPARE.COMP_EQU,
+                                                    BriraRen.BriraRen.READMODE.READ_FIRST);
+
+                if (blnRes == true)
+                {
+                    //構造体に編集する
+                    stcData.SetDataB(wkvntData.ToString());
+
+                    //戻り値の作成（保存値は出力形式の設定と同じ）
+                    switch (stcData.ConfigValue.Trim())
+                    {
+                        case "1":
+                            pGazouOutKbn = AmsPrint.AmsPrint.PRINT_MODE.FILE_BMP;
+                            break;
+                        case "2":
+                            pGazouOutKbn = AmsPrint.AmsPrint.PRINT_MODE.FILE_JPG;
+                            break;
+                        default:
+                            pGazouOutKbn = AmsPrint.AmsPrint.PRINT_MODE.FILE_PNG;
+                            break;
+                    }
+                }
+                else
+                {
+                    //ｴﾗｰﾁｪｯｸ
+                    if (GfnDbErrorCheck() == false)
+                    {
+                        //ｴﾗｰ終了
+                        return false;
+                    }
                 }
 
                 return true;
@@ -1587,8 +1653,8 @@ namespace AnalyzeUma
                                                     (ushort)0,
                                                     stcIndex0.stcIndexInfo,
                                                     ref wkvntData,
-                                                    BriraRen.BriraRen.COMPPARE.EQUAL,
-                                                    BriraRen.BriraRen.READMODE.ER_P_0);
+                                                    BriraRen.BriraRen.COMPPARE.COMP_EQU,
+                                                    BriraRen.BriraRen.READMODE.READ_FIRST);
 
                 if (blnRes == true)
                 {
@@ -1673,7 +1739,7 @@ namespace AnalyzeUma
         {
             bool blnRes = false;
             object wkvntData = "";
-            BriraRen.BriraRen.READMODE wkOdr = BriraRen.BriraRen.READMODE.ER_P_0;
+            BriraRen.BriraRen.READMODE wkOdr = BriraRen.BriraRen.READMODE.READ_FIRST;
 
             try
             {
@@ -1697,7 +1763,7 @@ namespace AnalyzeUma
                                                         (ushort)0,
                                                         stcIndex0.stcIndexInfo,
                                                         ref wkvntData,
-                                                        BriraRen.BriraRen.COMPPARE.GREATER,
+                                                        BriraRen.BriraRen.COMPPARE.COMP_GEQ,
                                                         wkOdr);
 
                     if (blnRes == false)
@@ -1714,7 +1780,7 @@ namespace AnalyzeUma
                     }
                     FavoriteData.Add(stcData);
                         
-                    wkOdr = BriraRen.BriraRen.READMODE.ER_P_X;
+                    wkOdr = BriraRen.BriraRen.READMODE.READ_NEXT;
                 }
 
                 return true;
@@ -1788,7 +1854,7 @@ namespace AnalyzeUma
         {
             bool blnRes = false;
             object wkvntData = "";
-            BriraRen.BriraRen.READMODE wkOdr = BriraRen.BriraRen.READMODE.ER_P_0;
+            BriraRen.BriraRen.READMODE wkOdr = BriraRen.BriraRen.READMODE.READ_FIRST;
 
             try
             {
@@ -1806,7 +1872,7 @@ namespace AnalyzeUma
                                                     (ushort)0,
                                                     stcIndex.stcIndexInfo,
                                                     ref wkvntData,
-                                                    BriraRen.BriraRen.COMPPARE.EQUAL,
+                                                    BriraRen.BriraRen.COMPPARE.COMP_EQU,
                                                     wkOdr);
 
                 if (blnRes == true)
@@ -1847,7 +1913,7 @@ namespace AnalyzeUma
 
                 AnalyzeUmaAppTable.APP_FO_SEARCHCONDITIONS stcData1;
                 stcData1 = new AnalyzeUmaAppTable.APP_FO_SEARCHCONDITIONS();
-                BriraRen.BriraRen.READMODE wkOdr = BriraRen.BriraRen.READMODE.ER_P_0;
+                BriraRen.BriraRen.READMODE wkOdr = BriraRen.BriraRen.READMODE.READ_FIRST;
 
                 //ｲﾝﾃﾞｯｸｽの設定
                 stcIndex.Initialize();
@@ -1861,7 +1927,7 @@ namespace AnalyzeUma
                                                         (ushort)0,
                                                         stcIndex.stcIndexInfo,
                                                         ref wkvntData,
-                                                        BriraRen.BriraRen.COMPPARE.GREATER_EQUAL,
+                                                        BriraRen.BriraRen.COMPPARE.COMP_GRE,
                                                         wkOdr);
 
                     //ﾃﾞｰﾀがなくなったら終了
@@ -1913,7 +1979,7 @@ namespace AnalyzeUma
                 AnalyzeUmaAppTable.APP_FAVORITE stcData;
                 stcData = new AnalyzeUmaAppTable.APP_FAVORITE();
 
-                BriraRen.BriraRen.READMODE wkOdr = BriraRen.BriraRen.READMODE.ER_P_0;
+                BriraRen.BriraRen.READMODE wkOdr = BriraRen.BriraRen.READMODE.READ_FIRST;
 
                 stcIndex.Initialize();
                 stcIndex.KeyNo = "";
@@ -1926,9 +1992,9 @@ namespace AnalyzeUma
                                                           (ushort)0,
                                                           stcIndex.stcIndexInfo,
                                                           ref wkvntData,
-                                                          BriraRen.BriraRen.COMPPARE.GREATER_EQUAL,
+                                                          BriraRen.BriraRen.COMPPARE.COMP_GRE,
                                                           wkOdr);
-                    wkOdr = BriraRen.BriraRen.READMODE.ER_P_X;
+                    wkOdr = BriraRen.BriraRen.READMODE.READ_NEXT;
 
                     if (blnRes == false)
                     {
@@ -1963,7 +2029,7 @@ namespace AnalyzeUma
                 BriraRen.BriraRen.ERR_STATUS wkAmsstus = briraRenApp.ErrCode;
                 switch (wkAmsstus)
                 {
-                    case BriraRen.BriraRen.ERR_STATUS.NO_RESULT:
+                    case BriraRen.BriraRen.ERR_STATUS.ERR_DATA_NOT_FOUND:
                         break;
                     default:
                         return 0;

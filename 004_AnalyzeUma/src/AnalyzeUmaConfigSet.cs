@@ -44,7 +44,7 @@ namespace AnalyzeUma
 
             try
             {
-                Common.GazouOutKbn = AmsPrint.AmsPrint.PRINT_MODE.PRINT_NONE;
+                Common.GazouOutKbn = AmsPrint.AmsPrint.PRINT_MODE.PRINTER;
                 Common.GazouOutFolder = "";
                 Common.AppJRAVAN.JRA_VAN_DIRECTORY = "";
 

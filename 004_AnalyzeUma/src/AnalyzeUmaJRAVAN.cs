@@ -1,7 +1,7 @@
 using System;
 using System.Windows;
 using System.Collections.Generic;
-using JVData_Struct;
+using static JvLinkConnect.JVLink_Stluct;
 using BriraRen;
 
 namespace AnalyzeUma
@@ -136,7 +136,7 @@ namespace AnalyzeUma
 
                 // JRA-VANデータベースのコンバート設定
                 jvLinkDllWindow.DbConvertExecuteFlg = false;
-                jvLinkDllWindow.DbConvertMsgType = JvLinkConnect.clsDbCreate.eDbConvertMsgType.OFF;
+                jvLinkDllWindow.DbConvertMsgType = JvLinkConnect.clsDbCreate.eDbConvertMsgType.None;
 
                 // JRA-VANデータベースのチェック
                 blnRetc = jvLinkDllWindow.GfnDatabaseCheck();
@@ -145,9 +145,9 @@ namespace AnalyzeUma
                 {
                     switch (IUMstatus)
                     {
-                        case BriraRen.BriraRen.ERR_STATUS.STATUS_OK:
+                        case BriraRen.BriraRen.ERR_STATUS.NO_ERR:
                             break;
-                        case BriraRen.BriraRen.ERR_STATUS.ERR_VERSION:       // ファイルフォーマットが違っている場合
+                        case BriraRen.BriraRen.ERR_STATUS.ERR_DB_CONVERT:       // ファイルフォーマットが違っている場合
                             if (!Common.DBConverMsgFlg)
                             {
                                 // コンバート時のメッセージを表示
@@ -377,7 +377,7 @@ namespace AnalyzeUma
                     {
                         switch (briraRenJv.ErrCode)
                         {
-                            case BriraRen.BriraRen.ERR_STATUS.ERR_INDEXID:    // もし存在していた場合、無視して次へ
+                            case BriraRen.BriraRen.ERR_STATUS.ERR_INDEX_EXIST:    // もし存在していた場合、無視して次へ
                                 break;
                             default:
                                 Common.LM.ErrLog(briraRenJv.ErrCode.ToString() + "：" + briraRenJv.ErrMessage);
@@ -419,7 +419,7 @@ namespace AnalyzeUma
             {
                 jv_ra_raceWk = new JV_RA_RACE();
 
-                readMode = BriraRen.BriraRen.READMODE.READ_1DATA;
+                readMode = BriraRen.BriraRen.READMODE.READ_FIRST;
 
                 SelectInfoArray = new BriraRen.BriraRen.SelectInfo[6];
 
@@ -438,7 +438,7 @@ namespace AnalyzeUma
 
                 while (true)
                 {
-                    blnRetc = briraRenJv.DataSelect("JV_RA_RACE", 0, SelectInfoArray, ref objLineData, BriraRen.BriraRen.COMPPARE.EQUAL, readMode);
+                    blnRetc = briraRenJv.DataSelect("JV_RA_RACE", 0, SelectInfoArray, ref objLineData, BriraRen.BriraRen.COMPPARE.COMP_EQU, readMode);
                     if (!blnRetc)
                     {
                         break;
@@ -480,7 +480,7 @@ namespace AnalyzeUma
 
             try
             {
-                readMode = BriraRen.BriraRen.READMODE.READ_1DATA;
+                readMode = BriraRen.BriraRen.READMODE.READ_FIRST;
 
                 SelectInfoArray = new BriraRen.BriraRen.SelectInfo[6];
 
@@ -502,7 +502,7 @@ namespace AnalyzeUma
 
                 while (true)
                 {
-                    blnRetc = briraRenJv.DataSelect("JV_RA_RACE", 0, SelectInfoArray, ref objLineData, BriraRen.BriraRen.COMPPARE.OR_GREAT, readMode);
+                    blnRetc = briraRenJv.DataSelect("JV_RA_RACE", 0, SelectInfoArray, ref objLineData, BriraRen.BriraRen.COMPPARE.COMP_GRE, readMode);
                     if (!blnRetc)
                     {
                         break;
@@ -570,7 +570,7 @@ namespace AnalyzeUma
 
             try
             {
-                readMode = BriraRen.BriraRen.READMODE.READ_1DATA;
+                readMode = BriraRen.BriraRen.READMODE.READ_FIRST;
 
                 SelectInfoArray = new BriraRen.BriraRen.SelectInfo[6];
 
@@ -592,7 +592,7 @@ namespace AnalyzeUma
 
                 while (true)
                 {
-                    blnRetc = briraRenJv.DataSelect("JV_RA_RACE", 0, SelectInfoArray, ref objLineData, BriraRen.BriraRen.COMPPARE.OR_GREAT, readMode);
+                    blnRetc = briraRenJv.DataSelect("JV_RA_RACE", 0, SelectInfoArray, ref objLineData, BriraRen.BriraRen.COMPPARE.COMP_GRE, readMode);
                     if (!blnRetc)
                     {
                         break;
@@ -656,7 +656,7 @@ namespace AnalyzeUma
 
             try
             {
-                BriraRen.BriraRen.READMODE readMode = BriraRen.BriraRen.READMODE.READ_1DATA;
+                BriraRen.BriraRen.READMODE readMode = BriraRen.BriraRen.READMODE.READ_FIRST;
 
                 SelectInfoArray = new BriraRen.BriraRen.SelectInfo[6];
 
@@ -678,7 +678,7 @@ namespace AnalyzeUma
 
                 while (true)
                 {
-                    blnRetc = briraRenJv.DataSelect("JV_RA_RACE", 0, SelectInfoArray, ref objLineData, BriraRen.BriraRen.COMPPARE.EQUAL, readMode);
+                    blnRetc = briraRenJv.DataSelect("JV_RA_RACE", 0, SelectInfoArray, ref objLineData, BriraRen.BriraRen.COMPPARE.COMP_EQU, readMode);
                     if (!blnRetc)
                     {
                         break;
@@ -722,7 +722,7 @@ namespace AnalyzeUma
             try
             {
                 jv_se_race_umaWk = new JV_SE_RACE_UMA();
-                readMode = BriraRen.BriraRen.READMODE.READ_1DATA;
+                readMode = BriraRen.BriraRen.READMODE.READ_FIRST;
 
                 // ＪＲＡＶＡＮデータ情報
                 SelectInfoArray = new BriraRen.BriraRen.SelectInfo[8];
@@ -745,7 +745,7 @@ namespace AnalyzeUma
 
                 while (true)
                 {
-                    blnRetc = briraRenJv.DataSelect("JV_SE_RACE_UMA", 0, SelectInfoArray, ref objLineData, BriraRen.BriraRen.COMPPARE.OR_GREAT, readMode);
+                    blnRetc = briraRenJv.DataSelect("JV_SE_RACE_UMA", 0, SelectInfoArray, ref objLineData, BriraRen.BriraRen.COMPPARE.COMP_GRE, readMode);
                     if (!blnRetc)
                     {
                         break;
@@ -818,7 +818,7 @@ namespace AnalyzeUma
             object objLineData = "";
             BriraRen.BriraRen.SelectInfo[] SelectInfoArray;
             JV_SE_RACE_UMA jv_se_race_umaWk = new JV_SE_RACE_UMA();
-            BriraRen.BriraRen.READMODE readMode = BriraRen.BriraRen.READMODE.READ_1DATA;
+            BriraRen.BriraRen.READMODE readMode = BriraRen.BriraRen.READMODE.READ_FIRST;
             String strLineWk = "";
             String EndWk = EndYear + EndMonthDay;
             String CheckWk = "";
@@ -860,7 +860,7 @@ namespace AnalyzeUma
 
                 while (true)
                 {
-                    blnRetc = briraRenJv.DataSelect("JV_SE_RACE_UMA", 1, SelectInfoArray, ref objLineData, BriraRen.BriraRen.COMPPARE.OR_GREAT, readMode);
+                    blnRetc = briraRenJv.DataSelect("JV_SE_RACE_UMA", 1, SelectInfoArray, ref objLineData, BriraRen.BriraRen.COMPPARE.COMP_GRE, readMode);
                     if (!blnRetc)
                     {
                         break;
@@ -942,7 +942,7 @@ namespace AnalyzeUma
             object objLineData = "";
             BriraRen.BriraRen.SelectInfo[] SelectInfoArray;
             JV_SE_RACE_UMA jv_se_race_umaWk = new JV_SE_RACE_UMA();
-            BriraRen.BriraRen.READMODE readMode = BriraRen.BriraRen.READMODE.READ_1DATA;
+            BriraRen.BriraRen.READMODE readMode = BriraRen.BriraRen.READMODE.READ_FIRST;
             String strLineWk = "";
             String EndWk = EndYear + EndMonthDay;
             String CheckWk = "";
@@ -984,7 +984,7 @@ namespace AnalyzeUma
 
                 while (true)
                 {
-                    blnRetc = briraRenJv.DataSelect("JV_SE_RACE_UMA", 2, SelectInfoArray, ref objLineData, BriraRen.BriraRen.COMPPARE.OR_GREAT, readMode);
+                    blnRetc = briraRenJv.DataSelect("JV_SE_RACE_UMA", 2, SelectInfoArray, ref objLineData, BriraRen.BriraRen.COMPPARE.COMP_GRE, readMode);
                     if (!blnRetc)
                     {
                         break;
@@ -1065,7 +1065,7 @@ namespace AnalyzeUma
             object objLineData = "";
             BriraRen.BriraRen.SelectInfo[] SelectInfoArray;
             JV_SE_RACE_UMA jv_se_race_umaWk = new JV_SE_RACE_UMA();
-            BriraRen.BriraRen.READMODE readMode = BriraRen.BriraRen.READMODE.READ_1DATA;
+            BriraRen.BriraRen.READMODE readMode = BriraRen.BriraRen.READMODE.READ_FIRST;
             String strLineWk = "";
             String EndWk = EndYear + EndMonthDay;
             String CheckWk = "";
@@ -1107,7 +1107,7 @@ namespace AnalyzeUma
 
                 while (true)
                 {
-                    blnRetc = briraRenJv.DataSelect("JV_SE_RACE_UMA", 3, SelectInfoArray, ref objLineData, BriraRen.BriraRen.COMPPARE.OR_GREAT, readMode);
+                    blnRetc = briraRenJv.DataSelect("JV_SE_RACE_UMA", 3, SelectInfoArray, ref objLineData, BriraRen.BriraRen.COMPPARE.COMP_GRE, readMode);
                     if (!blnRetc)
                     {
                         break;
@@ -1186,7 +1186,7 @@ namespace AnalyzeUma
             object objLineData = "";
             BriraRen.BriraRen.SelectInfo[] SelectInfoArray;
             JV_SE_RACE_UMA jv_se_race_umaWk = new JV_SE_RACE_UMA();
-            BriraRen.BriraRen.READMODE readMode = BriraRen.BriraRen.READMODE.READ_1DATA;
+            BriraRen.BriraRen.READMODE readMode = BriraRen.BriraRen.READMODE.READ_FIRST;
             String strLineWk = "";
             String StartWk = StartYear + StartMonthDay;
             String EndWk = EndYear + EndMonthDay;
@@ -1236,7 +1236,7 @@ namespace AnalyzeUma
 
                 while (true)
                 {
-                    blnRetc = briraRenJv.DataSelect("JV_SE_RACE_UMA", 0, SelectInfoArray, ref objLineData, BriraRen.BriraRen.COMPPARE.OR_GREAT, readMode);
+                    blnRetc = briraRenJv.DataSelect("JV_SE_RACE_UMA", 0, SelectInfoArray, ref objLineData, BriraRen.BriraRen.COMPPARE.COMP_GRE, readMode);
                     if (!blnRetc)
                     {
                         break;
@@ -1515,7 +1515,7 @@ namespace AnalyzeUma
             object objLineData = "";
             BriraRen.BriraRen.SelectInfo[] SelectInfoArray;
             JV_SE_RACE_UMA jv_se_race_umaWk = new JV_SE_RACE_UMA();
-            BriraRen.BriraRen.READMODE readMode = BriraRen.BriraRen.READMODE.READ_1DATA;
+            BriraRen.BriraRen.READMODE readMode = BriraRen.BriraRen.READMODE.READ_FIRST;
             String strLineWk = "";
             String EndWk = EndYear + EndMonthDay;
             String CheckWk = "";
@@ -1568,7 +1568,7 @@ namespace AnalyzeUma
 
                 while (true)
                 {
-                    blnRetc = briraRenJv.DataSelect("JV_SE_RACE_UMA", 0, SelectInfoArray, ref objLineData, BriraRen.BriraRen.COMPPARE.OR_GREAT, readMode);
+                    blnRetc = briraRenJv.DataSelect("JV_SE_RACE_UMA", 0, SelectInfoArray, ref objLineData, BriraRen.BriraRen.COMPPARE.COMP_GRE, readMode);
                     if (!blnRetc)
                     {
                         break;
@@ -1644,7 +1644,7 @@ namespace AnalyzeUma
             try
             {
                 jv_hr_payWk = new JV_HR_PAY();
-                readMode = BriraRen.BriraRen.READMODE.READ_1DATA;
+                readMode = BriraRen.BriraRen.READMODE.READ_FIRST;
 
                 // ＪＲＡＶＡＮデータ情報
                 SelectInfoArray = new BriraRen.BriraRen.SelectInfo[6];
@@ -1663,7 +1663,7 @@ namespace AnalyzeUma
 
                 while (true)
                 {
-                    blnRetc = briraRenJv.DataSelect("JV_HR_PAY", 0, SelectInfoArray, ref objLineData, BriraRen.BriraRen.COMPPARE.OR_GREAT, readMode);
+                    blnRetc = briraRenJv.DataSelect("JV_HR_PAY", 0, SelectInfoArray, ref objLineData, BriraRen.BriraRen.COMPPARE.COMP_GRE, readMode);
                     if (!blnRetc)
                     {
                         break;
@@ -1846,13 +1846,13 @@ namespace AnalyzeUma
 
                 do
                 {
-                    blnRetc = briraRenJv.DataSelect("JV_UM_UMA", IndexId, SelectInfoArray, ref objLineData, BriraRen.BriraRen.COMPPARE.OR_GREAT, amsRead);
+                    blnRetc = briraRenJv.DataSelect("JV_UM_UMA", IndexId, SelectInfoArray, ref objLineData, BriraRen.BriraRen.COMPPARE.COMP_GRE, amsRead);
                     if (!blnRetc)
                     {
                         break;
                     }
 
-                    if (amsRead == BriraRen.BriraRen.READMODE.READ_1DATA) amsRead = BriraRen.BriraRen.READMODE.READ_NEXT;// 最初であれば、次読込へ
+                    if (amsRead == BriraRen.BriraRen.READMODE.READ_FIRST) amsRead = BriraRen.BriraRen.READMODE.READ_NEXT;// 最初であれば、次読込へ
 
                     strLineWk = objLineData.ToString();
                     recJV_UM_UMA.Initialize();
@@ -1959,13 +1959,13 @@ namespace AnalyzeUma
 
                 do
                 {
-                    blnRetc = briraRenJv.DataSelect("JV_KS_KISYU", IndexId, SelectInfoArray, ref objLineData, BriraRen.BriraRen.COMPPARE.OR_GREAT, amsRead);
+                    blnRetc = briraRenJv.DataSelect("JV_KS_KISYU", IndexId, SelectInfoArray, ref objLineData, BriraRen.BriraRen.COMPPARE.COMP_GRE, amsRead);
                     if (!blnRetc)
                     {
                         break;
                     }
 
-                    if (amsRead == BriraRen.BriraRen.READMODE.READ_1DATA) amsRead = BriraRen.BriraRen.READMODE.READ_NEXT;// 最初であれば、次読込へ
+                    if (amsRead == BriraRen.BriraRen.READMODE.READ_FIRST) amsRead = BriraRen.BriraRen.READMODE.READ_NEXT;// 最初であれば、次読込へ
 
                     strLineWk = objLineData.ToString();
                     recJV_KS_KISYU.Initialize();
@@ -2074,13 +2074,13 @@ namespace AnalyzeUma
 
                 do
                 {
-                    blnRetc = briraRenJv.DataSelect("JV_CH_CHOKYOSI", IndexId, SelectInfoArray, ref objLineData, BriraRen.BriraRen.COMPPARE.OR_GREAT, amsRead);
+                    blnRetc = briraRenJv.DataSelect("JV_CH_CHOKYOSI", IndexId, SelectInfoArray, ref objLineData, BriraRen.BriraRen.COMPPARE.COMP_GRE, amsRead);
                     if (!blnRetc)
                     {
                         break;
                     }
 
-                    if (amsRead == BriraRen.BriraRen.READMODE.READ_1DATA) amsRead = BriraRen.BriraRen.READMODE.READ_NEXT;// 最初であれば、次読込へ
+                    if (amsRead == BriraRen.BriraRen.READMODE.READ_FIRST) amsRead = BriraRen.BriraRen.READMODE.READ_NEXT;// 最初であれば、次読込へ
 
                     strLineWk = objLineData.ToString();
                     recJV_CH_CHOKYOSI.Initialize();
@@ -2166,13 +2166,13 @@ namespace AnalyzeUma
 
                 while (true)
                 {
-                    blnRetc = briraRenJv.DataSelect("JV_UM_UMA", 0, SelectInfoArray, ref objLineData, BriraRen.BriraRen.COMPPARE.EQUAL, amsRead);
+                    blnRetc = briraRenJv.DataSelect("JV_UM_UMA", 0, SelectInfoArray, ref objLineData, BriraRen.BriraRen.COMPPARE.COMP_EQU, amsRead);
                     if (!blnRetc)
                     {
                         break;
                     }
 
-                    if (amsRead == BriraRen.BriraRen.READMODE.READ_1DATA) amsRead = BriraRen.BriraRen.READMODE.READ_NEXT;// 最初であれば、次読込へ
+                    if (amsRead == BriraRen.BriraRen.READMODE.READ_FIRST) amsRead = BriraRen.BriraRen.READMODE.READ_NEXT;// 最初であれば、次読込へ
 
                     strLineWk = objLineData.ToString();
                     recJV_UM_UMA.Initialize();
@@ -2223,13 +2223,13 @@ namespace AnalyzeUma
 
                 while (true)
                 {
-                    blnRetc = briraRenJv.DataSelect("JV_KS_KISYU", 0, SelectInfoArray, ref objLineData, BriraRen.BriraRen.COMPPARE.EQUAL, amsRead);
+                    blnRetc = briraRenJv.DataSelect("JV_KS_KISYU", 0, SelectInfoArray, ref objLineData, BriraRen.BriraRen.COMPPARE.COMP_EQU, amsRead);
                     if (!blnRetc)
                     {
                         break;
                     }
 
-                    if (amsRead == BriraRen.BriraRen.READMODE.READ_1DATA) amsRead = BriraRen.BriraRen.READMODE.READ_NEXT;// 最初であれば、次読込へ
+                    if (amsRead == BriraRen.BriraRen.READMODE.READ_FIRST) amsRead = BriraRen.BriraRen.READMODE.READ_NEXT;// 最初であれば、次読込へ
 
                     strLineWk = objLineData.ToString();
                     recJV_KS_KISYU.Initialize();
@@ -2280,13 +2280,13 @@ namespace AnalyzeUma
 
                 while (true)
                 {
-                    blnRetc = briraRenJv.DataSelect("JV_CH_CHOKYOSI", 0, SelectInfoArray, ref objLineData, BriraRen.BriraRen.COMPPARE.EQUAL, amsRead);
+                    blnRetc = briraRenJv.DataSelect("JV_CH_CHOKYOSI", 0, SelectInfoArray, ref objLineData, BriraRen.BriraRen.COMPPARE.COMP_EQU, amsRead);
                     if (!blnRetc)
                     {
                         break;
                     }
 
-                    if (amsRead == BriraRen.BriraRen.READMODE.READ_1DATA) amsRead = BriraRen.BriraRen.READMODE.READ_NEXT;// 最初であれば、次読込へ
+                    if (amsRead == BriraRen.BriraRen.READMODE.READ_FIRST) amsRead = BriraRen.BriraRen.READMODE.READ_NEXT;// 最初であれば、次読込へ
 
                     strLineWk = objLineData.ToString();
                     recJV_CH_CHOKYOSI.Initialize();
@@ -2356,16 +2356,16 @@ namespace AnalyzeUma
 
                     switch (amsRead)
                     {
-                        case BriraRen.BriraRen.READMODE.READ_1DATAKEY:
-                        case BriraRen.BriraRen.READMODE.READ_NEXTKEY:
-                            amsRead = BriraRen.BriraRen.READMODE.READ_NEXTKEY;
+                        case BriraRen.BriraRen.READMODE.READ_FIRST:
+                        case BriraRen.BriraRen.READMODE.READ_NEXT:
+                            amsRead = BriraRen.BriraRen.READMODE.READ_NEXT;
                             break;
                         default:
                             amsRead = BriraRen.BriraRen.READMODE.READ_NEXT;// 最初であれば、次読込へ
                             break;
                     }
 
-                } while (!amsCompPare.Equals(BriraRen.BriraRen.COMPPARE.EQUAL));
+                } while (!amsCompPare.Equals(BriraRen.BriraRen.COMPPARE.COMP_EQU));
 
                 if (ResultData != null && ResultData.Count != 0)
                 {
@@ -2427,16 +2427,16 @@ namespace AnalyzeUma
 
                     switch (amsRead)
                     {
-                        case BriraRen.BriraRen.READMODE.READ_1DATAKEY:
-                        case BriraRen.BriraRen.READMODE.READ_NEXTKEY:
-                            amsRead = BriraRen.BriraRen.READMODE.READ_NEXTKEY;
+                        case BriraRen.BriraRen.READMODE.READ_FIRST:
+                        case BriraRen.BriraRen.READMODE.READ_NEXT:
+                            amsRead = BriraRen.BriraRen.READMODE.READ_NEXT;
                             break;
                         default:
                             amsRead = BriraRen.BriraRen.READMODE.READ_NEXT;// 最初であれば、次読込へ
                             break;
                     }
 
-                } while (!amsCompPare.Equals(BriraRen.BriraRen.COMPPARE.EQUAL));
+                } while (!amsCompPare.Equals(BriraRen.BriraRen.COMPPARE.COMP_EQU));
 
                 if (ResultData != null && ResultData.Count != 0)
                 {
@@ -2498,16 +2498,16 @@ namespace AnalyzeUma
 
                     switch (amsRead)
                     {
-                        case BriraRen.BriraRen.READMODE.READ_1DATAKEY:
-                        case BriraRen.BriraRen.READMODE.READ_NEXTKEY:
-                            amsRead = BriraRen.BriraRen.READMODE.READ_NEXTKEY;
+                        case BriraRen.BriraRen.READMODE.READ_FIRST:
+                        case BriraRen.BriraRen.READMODE.READ_NEXT:
+                            amsRead = BriraRen.BriraRen.READMODE.READ_NEXT;
                             break;
                         default:
                             amsRead = BriraRen.BriraRen.READMODE.READ_NEXT;// 最初であれば、次読込へ
                             break;
                     }
 
-                } while (!amsCompPare.Equals(BriraRen.BriraRen.COMPPARE.EQUAL));
+                } while (!amsCompPare.Equals(BriraRen.BriraRen.COMPPARE.COMP_EQU));
 
                 if (ResultData != null && ResultData.Count != 0)
                 {
@@ -2543,7 +2543,7 @@ namespace AnalyzeUma
 
             try
             {
-                BriraRen.BriraRen.READMODE readMode = BriraRen.BriraRen.READMODE.READ_1DATA;
+                BriraRen.BriraRen.READMODE readMode = BriraRen.BriraRen.READMODE.READ_FIRST;
 
                 SelectInfoArray = new BriraRen.BriraRen.SelectInfo[6];
 
@@ -2565,7 +2565,7 @@ namespace AnalyzeUma
 
                 while (true)
                 {
-                    blnRetc = briraRenJv.DataSelect("JV_HR_PAY", 0, SelectInfoArray, ref objLineData, BriraRen.BriraRen.COMPPARE.OR_GREAT, readMode);
+                    blnRetc = briraRenJv.DataSelect("JV_HR_PAY", 0, SelectInfoArray, ref objLineData, BriraRen.BriraRen.COMPPARE.COMP_GRE, readMode);
                     if (!blnRetc)
                     {
                         break;
@@ -2669,13 +2669,13 @@ namespace AnalyzeUma
 
                 while (true)
                 {
-                    blnRetc = briraRenJv.DataSelect("JV_UM_UMA", 0, SelectInfoArray, ref objLineData, BriraRen.BriraRen.COMPPARE.EQUAL, amsRead);
+                    blnRetc = briraRenJv.DataSelect("JV_UM_UMA", 0, SelectInfoArray, ref objLineData, BriraRen.BriraRen.COMPPARE.COMP_EQU, amsRead);
                     if (!blnRetc)
                     {
                         break;
                     }
 
-                    if (amsRead == BriraRen.BriraRen.READMODE.READ_1DATA) amsRead = BriraRen.BriraRen.READMODE.READ_NEXT;// 最初であれば、次読込へ
+                    if (amsRead == BriraRen.BriraRen.READMODE.READ_FIRST) amsRead = BriraRen.BriraRen.READMODE.READ_NEXT;// 最初であれば、次読込へ
 
                     strLineWk = objLineData.ToString();
                     recJV_UM_UMA.Initialize();
@@ -2735,13 +2735,13 @@ namespace AnalyzeUma
 
                 while (true)
                 {
-                    blnRetc = briraRenJv.DataSelect("JV_KS_KISYU", 0, SelectInfoArray, ref objLineData, BriraRen.BriraRen.COMPPARE.EQUAL, amsRead);
+                    blnRetc = briraRenJv.DataSelect("JV_KS_KISYU", 0, SelectInfoArray, ref objLineData, BriraRen.BriraRen.COMPPARE.COMP_EQU, amsRead);
                     if (!blnRetc)
                     {
                         break;
                     }
 
-                    if (amsRead == BriraRen.BriraRen.READMODE.READ_1DATA) amsRead = BriraRen.BriraRen.READMODE.READ_NEXT;// 最初であれば、次読込へ
+                    if (amsRead == BriraRen.BriraRen.READMODE.READ_FIRST) amsRead = BriraRen.BriraRen.READMODE.READ_NEXT;// 最初であれば、次読込へ
 
                     strLineWk = objLineData.ToString();
                     recJV_KS_KISYU.Initialize();
@@ -2801,13 +2801,13 @@ namespace AnalyzeUma
 
                 while (true)
                 {
-                    blnRetc = briraRenJv.DataSelect("JV_CH_CHOKYOSI", 0, SelectInfoArray, ref objLineData, BriraRen.BriraRen.COMPPARE.EQUAL, amsRead);
+                    blnRetc = briraRenJv.DataSelect("JV_CH_CHOKYOSI", 0, SelectInfoArray, ref objLineData, BriraRen.BriraRen.COMPPARE.COMP_EQU, amsRead);
                     if (!blnRetc)
                     {
                         break;
                     }
 
-                    if (amsRead == BriraRen.BriraRen.READMODE.READ_1DATA) amsRead = BriraRen.BriraRen.READMODE.READ_NEXT;// 最初であれば、次読込へ
+                    if (amsRead == BriraRen.BriraRen.READMODE.READ_FIRST) amsRead = BriraRen.BriraRen.READMODE.READ_NEXT;// 最初であれば、次読込へ
 
                     strLineWk = objLineData.ToString();
                     recJV_CH_CHOKYOSI.Initialize();

@@ -51,7 +51,7 @@ namespace AnalyzeUma
                 Common.DBConverMsgFlg = false;
                 //進捗画面処理用変数の初期化
                 JvLinkConnect.clsJvCommon.wpfFlag = true;
-                JvLinkConnect.clsJvCommon.SplashWindowExecType = JvLinkConnect.clsJvCommon.eSplashWindowExecType.SPLASH_EXEC_JVLINK;
+                JvLinkConnect.clsJvCommon.SplashWindowExecType = JvLinkConnect.clsJvCommon.eSplashWindowExecType.Hide;
                 //JVの進捗状態を取得します。
                 JvLinkConnect.clsJvCommon.SplashWindowHideEvent += Common.SplashWindowHide;
                 JvLinkConnect.clsJvCommon.SplashWindowDisplayEvent += Common.SplashWindowDisplay;
@@ -115,7 +115,7 @@ namespace AnalyzeUma
                 //コード情報のDataTable作成　（この場所は移動しないで！）
                 JVData_CodeInf.GsbCreateDataTable_CodeInf();
                 //今からは解析Ｕ＠ＲＡ側がスプラッシュ画面を出す
-                JvLinkConnect.clsJvCommon.SplashWindowExecType = JvLinkConnect.clsJvCommon.eSplashWindowExecType.SPLASH_EXEC_OTHERS;
+                JvLinkConnect.clsJvCommon.SplashWindowExecType = JvLinkConnect.clsJvCommon.eSplashWindowExecType.DoNothing;
 
             }
             catch (Exception err)

@@ -80,13 +80,13 @@ namespace AnalyzeUma
                 //画像出力種別ボタンの初期状態
                 switch (Common.GazouOutKbn)
                 {
-                    case AmsPrint.AmsPrint.PRINT_MODE.Onsyoku:
+                    case AmsPrint.AmsPrint.PRINT_MODE.FILE_BMP:
                         btnGazoType1.Pushed = true;
                         break;
-                    case AmsPrint.AmsPrint.PRINT_MODE.ColorFull:
+                    case AmsPrint.AmsPrint.PRINT_MODE.FILE_JPG:
                         btnGazoType2.Pushed = true;
                         break;
-                    case AmsPrint.AmsPrint.PRINT_MODE.ColorFull_Bold:
+                    case AmsPrint.AmsPrint.PRINT_MODE.FILE_PNG:
                         btnGazoType3.Pushed = true;
                         break;
                     default:
@@ -580,7 +580,7 @@ namespace AnalyzeUma
             string strSaveFolder = "";
             string[] strSplitFolder;
 
-            AMSFolderBrowserDlg objAMSFolderBrowserDlg = null;
+            DRADEREXFolderBrowserDlg objAMSFolderBrowserDlg = null;
             try
             {
 
@@ -597,7 +597,7 @@ namespace AnalyzeUma
                 }
 
                 IntPtr objWindow = new System.Windows.Interop.WindowInteropHelper(this).Handle;
-                objAMSFolderBrowserDlg = new AMSFolderBrowserDlg(objWindow);
+                objAMSFolderBrowserDlg = new DRADEREXFolderBrowserDlg(objWindow);
                 objAMSFolderBrowserDlg.Description = "フォルダーを選択してください。";
                 objAMSFolderBrowserDlg.SelectedPath = strFolder;
 
@@ -650,13 +650,13 @@ namespace AnalyzeUma
                         switch (lngCoutn)
                         {
                             case 0:
-                                GazouOutKbnAf = AmsPrint.AmsPrint.PRINT_MODE.Onsyoku;
+                                GazouOutKbnAf = AmsPrint.AmsPrint.PRINT_MODE.FILE_BMP;
                                 break;
                             case 1:
-                                GazouOutKbnAf = AmsPrint.AmsPrint.PRINT_MODE.ColorFull;
+                                GazouOutKbnAf = AmsPrint.AmsPrint.PRINT_MODE.FILE_JPG;
                                 break;
                             case 2:
-                                GazouOutKbnAf = AmsPrint.AmsPrint.PRINT_MODE.ColorFull_Bold;
+                                GazouOutKbnAf = AmsPrint.AmsPrint.PRINT_MODE.FILE_PNG;
                                 break;
 
                         }

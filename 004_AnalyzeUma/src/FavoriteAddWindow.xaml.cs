@@ -76,7 +76,7 @@ namespace AnalyzeUma
                 InitializeComponent();
                 _fo_param = fo_param;
 
-                foreach(string key in _fo_param.FO_SearchConditions.Keys)
+                foreach(int key in _fo_param.FO_SearchConditions.Keys)
                 {
                     if (_fo_param.FO_SearchConditions[key].ToString() == "")
                     {
@@ -185,8 +185,8 @@ namespace AnalyzeUma
                     //▼▼▼ SQLServerとの接続エラー時処理 - ここから ▼▼▼
                     switch (Common.AppUma.BriraRenErrStatus)
                     {
-                        case BriraRen.BriraRen.ERR_STATUS.SUCCESS:    //正常終了しているがメッセージ設定されている場合があるので見てる。
-                        case BriraRen.BriraRen.ERR_STATUS.DB_DEL_NON: //レコードが０件でキーが発見できない
+                        case BriraRen.BriraRen.ERR_STATUS.NO_ERR:    //正常終了しているがメッセージ設定されている場合があるので見てる。
+                        case BriraRen.BriraRen.ERR_STATUS.ERR_DATA_NOT_FOUND: //レコードが０件でキーが発見できない
                             //何もしない
                             break;
                         default:
@@ -220,8 +220,8 @@ namespace AnalyzeUma
                     //▼▼▼ SQLServerとの接続エラー時処理 - ここから ▼▼▼
                     switch (Common.AppUma.BriraRenErrStatus)
                     {
-                        case BriraRen.BriraRen.ERR_STATUS.SUCCESS:    //正常終了しているがメッセージ設定されている場合があるので見てる。
-                        case BriraRen.BriraRen.ERR_STATUS.DB_DEL_NON: //レコードが０件でキーが発見できない
+                        case BriraRen.BriraRen.ERR_STATUS.NO_ERR:    //正常終了しているがメッセージ設定されている場合があるので見てる。
+                        case BriraRen.BriraRen.ERR_STATUS.ERR_DATA_NOT_FOUND: //レコードが０件でキーが発見できない
                             //何もしない
                             break;
                         default:

@@ -397,8 +397,8 @@ namespace AnalyzeUma
                     Common.Favorite.FavoriteButtonShow();
                     switch (Common.AppUma.BriraRenErrStatus)
 					{
-						case BriraRen.BriraRen.ERR_STATUS.ERR_STATUS_SUCCESS:       //成功
-						case BriraRen.BriraRen.ERR_STATUS.ERR_STATUS_NOT_FOUND:     //該当データなし
+						case BriraRen.BriraRen.ERR_STATUS.NO_ERR:       //成功
+						case BriraRen.BriraRen.ERR_STATUS.ERR_DATA_NOT_FOUND:     //該当データなし
 							break;
 						default:      //例外以外
 							if (!Common.AppUma.BriraRenErrString.Trim().Equals(""))

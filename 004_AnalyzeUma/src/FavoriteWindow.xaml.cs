@@ -235,8 +235,8 @@ namespace AnalyzeUma
                     switch (Common.AppUma.BriraRenErrStatus)
                     {
                         //0:エラーなし 16:警告
-                        case BriraRen.BriraRen.ERR_STATUS.RET_NODATA:
-                        case BriraRen.BriraRen.ERR_STATUS.RET_TOOMATCH:
+                        case BriraRen.BriraRen.ERR_STATUS.ERR_DATA_NOT_FOUND:
+                        case BriraRen.BriraRen.ERR_STATUS.NO_ERR:
                             //戻り値データなし、戻り値多すぎる
 
                             break;
@@ -426,8 +426,8 @@ namespace AnalyzeUma
                     switch (Common.AppUma.BriraRenErrStatus)
                     {
                         //0:エラーなし 16:警告
-                        case BriraRen.BriraRen.ERR_STATUS.RET_NODATA:
-                        case BriraRen.BriraRen.ERR_STATUS.RET_TOOMATCH:
+                        case BriraRen.BriraRen.ERR_STATUS.ERR_DATA_NOT_FOUND:
+                        case BriraRen.BriraRen.ERR_STATUS.NO_ERR:
                             //戻り値データなし、戻り値多すぎる
 
                             break;

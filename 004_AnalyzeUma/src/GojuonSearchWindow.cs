@@ -3,7 +3,7 @@ using System.Collections.Generic;
 using System.Windows;
 using System.Windows.Controls;
 using System.Windows.Documents;
-using JVData_Struct;
+using static JvLinkConnect.JVLink_Stluct;
 
 namespace AnalyzeUma
 {
@@ -679,8 +679,8 @@ namespace AnalyzeUma
                 }
                 switch (Common.AppJRAVAN.BriraRenErrStatus)
                 {
-                    case BriraRen.BriraRen.ERR_STATUS.ERR_NORMAL:
-                    case BriraRen.BriraRen.ERR_STATUS.ERR_LASTDATA:
+                    case BriraRen.BriraRen.ERR_STATUS.NO_ERR:
+                    case BriraRen.BriraRen.ERR_STATUS.ERR_DATA_NOT_FOUND:
                         //最終データを取得していない場合
                         if (!blnSearchEnd)
                         {
@@ -695,8 +695,8 @@ namespace AnalyzeUma
                             }
                         }
                         //次データ読込でエラーとなった場合
-                        if (Common.AppJRAVAN.BriraRenErrStatus != BriraRen.BriraRen.ERR_STATUS.ERR_NORMAL &&
-                            Common.AppJRAVAN.BriraRenErrStatus != BriraRen.BriraRen.ERR_STATUS.ERR_LASTDATA &&
+                        if (Common.AppJRAVAN.BriraRenErrStatus != BriraRen.BriraRen.ERR_STATUS.NO_ERR &&
+                            Common.AppJRAVAN.BriraRenErrStatus != BriraRen.BriraRen.ERR_STATUS.ERR_DATA_NOT_FOUND &&
                             !Common.AppJRAVAN.BriraRenErrString.Trim().Equals(""))
                         {
                             Common.LM.ErrLog(Common.AppJRAVAN.BriraRenErrString);
@@ -740,7 +740,7 @@ namespace AnalyzeUma
                 {
                     strStepVal = ArrySearchGojuon[intGojuonLine, intGojuonStep];
                     if (Common.AppJRAVAN.GfnGetJvGojuonUmaData(btnIntai.Pushed,
-                       BriraRen.BriraRen.READMODE.RM_GOJUON, strStepVal, ref _JVData, PAGE_COUNT))
+                       BriraRen.BriraRen.READMODE.READ_FIRST, strStepVal, ref _JVData, PAGE_COUNT))
                     {
                         _UMAdata = new List<JV_UM_UMA>();
                         _mGojuon = new List<mGojuon>();
@@ -809,12 +809,12 @@ namespace AnalyzeUma
                 //指定かなのポジション設定
                 _JVData = null;
                 Common.AppJRAVAN.GfnGetJvGojuonUmaData(btnIntai.Pushed,
-                   BriraRen.BriraRen.READMODE.RM_GOJUON_NEXT, strStepVal, ref _JVData, 0);
+                   BriraRen.BriraRen.READMODE.READ_FIRST, strStepVal, ref _JVData, 0);
 
                 _JVData = null;
                 //指定かな前のデータを表示
                 if (Common.AppJRAVAN.GfnGetJvGojuonUmaData(btnIntai.Pushed,
-                   BriraRen.BriraRen.READMODE.RM_GOJUON_NEXT_RANGE, strStepVal, ref _JVData, PAGE_COUNT))
+                   BriraRen.BriraRen.READMODE.READ_NEXT, strStepVal, ref _JVData, PAGE_COUNT))
                 {
                     //競走馬初期化
                     _UMAdata = null;
@@ -886,7 +886,7 @@ namespace AnalyzeUma
                 {
                     strStepVal = ArrySearchGojuon[intGojuonLine, intGojuonStep];
                     if (Common.AppJRAVAN.GfnGetJvGojuonKisyuData(btnIntai.Pushed,
-                       BriraRen.BriraRen.READMODE.RM_GOJUON, strStepVal, ref _JVData, PAGE_COUNT))
+                       BriraRen.BriraRen.READMODE.READ_FIRST, strStepVal, ref _JVData, PAGE_COUNT))
                     {
                         _KISYUdata = new List<JV_KS_KISYU>();
                         _mGojuon = new List<mGojuon>();
@@ -955,12 +955,12 @@ namespace AnalyzeUma
                 //指定かなのポジション設定
                 _JVData = null;
                 Common.AppJRAVAN.GfnGetJvGojuonKisyuData(btnIntai.Pushed,
-                   BriraRen.BriraRen.READMODE.RM_GOJUON_NEXT, strStepVal, ref _JVData, 0);
+                   BriraRen.BriraRen.READMODE.READ_FIRST, strStepVal, ref _JVData, 0);
 
                 _JVData = null;
                 //指定かな前のデータを表示
                 if (Common.AppJRAVAN.GfnGetJvGojuonKisyuData(btnIntai.Pushed,
-                   BriraRen.BriraRen.READMODE.RM_GOJUON_NEXT_RANGE, strStepVal, ref _JVData, PAGE_COUNT))
+                   BriraRen.BriraRen.READMODE.READ_NEXT, strStepVal, ref _JVData, PAGE_COUNT))
                 {
                     //騎手初期化
                     _KISYUdata = null;
@@ -1032,7 +1032,7 @@ namespace AnalyzeUma
                 {
                     strStepVal = ArrySearchGojuon[intGojuonLine, intGojuonStep];
                     if (Common.AppJRAVAN.GfnGetJvGojuonCyoukyoushiData(btnIntai.Pushed,
-                       BriraRen.BriraRen.READMODE.RM_GOJUON, strStepVal, ref _JVData, PAGE_COUNT))
+                       BriraRen.BriraRen.READMODE.READ_FIRST, strStepVal, ref _JVData, PAGE_COUNT))
                     {
                         _CHOKYOSIdata = new List<JV_CH_CHOKYOSI>();
                         _mGojuon = new List<mGojuon>();
@@ -1101,12 +1101,12 @@ namespace AnalyzeUma
                 //指定かなのポジション設定
                 _JVData = null;
                 Common.AppJRAVAN.GfnGetJvGojuonCyoukyoushiData(btnIntai.Pushed,
-                   BriraRen.BriraRen.READMODE.RM_GOJUON_NEXT, strStepVal, ref _JVData, 0);
+                   BriraRen.BriraRen.READMODE.READ_FIRST, strStepVal, ref _JVData, 0);
 
                 _JVData = null;
                 //指定かな前のデータを表示
                 if (Common.AppJRAVAN.GfnGetJvGojuonCyoukyoushiData(btnIntai.Pushed,
-                   BriraRen.BriraRen.READMODE.RM_GOJUON_NEXT_RANGE, strStepVal, ref _JVData, PAGE_COUNT))
+                   BriraRen.BriraRen.READMODE.READ_NEXT, strStepVal, ref _JVData, PAGE_COUNT))
                 {
                     //調教師初期化
                     _CHOKYOSIdata = null;

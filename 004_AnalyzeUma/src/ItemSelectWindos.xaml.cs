@@ -814,8 +814,8 @@ namespace AnalyzeUma
                 {
                     switch (Common.AppUma.BriraRenErrStatus)
                     {
-                        case BriraRen.BriraRen.ERR_STATUS.Normal:
-                        case BriraRen.BriraRen.ERR_STATUS.E_NOT_FOUND:
+                        case BriraRen.BriraRen.ERR_STATUS.NO_ERR:
+                        case BriraRen.BriraRen.ERR_STATUS.ERR_DATA_NOT_FOUND:
                             break;
                         default:
                             if (!(Common.AppUma.BriraRenErrString.Trim().Equals("")))

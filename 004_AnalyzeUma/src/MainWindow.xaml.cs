@@ -6,7 +6,6 @@ using System.Windows.Input;
 using System.Windows.Shapes;
 using BriraRen;
 using AmsPrint;
-using AmsDiv;
 using JvLinkConnect;
 using System.Security.Permissions;
 
@@ -101,9 +100,9 @@ namespace AnalyzeUma
                     {
                         switch (Common.AppUma.BriraRenErrStatus)
                         {
-                            case BriraRen.BriraRen.ERR_STATUS.ERR_STATUS_NORMAL:
+                            case BriraRen.BriraRen.ERR_STATUS.NO_ERR:
                                 break;
-                            case BriraRen.BriraRen.ERR_STATUS.ERR_STATUS_NO_DATA:
+                            case BriraRen.BriraRen.ERR_STATUS.ERR_DATA_NOT_FOUND:
                                 Common.LM.MsgBox("お気に入りデータはありません。", MessageBoxImage.Asterisk, MessageBoxButton.OK, "情報");
                                 break;
                             default:
@@ -145,9 +144,9 @@ namespace AnalyzeUma
                     {
                         switch (Common.AppUma.BriraRenErrStatus)
                         {
-                            case BriraRen.BriraRen.ERR_STATUS.ERR_STATUS_NORMAL:
+                            case BriraRen.BriraRen.ERR_STATUS.NO_ERR:
                                 break;
-                            case BriraRen.BriraRen.ERR_STATUS.ERR_STATUS_NO_DATA:
+                            case BriraRen.BriraRen.ERR_STATUS.ERR_DATA_NOT_FOUND:
                                 Common.LM.MsgBox("操作履歴データはありません。", MessageBoxImage.Asterisk, MessageBoxButton.OK, "情報");
                                 break;
                             default:
@@ -316,7 +315,7 @@ namespace AnalyzeUma
                 JvLinkDLLWindow.DbPath = Common.AppJRAVAN.JRA_VAN_DIRECTORY;
                 JvLinkDLLWindow.JvLinkSID = Common.AppJRAVAN.JVLINK_SID;
                 JvLinkDLLWindow.DbConvertExecuteFlg = false;
-                JvLinkDLLWindow.DbConvertMsgType = clsDbCreate.eDbConvertMsgType.Silent;
+                JvLinkDLLWindow.DbConvertMsgType = clsDbCreate.eDbConvertMsgType.None;
                 JvLinkDLLWindow.ShowDialog();
                 dbConvertFlag = JvLinkDLLWindow.DownLoadExecuteResult;
 
@@ -345,9 +344,9 @@ namespace AnalyzeUma
                 {
                     switch (Common.AppUma.BriraRenErrStatus)
                     {
-                        case BriraRen.BriraRen.ERR_STATUS.ERR_STATUS_NORMAL:
+                        case BriraRen.BriraRen.ERR_STATUS.NO_ERR:
                             break;
-                        case BriraRen.BriraRen.ERR_STATUS.ERR_STATUS_NO_DATA:
+                        case BriraRen.BriraRen.ERR_STATUS.ERR_DATA_NOT_FOUND:
                             Common.LM.MsgBox("お気に入りデータはありません。", MessageBoxImage.Asterisk, MessageBoxButton.OK, "情報");
                             break;
                         default:

@@ -642,8 +642,8 @@ namespace AnalyzeUma
 										Common.AppUma.FO_SEARCHCONDITIONSDataWrite( _fo_param );
 										switch( Common.AppUma.BriraRenErrStatus )
 										{
-											case BriraRen.BriraRen.ERR_STATUS.ERR_NONE:
-											case BriraRen.BriraRen.ERR_STATUS.ERR_SELECT_NODATA:
+											case BriraRen.BriraRen.ERR_STATUS.NO_ERR:
+											case BriraRen.BriraRen.ERR_STATUS.ERR_DATA_NOT_FOUND:
 												break;
 											default:
 												if( !Common.AppUma.BriraRenErrString.Trim().Equals("") )

@@ -369,8 +369,8 @@ namespace AnalyzeUma
                 {
                     switch (Common.AppUma.BriraRenErrStatus)
                     {
-                        case BriraRen.BriraRen.ERR_STATUS.MATCH_DATA_NONE:
-                        case BriraRen.BriraRen.ERR_STATUS.DB_CONNECT_ERROR:
+                        case BriraRen.BriraRen.ERR_STATUS.ERR_DATA_NOT_FOUND:
+                        case BriraRen.BriraRen.ERR_STATUS.NO_ERR:
                             break;
                         default:
                             if (!Common.AppUma.BriraRenErrString.Trim().Equals(""))

@@ -1,5 +1,5 @@
 using BriraRen;
-using JVData_Struct;
+using static JvLinkConnect.JVLink_Stluct;
 using System;
 using System.Collections.Generic;
 using System.Linq;
@@ -483,8 +483,8 @@ namespace AnalyzeUma
                 {
                     switch(Common.AppJRAVAN.BriraRenErrStatus)
                     {
-                        case BriraRen.BriraRen.ERR_STATUS.OK:
-                        case BriraRen.BriraRen.ERR_STATUS.NODATA:
+                        case BriraRen.BriraRen.ERR_STATUS.NO_ERR:
+                        case BriraRen.BriraRen.ERR_STATUS.ERR_DATA_NOT_FOUND:
                             break;
                         default:
                             if(!Common.AppJRAVAN.BriraRenErrString.Trim().Equals(""))

@@ -8,9 +8,7 @@ using System.Windows.Input;
 
 using BriraRen;          //ローカルＤＢクラスライブラリ
 using GalnoLio;
-using AMSPrint;       //印刷ＳＤＫ
-using AMSCom;         //AMS共通
-using JRAVAN_ClassLibrary;
+using JVData_Struct = JvLinkConnect.JVLink_Stluct;
  
 namespace AnalyzeUma
 {
@@ -593,8 +591,8 @@ namespace AnalyzeUma
                 Common.AppUma.FO_SEARCHCONDITIONSDataWrite(_fo_param);
                 switch (Common.AppUma.BriraRenErrStatus)
                 {
-                    case BriraRen.BriraRen.ERR_STATUS.ERR_STATUS_SUCCESS:
-                    case BriraRen.BriraRen.ERR_STATUS.ERR_STATUS_WORNING_DEF:
+                    case BriraRen.BriraRen.ERR_STATUS.NO_ERR:
+                    case BriraRen.BriraRen.ERR_STATUS.ERR_DATA_NOT_FOUND:
                         Common.Operation.OperatonButtonShow();
                         break;
                     default:
@@ -903,8 +901,8 @@ namespace AnalyzeUma
                         AnalyzeUmaAppTable.APP_FO_SEARCHCONDITIONS[] ary_FO_SEARCHCONDITIONS = Common.AppUma.GetFO_SEARCHCONDITIONSData(Common.CStrEx((int)_MenuKbn, true), _OperationKeyNo == "" ? FavoriteKeyNo : OperationKeyNo);
                         switch (Common.AppUma.BriraRenErrStatus)
                         {
-                            case BriraRen.BriraRen.ERR_STATUS.ERR_STATUS_SUCCESS:
-                            case BriraRen.BriraRen.ERR_STATUS.ERR_STATUS_WORNING_DEF:
+                            case BriraRen.BriraRen.ERR_STATUS.NO_ERR:
+                            case BriraRen.BriraRen.ERR_STATUS.ERR_DATA_NOT_FOUND:
                                 break;
                             default:
                                 if (!Common.AppUma.BriraRenErrString.Trim().Equals(""))
@@ -984,7 +982,7 @@ namespace AnalyzeUma
                     {
                         case Common.AnalyzeTarget.Racehorse:
                             List<JVData_Struct.JV_UM_UMA> UmaData = null;
-                            if (Common.AppJRAVAN.GfnGetJvUmaData(BriraRen.BriraRen.READMODE.READ_MODE_KEY_SEEK, _Target.Trim(), ref UmaData))
+                            if (Common.AppJRAVAN.GfnGetJvUmaData(BriraRen.BriraRen.READMODE.READ_FIRST, _Target.Trim(), ref UmaData))
                             {
 
                                 txtTargetName.Text = UmaData[0].Bamei.Trim();
@@ -997,7 +995,7 @@ namespace AnalyzeUma
                             break;
                         case Common.AnalyzeTarget.Jockey:
                             List<JVData_Struct.JV_KS_KISYU> KisyuData = null;
-                            if (Common.AppJRAVAN.GfnGetJvKisyuData(BriraRen.BriraRen.READMODE.READ_MODE_KEY_SEEK, _Target.Trim(), ref KisyuData))
+                            if (Common.AppJRAVAN.GfnGetJvKisyuData(BriraRen.BriraRen.READMODE.READ_FIRST, _Target.Trim(), ref KisyuData))
                             {
 
                                 txtTargetName.Text = KisyuData[0].KisyuName.Trim();
@@ -1010,7 +1008,7 @@ namespace AnalyzeUma
                             break;
                         case Common.AnalyzeTarget.Trainer:
                             List<JVData_Struct.JV_CH_CHOKYOSI> ChokyosiData = null;
-                            if (Common.AppJRAVAN.GfnGetJvChokyoshiData(BriraRen.BriraRen.READMODE.READ_MODE_KEY_SEEK, _Target.Trim(), ref ChokyosiData))
+                            if (Common.AppJRAVAN.GfnGetJvChokyoshiData(BriraRen.BriraRen.READMODE.READ_FIRST, _Target.Trim(), ref ChokyosiData))
                             {
 
                                 txtTargetName.Text = ChokyosiData[0].ChokyosiName.Trim();
