@@ -1926,8 +1926,8 @@ Partial Public Class AmsPrint
                                     ' ColHeaderData, with one row per list column.
                                     mLintTop = MfnCInt(mLstcItem.TopPoint) + e.MarginBounds.Top + (intRowBlockHeight * intMatrixCntY)
                                     mLintBottom = MfnCInt(mLstcItem.BottomPoint) + e.MarginBounds.Top + (intRowBlockHeight * intMatrixCntY)
-                                    mLintLeft = MfnCInt(mLstcItem.LeftPoint) + e.MarginBounds.Left + (intColBlockWidth * intMatrixCntX) + mLintWidthDiff
-                                    mLintRight = MfnCInt(mLstcItem.RightPoint) + e.MarginBounds.Left + (intColBlockWidth * intMatrixCntX) + mLintWidthDiff
+                                    mLintLeft = MfnCInt(mLstcItem.LeftPoint) + e.MarginBounds.Left + (intColBlockWidth * intMatrixCntX) + intXHeader + mLintWidthDiff
+                                    mLintRight = MfnCInt(mLstcItem.RightPoint) + e.MarginBounds.Left + (intColBlockWidth * intMatrixCntX) + intXHeader + mLintWidthDiff
 
                                     intRowBlockWidth = -1
                                     '一覧データが存在する場合
@@ -1998,8 +1998,8 @@ Partial Public Class AmsPrint
 
                                     mLintTop = MfnCInt(mLstcItem.TopPoint) + e.MarginBounds.Top + (intRowBlockHeight * intMatrixCntY) + intYHeader
                                     mLintBottom = MfnCInt(mLstcItem.BottomPoint) + e.MarginBounds.Top + (intRowBlockHeight * intMatrixCntY) + intYHeader
-                                    mLintLeft = MfnCInt(mLstcItem.LeftPoint) + e.MarginBounds.Left + (intColBlockWidth * intMatrixCntX) + intX + mLintWidthDiff
-                                    mLintRight = MfnCInt(mLstcItem.RightPoint) + e.MarginBounds.Left + (intColBlockWidth * intMatrixCntX) + intX + mLintWidthDiff
+                                    mLintLeft = MfnCInt(mLstcItem.LeftPoint) + e.MarginBounds.Left + (intColBlockWidth * intMatrixCntX) + mLintWidthDiff
+                                    mLintRight = MfnCInt(mLstcItem.RightPoint) + e.MarginBounds.Left + (intColBlockWidth * intMatrixCntX) + mLintWidthDiff
 
                                     intRowBlockWidth = -1
                                     '一覧データが存在する場合

@@ -1,0 +1,115 @@
+Imports System.Drawing
+Imports System.IO
+Imports Xunit
+
+Public Class AmsPrintTest
+    <Fact>
+    Public Sub FixedReportGoesToOnePngWithEachItemInItsPlace()
+        Dim p = NewPrint(Page(0),
+            Item("03", "txtTitle", 127, 127, 1016, 254),
+            Item("05", "lblPlain", 127, 254, 1016, 381, text:="Label"),
+            Item("06", "datDay", 127, 381, 1016, 508, format:=1),
+            Item("05", "lblDay", 1143, 381, 2032, 508, text:="2024/05/06"),
+            Item("07", "numSum", 127, 508, 1016, 635, format:=1),
+            Item("05", "lblSum", 1143, 508, 2032, 635, text:="1,234,567"),
+            Item("01", "linRule", 127, 762, 2032, 762, lineBold:=3),
+            Item("02", "rctBox", 127, 889, 1016, 1143, lineBold:=2, fill:=1),
+            Item("04", "picLogo", 1143, 889, 2032, 1143),
+            Item("08", "pagNow", 127, 1270, 508, 1397),
+            Item("09", "pagAll", 127, 1397, 508, 1524),
+            Item("05", "lblOne", 1143, 1270, 1524, 1397, text:="1"))
+        p.PrintData = Table({"Item", "Value"}, {"txtTitle", "Title"}, {"datDay", "20240506"}, {"numSum", "1234567"})
+        Dim green As New Bitmap(20, 20)
+        Using g = Graphics.FromImage(green)
+            g.Clear(Color.Lime)
+        End Using
+        p.BitmapData = {New AmsPrint.AmsBitmapFile With {.ItemName = "picLogo", .BitmapImage = green}}
+
+        Dim files As String() = p.PrintOut()
+
+        Assert.Equal(AmsPrint.AmsPrint.ERR_STATUS.NO_ERR, p.ErrCode)
+        Dim pg As Bitmap = Pages(files, 1)(0)
+        Assert.Matches("Report\d{17}001\.png$", files(0))
+        Assert.NotEqual("", Ink(pg, 127, 127, 1016, 254))
+        Assert.NotEqual("", Ink(pg, 127, 254, 1016, 381))
+        Assert.Equal(Ink(pg, 1143, 381, 2032, 508), Ink(pg, 127, 381, 1016, 508))
+        Assert.Equal(Ink(pg, 1143, 508, 2032, 635), Ink(pg, 127, 508, 1016, 635))
+        Assert.NotEqual("", Ink(pg, 127, 740, 2032, 784))
+        Assert.Equal(Color.FromArgb(255, 0, 0, 255), pg.GetPixel(CInt(500 / 254 * 96), CInt(1000 / 254 * 96)))
+        Assert.Equal(Color.FromArgb(255, 0, 255, 0), pg.GetPixel(CInt(1500 / 254 * 96), CInt(1000 / 254 * 96)))
+        Assert.Equal(Ink(pg, 1143, 1270, 1524, 1397), Ink(pg, 127, 1270, 508, 1397))
+        Assert.Equal(Ink(pg, 1143, 1270, 1524, 1397), Ink(pg, 127, 1397, 508, 1524))
+        Assert.Equal("", Ink(pg, 0, 1651, 2101, 2969))
+    End Sub
+
+    <Fact>
+    Public Sub VerticalListRunsOverThreePagesWithHeadersAndPageNumbers()
+        Dim p = NewPrint(Page(1, maxRow:=10),
+            Item("05", "lblHead", 127, 127, 1016, 254, text:="Name"),
+            Item("03", "txtName", 127, 254, 1016, 381, field:="Name", repeat:=1),
+            Item("08", "pagNow", 127, 2667, 508, 2794),
+            Item("09", "pagAll", 635, 2667, 1016, 2794),
+            Item("05", "lblThree", 1143, 2667, 1524, 2794, text:="3"),
+            Item("05", "lblRow10", 1143, 127, 2032, 254, text:="R10"))
+        p.PrintListData = Table({"Name"}, Enumerable.Range(0, 25).Select(Function(i) {"R" & i}).ToArray())
+
+        Dim pg As Bitmap() = Pages(p.PrintOut(), 3)
+
+        Dim three As String = Ink(pg(0), 1143, 2667, 1524, 2794)
+        For i As Integer = 0 To 2
+            Assert.Equal(Ink(pg(0), 127, 127, 1016, 254), Ink(pg(i), 127, 127, 1016, 254))
+            Assert.Equal(three, Ink(pg(i), 635, 2667, 1016, 2794))
+            Assert.Equal(i = 2, three = Ink(pg(i), 127, 2667, 508, 2794))
+        Next
+        Assert.Equal(Ink(pg(0), 1143, 127, 2032, 254), Ink(pg(1), 127, 254, 1016, 381))
+        Assert.NotEqual("", Ink(pg(2), 127, 254 + 127 * 4, 1016, 381 + 127 * 4))
+        Assert.Equal("", Ink(pg(2), 127, 254 + 127 * 5, 1016, 381 + 127 * 5))
+    End Sub
+
+    <Fact>
+    Public Sub HorizontalListLaysRowsOutAsColumnBlocksOverPages()
+        Dim p = NewPrint(Page(2, maxRow:=3),
+            Item("05", "lblHead", 127, 127, 381, 254, text:="Name"),
+            Item("03", "txtName", 127, 254, 381, 381, field:="Name", repeat:=1),
+            Item("05", "lblRow6", 127, 508, 381, 635, text:="R6"))
+        p.PrintListData = Table({"Name"}, Enumerable.Range(0, 7).Select(Function(i) {"R" & i}).ToArray())
+
+        Dim pg As Bitmap() = Pages(p.PrintOut(), 3)
+
+        For k As Integer = 0 To 2
+            Assert.NotEqual("", Ink(pg(0), 127 + 254 * k, 254, 381 + 254 * k, 381))
+            Assert.Equal(Ink(pg(0), 127, 127, 381, 254), Ink(pg(k), 127, 127, 381, 254))
+        Next
+        Assert.Equal(Ink(pg(0), 127, 508, 381, 635), Ink(pg(2), 127, 254, 381, 381))
+        Assert.Equal("", Ink(pg(2), 381, 254, 635, 381))
+    End Sub
+
+    <Theory>
+    <InlineData(0)>
+    <InlineData(1)>
+    Public Sub MatrixWithHeadersBreaksToASecondPageAtThePageWidth(order As Integer)
+        Dim p = NewPrint(Page(3, colHeader:=1, rowHeader:=1, order:=order),
+            Item("05", "lblCell", 127, 2540, 508, 2667, text:="r1c0"),
+            Item("05", "lblCol", 635, 2540, 1016, 2667, text:="C1"),
+            Item("05", "lblRow", 1143, 2540, 1524, 2667, text:="H2"),
+            Item("05", "lblX", 1651, 2540, 2032, 2667, text:="X"),
+            Item("05", "lblLast", 127, 2667, 508, 2794, text:="r2c5"),
+            Item("03", "txtCell", 127, 254, 508, 381, text:="X", repeat:=1))
+        p.PrintListData = Table(Enumerable.Range(0, 6).Select(Function(j) "c" & j).ToArray(),
+                                Enumerable.Range(0, 3).Select(Function(i) Enumerable.Range(0, 6).Select(Function(j) "r" & i & "c" & j).ToArray()).ToArray())
+        p.ColHeaderData = Table({"Text"}, Enumerable.Range(0, 6).Select(Function(j) {"C" & j}).ToArray())
+        p.RowHeaderData = Table({"Text"}, Enumerable.Range(0, 3).Select(Function(i) {"H" & i}).ToArray())
+
+        Dim pg As Bitmap() = Pages(p.PrintOut(), 2)
+
+        Dim cell = Function(b As Bitmap, row As Integer, col As Integer) Ink(b, 127 + 381 * col, 254 + 127 * row, 508 + 381 * col, 381 + 127 * row)
+        Assert.Equal(Ink(pg(0), 1651, 2540, 2032, 2667), cell(pg(0), 0, 0))
+        Assert.Equal(Ink(pg(0), 1651, 2540, 2032, 2667), cell(pg(1), 0, 0))
+        Assert.Equal(Ink(pg(0), 635, 2540, 1016, 2667), cell(pg(0), 0, 2))
+        Assert.Equal(Ink(pg(0), 1143, 2540, 1524, 2667), cell(pg(0), 3, 0))
+        Assert.Equal(Ink(pg(0), 127, 2540, 508, 2667), cell(pg(0), 2, 1))
+        Assert.NotEqual("", cell(pg(0), 3, 4))
+        Assert.Equal(Ink(pg(0), 127, 2667, 508, 2794), cell(pg(1), 3, 2))
+        Assert.Equal("", cell(pg(1), 1, 3))
+    End Sub
+End Class
