@@ -3,7 +3,7 @@
 Module Program
     Function Main(args As String()) As Integer
         If args.Length = 0 Then
-            Console.Error.WriteLine("usage: Example COMMAND [ARGS]   (commands: log, controls, codes, db)")
+            Console.Error.WriteLine("usage: Example COMMAND [ARGS]   (commands: log, controls, codes, db, print)")
             Return 2
         End If
         Dim rest() As String = args.Skip(1).ToArray()
@@ -12,6 +12,7 @@ Module Program
             Case "controls" : Return CmdControls.Run(rest)
             Case "codes" : Return CmdCodes.Run(rest)
             Case "db" : Return CmdDb.Run(rest)
+            Case "print" : Return CmdPrint.Run(rest)
         End Select
         Console.Error.WriteLine("unknown command: " & args(0))
         Return 2
