@@ -112,4 +112,60 @@ Public Class AmsPrintTest
         Assert.Equal(Ink(pg(0), 127, 2667, 508, 2794), cell(pg(1), 3, 2))
         Assert.Equal("", cell(pg(1), 1, 3))
     End Sub
+
+    <Fact>
+    Public Sub ColourAndFontSizeTablesOverrideTheLayout()
+        Dim p = NewPrint(Page(0),
+            Item("05", "lblRed", 127, 127, 1016, 254, text:="Red"),
+            Item("05", "lblBig", 127, 254, 1016, 508, text:="Big"),
+            Item("05", "lblSmall", 1143, 254, 2032, 508, text:="Big"),
+            Item("01", "linRule", 127, 635, 2032, 635, lineBold:=3),
+            Item("02", "rctBox", 127, 762, 1016, 1016, fill:=1))
+        p.FontColorData = Table({"Item", "Value"}, {"lblRed", "255255000000"})
+        p.FontSizeData = Table({"Item", "Value"}, {"lblBig", "0000002000"})
+        p.LineColorData = Table({"Item", "Value"}, {"linRule", "255255000000"})
+        p.FillColorData = Table({"Item", "Value"}, {"rctBox", "255000255000"})
+
+        Dim pg As Bitmap = Pages(p.PrintOut(), 1)(0)
+
+        Dim reds = Function(top As Integer, bottom As Integer) Enumerable.Range(48, 700).Count(
+            Function(x) Enumerable.Range(CInt(top / 254 * 96), CInt((bottom - top) / 254 * 96)).Any(
+                Function(y) pg.GetPixel(x, y).R > 200 AndAlso pg.GetPixel(x, y).G < 100))
+        Assert.True(reds(127, 254) > 10)
+        Assert.True(reds(600, 670) > 600)
+        Assert.Equal(Color.FromArgb(255, 0, 255, 0), pg.GetPixel(200, 330))
+        Dim big As String() = Ink(pg, 127, 254, 1016, 508).Split(CChar(vbLf))
+        Dim small As String() = Ink(pg, 1143, 254, 2032, 508).Split(CChar(vbLf))
+        Assert.True(big.Length > small.Length * 1.5 AndAlso big(0).Length > small(0).Length * 1.5)
+    End Sub
+
+    <Theory>
+    <InlineData(AmsPrint.AmsPrint.ERR_STATUS.ERR_PRINTPAGEINFO, "no page")>
+    <InlineData(AmsPrint.AmsPrint.ERR_STATUS.ERR_PRINTPAGEINFO, "no such paper")>
+    <InlineData(AmsPrint.AmsPrint.ERR_STATUS.ERR_PRINTITEMINFO, "no items")>
+    <InlineData(AmsPrint.AmsPrint.ERR_STATUS.ERR_DATATABLE_COLUMNS_COUNT, "one column")>
+    <InlineData(AmsPrint.AmsPrint.ERR_STATUS.ERR_PRINTITEM_DUPLICATION, "same item twice")>
+    <InlineData(AmsPrint.AmsPrint.ERR_STATUS.ERR_NO_SET_SAVE_DIRECTORY, "no folder")>
+    <InlineData(AmsPrint.AmsPrint.ERR_STATUS.ERR_OVER_FROZEN_ROW, "all rows frozen")>
+    Public Sub MissingLayoutOrDataGivesItsErrorAndNoFiles(expected As AmsPrint.AmsPrint.ERR_STATUS, fault As String)
+        Dim p = NewPrint(Page(If(fault = "all rows frozen", 1, 0), height:=If(fault = "no such paper", 1000, 2969)),
+                         Item("05", "lblA", 127, 127, 1016, 254, text:="A"))
+        Dim dir As String = Path.Combine(Path.GetTempPath(), "amsprint-" & Guid.NewGuid.ToString("N"))
+        Directory.CreateDirectory(dir)
+        p.SaveDirectoryName = If(fault = "no folder", "", dir & Path.DirectorySeparatorChar)
+        Select Case fault
+            Case "no page" : p.PrintFormatPageInfo = ""
+            Case "no items" : p.PrintFormatItemInfo = Nothing
+            Case "one column" : p.PrintData = Table({"Item"}, {"lblA"})
+            Case "same item twice" : p.PrintData = Table({"Item", "Value"}, {"lblA", "1"}, {" lblA", "2"})
+            Case "all rows frozen"
+                p.PrintListData = Table({"Name"}, {"R0"}, {"R1"})
+                p.FrozenRowCnt = 2
+        End Select
+
+        Assert.Null(p.PrintOut())
+        Assert.Equal(expected, p.ErrCode)
+        Assert.NotEqual("", p.ErrMessage)
+        Assert.Empty(Directory.GetFiles(dir))
+    End Sub
 End Class
