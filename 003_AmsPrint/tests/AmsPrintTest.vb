@@ -67,6 +67,34 @@ Public Class AmsPrintTest
     End Sub
 
     <Fact>
+    Public Sub VerticalListWithoutRowLimitBreaksWhereRowsLeaveThePage()
+        Dim p = NewPrint(Page(1),
+            Item("03", "txtName", 127, 381, 1016, 508, field:="Name", repeat:=1, lineBold:=1))
+        p.PrintListData = Table({"Name"}, Enumerable.Range(0, 30).Select(Function(i) {"R" & i}).ToArray())
+
+        Dim pg As Bitmap() = Pages(p.PrintOut(), 2)
+
+        Assert.NotEqual("", Ink(pg(0), 127, 381 + 127 * 19, 1016, 508 + 127 * 19))
+        Assert.Equal("", Ink(pg(0), 0, 508 + 127 * 19 + 10, 2101, 2969))
+        Assert.NotEqual("", Ink(pg(1), 127, 381 + 127 * 9, 1016, 508 + 127 * 9))
+        Assert.Equal("", Ink(pg(1), 0, 508 + 127 * 9 + 10, 2101, 2969))
+    End Sub
+
+    <Fact>
+    Public Sub AutoCrlfWrapsTextInsideItsBox()
+        Dim p = NewPrint(Page(0),
+            Item("05", "lblWrap", 127, 127, 508, 508, text:="ABCDEFGHIJKLMNOPQRSTUVWXYZ", autoCrlf:=1),
+            Item("05", "lblCut", 1143, 127, 1524, 508, text:="ABCDEFGHIJKLMNOPQRSTUVWXYZ"))
+
+        Dim pg As Bitmap = Pages(p.PrintOut(), 1)(0)
+
+        Dim wrapped As String() = Ink(pg, 127, 127, 508, 508).Split(CChar(vbLf))
+        Dim cut As String() = Ink(pg, 1143, 127, 1524, 508).Split(CChar(vbLf))
+        Assert.True(wrapped.Length > cut.Length * 1.8)
+        Assert.Equal(cut(0).Substring(0, 20), wrapped(0).Substring(0, 20))
+    End Sub
+
+    <Fact>
     Public Sub HorizontalListLaysRowsOutAsColumnBlocksOverPages()
         Dim p = NewPrint(Page(2, maxRow:=3),
             Item("05", "lblHead", 127, 127, 381, 254, text:="Name"),
@@ -150,9 +178,7 @@ Public Class AmsPrintTest
     Public Sub MissingLayoutOrDataGivesItsErrorAndNoFiles(expected As AmsPrint.AmsPrint.ERR_STATUS, fault As String)
         Dim p = NewPrint(Page(If(fault = "all rows frozen", 1, 0), height:=If(fault = "no such paper", 1000, 2969)),
                          Item("05", "lblA", 127, 127, 1016, 254, text:="A"))
-        Dim dir As String = Path.Combine(Path.GetTempPath(), "amsprint-" & Guid.NewGuid.ToString("N"))
-        Directory.CreateDirectory(dir)
-        p.SaveDirectoryName = If(fault = "no folder", "", dir & Path.DirectorySeparatorChar)
+        If fault = "no folder" Then p.SaveDirectoryName = ""
         Select Case fault
             Case "no page" : p.PrintFormatPageInfo = ""
             Case "no items" : p.PrintFormatItemInfo = Nothing
@@ -166,6 +192,7 @@ Public Class AmsPrintTest
         Assert.Null(p.PrintOut())
         Assert.Equal(expected, p.ErrCode)
         Assert.NotEqual("", p.ErrMessage)
-        Assert.Empty(Directory.GetFiles(dir))
+        Assert.Empty(Directory.GetFiles(Dir))
+        Directory.Delete(Dir)
     End Sub
 End Class

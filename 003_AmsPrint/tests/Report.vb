@@ -13,11 +13,11 @@ Module Report
     Public Function Item(id As String, name As String, left As Integer, top As Integer, right As Integer, bottom As Integer,
                          Optional text As String = "", Optional field As String = "", Optional repeat As Integer = 0,
                          Optional lineBold As Integer = 0, Optional fill As Integer = 0, Optional format As Integer = 0,
-                         Optional fontSize As Integer = 1000) As String
+                         Optional fontSize As Integer = 1000, Optional autoCrlf As Integer = 0) As String
         Dim n = Function(v As Integer) v.ToString.PadLeft(10)
         Return id & name.PadRight(50) & "255000000000" & n(0) & n(0) & "DejaVu Sans".PadRight(30) & n(fontSize) & n(0) &
                "255000000000" & n(0) & n(lineBold) & n(left) & n(top) & n(right) & n(bottom) & n(format) & n(fill) &
-               "255000000255" & n(0) & text.PadRight(30) & n(0) & field.PadRight(30) & n(repeat) & n(0)
+               "255000000255" & n(0) & text.PadRight(30) & n(autoCrlf) & field.PadRight(30) & n(repeat) & n(0)
     End Function
 
     Public Function Table(columns As String(), ParamArray rows As String()()) As DataTable
@@ -31,27 +31,32 @@ Module Report
         Return dt
     End Function
 
+    ''' <summary>The save folder of the last NewPrint.</summary>
+    Public Dir As String
+
     Public Function NewPrint(page As String, ParamArray items As String()) As AmsPrint.AmsPrint
-        Dim dir As String = Path.Combine(Path.GetTempPath(), "amsprint-" & Guid.NewGuid.ToString("N"))
-        Directory.CreateDirectory(dir)
+        Dir = Path.Combine(Path.GetTempPath(), "amsprint-" & Guid.NewGuid.ToString("N"))
+        Directory.CreateDirectory(Dir)
         Dim p As New AmsPrint.AmsPrint
         p.DocumentName = "Report"
-        p.SaveDirectoryName = dir & Path.DirectorySeparatorChar
+        p.SaveDirectoryName = Dir & Path.DirectorySeparatorChar
         p.PrintFormatPageInfo = page
         p.PrintFormatItemInfo = items
         Return p
     End Function
 
-    ''' <summary>Reads the written pages, and checks that they are all that the folder holds.</summary>
+    ''' <summary>Reads the written pages, checks that they are all that the folder holds, and removes it.</summary>
     Public Function Pages(files As String(), count As Integer) As Bitmap()
         Assert.NotNull(files)
         Assert.Equal(count, files.Length)
         Assert.Equal(count, Directory.GetFiles(Path.GetDirectoryName(files(0))).Length)
-        Return files.Select(Function(f)
-                                Using b As New Bitmap(f)
-                                    Return New Bitmap(b)
-                                End Using
-                            End Function).ToArray()
+        Dim read As Bitmap() = files.Select(Function(f)
+                                                Using b As New Bitmap(f)
+                                                    Return New Bitmap(b)
+                                                End Using
+                                            End Function).ToArray()
+        Directory.Delete(Path.GetDirectoryName(files(0)), True)
+        Return read
     End Function
 
     ''' <summary>The dark pixels of a layout box, cropped to their bounds, one text row a pixel row.</summary>
