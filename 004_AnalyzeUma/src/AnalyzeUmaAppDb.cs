@@ -85,10 +85,7 @@ namespace AnalyzeUma
                         //ｽﾌﾟﾗｯｼｭｳｨﾝﾄﾞｳを強制的に閉じる
                         Common.SplashWindowForceCloseFlg = true;
 
-                        Common.LM.MsgBox("アプリ名が一致しません。"
-                            , MessageBoxImage.Error
-                            , MessageBoxButton.OK
-                            , "エラー");
+                        MsgAppNameMismatch();
 
                         //ｴﾗｰ終了
                         return false;
@@ -98,10 +95,7 @@ namespace AnalyzeUma
                             //ｽﾌﾟﾗｯｼｭｳｨﾝﾄﾞｳを表示
                             Common.SplashWindowVisibilityFlg = true;
 
-                            Common.LM.MsgBox("分析ＵＭＡデータファイル形式を最新版に変換します。"
-                                , MessageBoxImage.Information
-                                , MessageBoxButton.OK
-                                , "情報");
+                            MsgDbConvert();
 
                             //ｽﾌﾟﾗｯｼｭｳｨﾝﾄﾞｳを非表示
                             Common.SplashWindowVisibilityFlg = false;
@@ -118,10 +112,7 @@ namespace AnalyzeUma
                                     //ｴﾗｰﾛｸﾞ出力
                                     Common.LM.ErrLog(briraRenApp.ErrMessage);
                                 }
-                                Common.LM.MsgBox("分析ＵＭＡデータベースのコンバートに失敗しました。"
-                                    , MessageBoxImage.Error
-                                    , MessageBoxButton.OK
-                                    , "エラー");
+                                MsgDbConvertError();
 
                                 //ｴﾗｰ終了
                                 return false;
@@ -144,10 +135,7 @@ namespace AnalyzeUma
                                 //ｽﾌﾟﾗｯｼｭｳｨﾝﾄﾞｳを強制的に閉じる
                                 Common.SplashWindowForceCloseFlg = true;
 
-                                Common.LM.MsgBox("分析ＵＭＡデータベースの作成に失敗しました。"
-                                    , MessageBoxImage.Error
-                                    , MessageBoxButton.OK
-                                    , "エラー");
+                                MsgDbCreateError();
 
                                 //ｴﾗｰ終了
                                 return false;
@@ -161,10 +149,7 @@ namespace AnalyzeUma
                             //ﾃﾞｰﾀﾍﾞｰｽ情報の取得エラー
                             //ｴﾗｰﾛｸﾞ出力
                             Common.LM.ErrLog(briraRenApp.ErrMessage);
-                            Common.LM.MsgBox(briraRenApp.ErrMessage
-                                , MessageBoxImage.Error
-                                , MessageBoxButton.OK
-                                , "エラー");
+                            MsgDbInfoError();
 
                             //ｴﾗｰ終了
                             return false;
@@ -177,10 +162,7 @@ namespace AnalyzeUma
                     //ｽﾌﾟﾗｯｼｭｳｨﾝﾄﾞｳを強制的に閉じる
                     Common.SplashWindowForceCloseFlg = true;
 
-                    Common.LM.MsgBox("分析ＵＭＡデータベースのテーブル作成に失敗しました。"
-                        , MessageBoxImage.Error
-                        , MessageBoxButton.OK
-                        , "エラー");
+                    MsgTableCreateError();
 
                     //ｴﾗｰ終了
                     return false;
@@ -194,6 +176,60 @@ namespace AnalyzeUma
             }
         }
 
+
+        //画面表示（WPF）
+        private void MsgAppNameMismatch()
+        {
+            Common.LM.MsgBox("アプリ名が一致しません。"
+                            , MessageBoxImage.Error
+                            , MessageBoxButton.OK
+                            , "エラー");
+        }
+
+        //画面表示（WPF）
+        private void MsgDbConvert()
+        {
+            Common.LM.MsgBox("分析ＵＭＡデータファイル形式を最新版に変換します。"
+                                , MessageBoxImage.Information
+                                , MessageBoxButton.OK
+                                , "情報");
+        }
+
+        //画面表示（WPF）
+        private void MsgDbConvertError()
+        {
+            Common.LM.MsgBox("分析ＵＭＡデータベースのコンバートに失敗しました。"
+                                    , MessageBoxImage.Error
+                                    , MessageBoxButton.OK
+                                    , "エラー");
+        }
+
+        //画面表示（WPF）
+        private void MsgDbCreateError()
+        {
+            Common.LM.MsgBox("分析ＵＭＡデータベースの作成に失敗しました。"
+                                    , MessageBoxImage.Error
+                                    , MessageBoxButton.OK
+                                    , "エラー");
+        }
+
+        //画面表示（WPF）
+        private void MsgDbInfoError()
+        {
+            Common.LM.MsgBox(briraRenApp.ErrMessage
+                                , MessageBoxImage.Error
+                                , MessageBoxButton.OK
+                                , "エラー");
+        }
+
+        //画面表示（WPF）
+        private void MsgTableCreateError()
+        {
+            Common.LM.MsgBox("分析ＵＭＡデータベースのテーブル作成に失敗しました。"
+                        , MessageBoxImage.Error
+                        , MessageBoxButton.OK
+                        , "エラー");
+        }
 
         /// <summary>
         /// 分析ＵＭＡデータベース削除
@@ -583,7 +619,7 @@ namespace AnalyzeUma
                                                       (ushort)0,
                                                       stcIndex.stcIndexInfo,
                                                       ref wkvntData,
-                                                      BriraRen.BriraRen.COMPPARE.COMP_LES,
+                                                      BriraRen.BriraRen.COMPPARE.COMP_LEQ,
                                                       BriraRen.BriraRen.READMODE.READ_LAST);
 
                 //最終キー番号の取得
@@ -649,7 +685,7 @@ namespace AnalyzeUma
                                                             (ushort)0,
                                                             stcIndex.stcIndexInfo,
                                                             ref wkvntData,
-                                                            BriraRen.BriraRen.COMPPARE.COMP_GRE,
+                                                            BriraRen.BriraRen.COMPPARE.COMP_GEQ,
                                                             wkOdr);
                     wkOdr = BriraRen.BriraRen.READMODE.READ_NEXT;
 
@@ -740,7 +776,7 @@ namespace AnalyzeUma
                                                             (ushort)0,
                                                             stcIndex.stcIndexInfo,
                                                             ref wkvntData,
-                                                            BriraRen.BriraRen.COMPPARE.COMP_GRE,
+                                                            BriraRen.BriraRen.COMPPARE.COMP_GEQ,
                                                             wkOdr);
 
                     if (blnRes == false)
@@ -874,7 +910,7 @@ namespace AnalyzeUma
                                                             (ushort)0,
                                                             stcIndex.stcIndexInfo,
                                                             ref wkvntData,
-                                                            BriraRen.BriraRen.COMPPARE.COMP_GRE,
+                                                            BriraRen.BriraRen.COMPPARE.COMP_GEQ,
                                                             wkOdr);
 
                     //ﾃﾞｰﾀがなくなったら終了
@@ -960,7 +996,7 @@ namespace AnalyzeUma
                                                                (ushort)0,
                                                                stcIndex.stcIndexInfo,
                                                                ref wkvntData,
-                                                               BriraRen.BriraRen.COMPPARE.COMP_GRE,
+                                                               BriraRen.BriraRen.COMPPARE.COMP_GEQ,
                                                                wkOdr
                                                                );
 
@@ -1150,7 +1186,7 @@ namespace AnalyzeUma
                                                         (ushort)0,
                                                         stcIndex.stcIndexInfo,
                                                         ref wkvntData,
-                                                        BriraRen.BriraRen.COMPPARE.COMP_GRE,
+                                                        BriraRen.BriraRen.COMPPARE.COMP_GEQ,
                                                         wkOdr);
 
                     //ﾃﾞｰﾀがなくなったら終了
@@ -1224,7 +1260,7 @@ namespace AnalyzeUma
                                                         (ushort)0,
                                                         stcIndex.stcIndexInfo,
                                                         ref wkvntData,
-                                                        BriraRen.BriraRen.COMPPARE.COMP_LES,
+                                                        BriraRen.BriraRen.COMPPARE.COMP_LEQ,
                                                         BriraRen.BriraRen.READMODE.READ_LAST);
 
                 //最終キー番号の取得
@@ -1306,7 +1342,7 @@ namespace AnalyzeUma
                                                         (ushort)0,
                                                         stcIndex0.stcIndexInfo,
                                                         ref wkvntData,
-                                                        BriraRen.BriraRen.COMPPARE.COMP_GRE,
+                                                        BriraRen.BriraRen.COMPPARE.COMP_GEQ,
                                                         wkOdr);
 
                     if (blnRes == false)
@@ -1763,7 +1799,7 @@ namespace AnalyzeUma
                                                         (ushort)0,
                                                         stcIndex0.stcIndexInfo,
                                                         ref wkvntData,
-                                                        BriraRen.BriraRen.COMPPARE.COMP_GEQ,
+                                                        BriraRen.BriraRen.COMPPARE.COMP_GRE,
                                                         wkOdr);
 
                     if (blnRes == false)
@@ -1927,7 +1963,7 @@ namespace AnalyzeUma
                                                         (ushort)0,
                                                         stcIndex.stcIndexInfo,
                                                         ref wkvntData,
-                                                        BriraRen.BriraRen.COMPPARE.COMP_GRE,
+                                                        BriraRen.BriraRen.COMPPARE.COMP_GEQ,
                                                         wkOdr);
 
                     //ﾃﾞｰﾀがなくなったら終了
@@ -1992,7 +2028,7 @@ namespace AnalyzeUma
                                                           (ushort)0,
                                                           stcIndex.stcIndexInfo,
                                                           ref wkvntData,
-                                                          BriraRen.BriraRen.COMPPARE.COMP_GRE,
+                                                          BriraRen.BriraRen.COMPPARE.COMP_GEQ,
                                                           wkOdr);
                     wkOdr = BriraRen.BriraRen.READMODE.READ_NEXT;
 

@@ -502,7 +502,7 @@ namespace AnalyzeUma
 
                 while (true)
                 {
-                    blnRetc = briraRenJv.DataSelect("JV_RA_RACE", 0, SelectInfoArray, ref objLineData, BriraRen.BriraRen.COMPPARE.COMP_GRE, readMode);
+                    blnRetc = briraRenJv.DataSelect("JV_RA_RACE", 0, SelectInfoArray, ref objLineData, BriraRen.BriraRen.COMPPARE.COMP_GEQ, readMode);
                     if (!blnRetc)
                     {
                         break;
@@ -592,7 +592,7 @@ namespace AnalyzeUma
 
                 while (true)
                 {
-                    blnRetc = briraRenJv.DataSelect("JV_RA_RACE", 0, SelectInfoArray, ref objLineData, BriraRen.BriraRen.COMPPARE.COMP_GRE, readMode);
+                    blnRetc = briraRenJv.DataSelect("JV_RA_RACE", 0, SelectInfoArray, ref objLineData, BriraRen.BriraRen.COMPPARE.COMP_GEQ, readMode);
                     if (!blnRetc)
                     {
                         break;
@@ -745,7 +745,7 @@ namespace AnalyzeUma
 
                 while (true)
                 {
-                    blnRetc = briraRenJv.DataSelect("JV_SE_RACE_UMA", 0, SelectInfoArray, ref objLineData, BriraRen.BriraRen.COMPPARE.COMP_GRE, readMode);
+                    blnRetc = briraRenJv.DataSelect("JV_SE_RACE_UMA", 0, SelectInfoArray, ref objLineData, BriraRen.BriraRen.COMPPARE.COMP_GEQ, readMode);
                     if (!blnRetc)
                     {
                         break;
@@ -860,7 +860,7 @@ namespace AnalyzeUma
 
                 while (true)
                 {
-                    blnRetc = briraRenJv.DataSelect("JV_SE_RACE_UMA", 1, SelectInfoArray, ref objLineData, BriraRen.BriraRen.COMPPARE.COMP_GRE, readMode);
+                    blnRetc = briraRenJv.DataSelect("JV_SE_RACE_UMA", 1, SelectInfoArray, ref objLineData, BriraRen.BriraRen.COMPPARE.COMP_GEQ, readMode);
                     if (!blnRetc)
                     {
                         break;
@@ -984,7 +984,7 @@ namespace AnalyzeUma
 
                 while (true)
                 {
-                    blnRetc = briraRenJv.DataSelect("JV_SE_RACE_UMA", 2, SelectInfoArray, ref objLineData, BriraRen.BriraRen.COMPPARE.COMP_GRE, readMode);
+                    blnRetc = briraRenJv.DataSelect("JV_SE_RACE_UMA", 2, SelectInfoArray, ref objLineData, BriraRen.BriraRen.COMPPARE.COMP_GEQ, readMode);
                     if (!blnRetc)
                     {
                         break;
@@ -1107,7 +1107,7 @@ namespace AnalyzeUma
 
                 while (true)
                 {
-                    blnRetc = briraRenJv.DataSelect("JV_SE_RACE_UMA", 3, SelectInfoArray, ref objLineData, BriraRen.BriraRen.COMPPARE.COMP_GRE, readMode);
+                    blnRetc = briraRenJv.DataSelect("JV_SE_RACE_UMA", 3, SelectInfoArray, ref objLineData, BriraRen.BriraRen.COMPPARE.COMP_GEQ, readMode);
                     if (!blnRetc)
                     {
                         break;
@@ -1236,7 +1236,7 @@ namespace AnalyzeUma
 
                 while (true)
                 {
-                    blnRetc = briraRenJv.DataSelect("JV_SE_RACE_UMA", 0, SelectInfoArray, ref objLineData, BriraRen.BriraRen.COMPPARE.COMP_GRE, readMode);
+                    blnRetc = briraRenJv.DataSelect("JV_SE_RACE_UMA", 0, SelectInfoArray, ref objLineData, BriraRen.BriraRen.COMPPARE.COMP_GEQ, readMode);
                     if (!blnRetc)
                     {
                         break;
@@ -1568,7 +1568,7 @@ namespace AnalyzeUma
 
                 while (true)
                 {
-                    blnRetc = briraRenJv.DataSelect("JV_SE_RACE_UMA", 0, SelectInfoArray, ref objLineData, BriraRen.BriraRen.COMPPARE.COMP_GRE, readMode);
+                    blnRetc = briraRenJv.DataSelect("JV_SE_RACE_UMA", 0, SelectInfoArray, ref objLineData, BriraRen.BriraRen.COMPPARE.COMP_GEQ, readMode);
                     if (!blnRetc)
                     {
                         break;
@@ -1663,7 +1663,7 @@ namespace AnalyzeUma
 
                 while (true)
                 {
-                    blnRetc = briraRenJv.DataSelect("JV_HR_PAY", 0, SelectInfoArray, ref objLineData, BriraRen.BriraRen.COMPPARE.COMP_GRE, readMode);
+                    blnRetc = briraRenJv.DataSelect("JV_HR_PAY", 0, SelectInfoArray, ref objLineData, BriraRen.BriraRen.COMPPARE.COMP_GEQ, readMode);
                     if (!blnRetc)
                     {
                         break;
@@ -1846,7 +1846,7 @@ namespace AnalyzeUma
 
                 do
                 {
-                    blnRetc = briraRenJv.DataSelect("JV_UM_UMA", IndexId, SelectInfoArray, ref objLineData, BriraRen.BriraRen.COMPPARE.COMP_GRE, amsRead);
+                    blnRetc = briraRenJv.DataSelect("JV_UM_UMA", IndexId, SelectInfoArray, ref objLineData, BriraRen.BriraRen.COMPPARE.COMP_GEQ, amsRead);
                     if (!blnRetc)
                     {
                         break;
@@ -1959,7 +1959,7 @@ namespace AnalyzeUma
 
                 do
                 {
-                    blnRetc = briraRenJv.DataSelect("JV_KS_KISYU", IndexId, SelectInfoArray, ref objLineData, BriraRen.BriraRen.COMPPARE.COMP_GRE, amsRead);
+                    blnRetc = briraRenJv.DataSelect("JV_KS_KISYU", IndexId, SelectInfoArray, ref objLineData, BriraRen.BriraRen.COMPPARE.COMP_GEQ, amsRead);
                     if (!blnRetc)
                     {
                         break;
@@ -2074,7 +2074,7 @@ namespace AnalyzeUma
 
                 do
                 {
-                    blnRetc = briraRenJv.DataSelect("JV_CH_CHOKYOSI", IndexId, SelectInfoArray, ref objLineData, BriraRen.BriraRen.COMPPARE.COMP_GRE, amsRead);
+                    blnRetc = briraRenJv.DataSelect("JV_CH_CHOKYOSI", IndexId, SelectInfoArray, ref objLineData, BriraRen.BriraRen.COMPPARE.COMP_GEQ, amsRead);
                     if (!blnRetc)
                     {
                         break;
@@ -2565,7 +2565,7 @@ namespace AnalyzeUma
 
                 while (true)
                 {
-                    blnRetc = briraRenJv.DataSelect("JV_HR_PAY", 0, SelectInfoArray, ref objLineData, BriraRen.BriraRen.COMPPARE.COMP_GRE, readMode);
+                    blnRetc = briraRenJv.DataSelect("JV_HR_PAY", 0, SelectInfoArray, ref objLineData, BriraRen.BriraRen.COMPPARE.COMP_GEQ, readMode);
                     if (!blnRetc)
                     {
                         break;

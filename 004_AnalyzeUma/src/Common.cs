@@ -15,7 +15,16 @@ namespace AnalyzeUma
         private GalnoLio.GalnoLio OutPutLog = new GalnoLio.GalnoLio();
 
         //表示用オブジェクト
-        private MsgWindow UmaMsg = new MsgWindow();
+        //（WPFの型はプロパティのみが持つ：ログだけの処理はWPFなしで動く）
+        private object UmaMsgWindow;
+        private MsgWindow UmaMsg
+        {
+            get
+            {
+                if (UmaMsgWindow == null) UmaMsgWindow = new MsgWindow();
+                return (MsgWindow)UmaMsgWindow;
+            }
+        }
 
         //エラー表示のオンオフ
         public bool ExceptionMessageShow;
