@@ -90,6 +90,42 @@ Partial Public Class BriraRen
     Public Enum PRIMARY_KEY
         NOT_KEY ' プライマリキーでないフラグ
         PRIMARY_KEY '　プライマリキーであるフラグ
+        ' The callers' other names for the same two flags
+        NON_PRIMARY_KEY = NOT_KEY
+        PK_NONE = NOT_KEY
+        KEY_NOTHING = NOT_KEY
+        UN_PRIMARY = NOT_KEY
+        gADS_KEY_Non = NOT_KEY
+        PRIKEY_NONE = NOT_KEY
+        KEY_OFF = NOT_KEY
+        NONE = NOT_KEY
+        NO = NOT_KEY
+        PKF_NONE = NOT_KEY
+        AMS_NO = NOT_KEY
+        FIELD_NOT_KEY = NOT_KEY
+        PRI_NULL = NOT_KEY
+        PRIMARY_KEY_NO = NOT_KEY
+        MFD = NOT_KEY
+        FALSE_KEY = NOT_KEY
+        no_assign = NOT_KEY
+        PRI_PRIMARY1 = PRIMARY_KEY
+        KEY_ON = PRIMARY_KEY
+        KEY1 = PRIMARY_KEY
+        KEY = PRIMARY_KEY
+        FIELD_PRIMARY_KEY = PRIMARY_KEY
+        AMS_YES = PRIMARY_KEY
+        TRUE_KEY = PRIMARY_KEY
+        YES = PRIMARY_KEY
+        PRIMARY_KEY1_PLUS = PRIMARY_KEY
+        PRIMARY = PRIMARY_KEY
+        PKF_SEARCH = PRIMARY_KEY
+        gADS_KEY_Primary = PRIMARY_KEY
+        CLUSTERD = PRIMARY_KEY
+        PRIMARY_KEY_01 = PRIMARY_KEY
+        FIELD_KEY1 = PRIMARY_KEY
+        PK_SUBKEY1 = PRIMARY_KEY
+        PRIKEY_FIRST = PRIMARY_KEY
+        KEY_EXIST = PRIMARY_KEY
     End Enum
 
     ''' <summary>
