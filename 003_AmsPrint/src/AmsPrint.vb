@@ -1947,7 +1947,7 @@ Partial Public Class AmsPrint
                                     intMatrixCntX = intMatrixCntX + 1
 
                                     'ページを超えて列が増えた場合は終了
-                                    If mblnNewPageYokoFlag Then
+                                    If mblnNewPageYokoFlag OrElse intMatrixCntX > mintMaxPageCol - 1 Then
                                         Exit For
                                     End If
                                 Next
@@ -2062,7 +2062,7 @@ Partial Public Class AmsPrint
                                 If mintNowDataCol + 1 > mdtPrintListData.Columns.Count - 1 Then
                                     'データの列が存在しないため終了
                                     Exit For
-                                ElseIf mintNowDataCol + 1 > mintMaxPageCol - 1 Then
+                                ElseIf intMatrixCntX > mintMaxPageCol - 1 Then
                                     blnBreakYko = True
                                     mblnNewPageYokoFlag = True
                                     Exit For
@@ -2083,7 +2083,7 @@ Partial Public Class AmsPrint
                             If mintNowDataRow + 1 > mdtPrintListData.Rows.Count - 1 Then
                                 'データの行が存在しないため終了
                                 Exit For
-                            ElseIf mintNowDataRow + 1 > mintMaxPageRow - 1 Then
+                            ElseIf intMatrixCntY > mintMaxPageRow - 1 Then
                                 blnBreakTate = True
                                 mblnNewPageTateFlag = True
                                 Exit For
@@ -2192,7 +2192,7 @@ Partial Public Class AmsPrint
                                 If mintNowDataRow + 1 > mdtPrintListData.Rows.Count - 1 Then
                                     'データの行が存在しないため終了
                                     Exit For
-                                ElseIf mintNowDataRow + 1 > mintMaxPageRow - 1 Then
+                                ElseIf intMatrixCntY > mintMaxPageRow - 1 Then
                                     blnBreakTate = True
                                     mblnNewPageTateFlag = True
                                     Exit For
@@ -2209,7 +2209,7 @@ Partial Public Class AmsPrint
                             If mintNowDataCol + 1 > mdtPrintListData.Columns.Count - 1 Then
                                 'データの列が存在しないため終了
                                 Exit For
-                            ElseIf mintNowDataCol + 1 > mintMaxPageCol - 1 Then
+                            ElseIf intMatrixCntX > mintMaxPageCol - 1 Then
                                 blnBreakYko = True
                                 mblnNewPageYokoFlag = True
                                 Exit For

@@ -195,4 +195,30 @@ Public Class AmsPrintTest
         Assert.Empty(Directory.GetFiles(Dir))
         Directory.Delete(Dir)
     End Sub
+
+    <Theory>
+    <InlineData(0, False)>
+    <InlineData(1, False)>
+    <InlineData(0, True)>
+    <InlineData(1, True)>
+    Public Sub MatrixPagesHoldTheRowOrColumnLimitEach(order As Integer, byRow As Boolean)
+        Dim rows As Integer = If(byRow, 5, 3), cols As Integer = If(byRow, 2, 6)
+        Dim p = NewPrint(Page(3, maxRow:=If(byRow, 2, 0), maxCol:=If(byRow, 0, 2), colHeader:=1, rowHeader:=1, order:=order),
+            Item("05", "lblCell", 127, 2540, 508, 2667, text:=If(byRow, "r2c0", "r0c2")),
+            Item("05", "lblHead", 635, 2540, 1016, 2667, text:=If(byRow, "H2", "C2")),
+            Item("03", "txtCell", 127, 254, 508, 381, text:="X", repeat:=1))
+        p.PrintListData = Table(Enumerable.Range(0, cols).Select(Function(j) "c" & j).ToArray(),
+                                Enumerable.Range(0, rows).Select(Function(i) Enumerable.Range(0, cols).Select(Function(j) "r" & i & "c" & j).ToArray()).ToArray())
+        p.ColHeaderData = Table({"Text"}, Enumerable.Range(0, cols).Select(Function(j) {"C" & j}).ToArray())
+        p.RowHeaderData = Table({"Text"}, Enumerable.Range(0, rows).Select(Function(i) {"H" & i}).ToArray())
+
+        Dim pg As Bitmap() = Pages(p.PrintOut(), 3)
+
+        Dim cell = Function(row As Integer, col As Integer) Ink(pg(1), 508 + 381 * col, 381 + 127 * row, 889 + 381 * col, 508 + 127 * row)
+        Assert.Equal(Ink(pg(1), 127, 2540, 508, 2667), cell(0, 0))
+        Assert.Equal(Ink(pg(1), 635, 2540, 1016, 2667), If(byRow, cell(0, -1), cell(-1, 0)))
+        Assert.NotEqual("", cell(1, 1))
+        Assert.Equal("", If(byRow, cell(2, 0), cell(0, 2)))
+        Assert.Equal("", If(byRow, cell(2, -1), cell(-1, 2)))
+    End Sub
 End Class
