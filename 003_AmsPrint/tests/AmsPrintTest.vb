@@ -123,10 +123,7 @@ Public Class AmsPrintTest
             Item("05", "lblX", 1651, 2540, 2032, 2667, text:="X"),
             Item("05", "lblLast", 127, 2667, 508, 2794, text:="r2c5"),
             Item("03", "txtCell", 127, 254, 508, 381, text:="X", repeat:=1))
-        p.PrintListData = Table(Enumerable.Range(0, 6).Select(Function(j) "c" & j).ToArray(),
-                                Enumerable.Range(0, 3).Select(Function(i) Enumerable.Range(0, 6).Select(Function(j) "r" & i & "c" & j).ToArray()).ToArray())
-        p.ColHeaderData = Table({"Text"}, Enumerable.Range(0, 6).Select(Function(j) {"C" & j}).ToArray())
-        p.RowHeaderData = Table({"Text"}, Enumerable.Range(0, 3).Select(Function(i) {"H" & i}).ToArray())
+        SetMatrix(p, 3, 6)
 
         Dim pg As Bitmap() = Pages(p.PrintOut(), 2)
 
@@ -207,10 +204,7 @@ Public Class AmsPrintTest
             Item("05", "lblCell", 127, 2540, 508, 2667, text:=If(byRow, "r2c0", "r0c2")),
             Item("05", "lblHead", 635, 2540, 1016, 2667, text:=If(byRow, "H2", "C2")),
             Item("03", "txtCell", 127, 254, 508, 381, text:="X", repeat:=1))
-        p.PrintListData = Table(Enumerable.Range(0, cols).Select(Function(j) "c" & j).ToArray(),
-                                Enumerable.Range(0, rows).Select(Function(i) Enumerable.Range(0, cols).Select(Function(j) "r" & i & "c" & j).ToArray()).ToArray())
-        p.ColHeaderData = Table({"Text"}, Enumerable.Range(0, cols).Select(Function(j) {"C" & j}).ToArray())
-        p.RowHeaderData = Table({"Text"}, Enumerable.Range(0, rows).Select(Function(i) {"H" & i}).ToArray())
+        SetMatrix(p, rows, cols)
 
         Dim pg As Bitmap() = Pages(p.PrintOut(), 3)
 

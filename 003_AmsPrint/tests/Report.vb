@@ -31,6 +31,14 @@ Module Report
         Return dt
     End Function
 
+    ''' <summary>Matrix data: cells "r{row}c{col}", column headers "C{col}", row headers "H{row}".</summary>
+    Public Sub SetMatrix(p As AmsPrint.AmsPrint, rows As Integer, cols As Integer)
+        p.PrintListData = Table(Enumerable.Range(0, cols).Select(Function(j) "c" & j).ToArray(),
+                                Enumerable.Range(0, rows).Select(Function(i) Enumerable.Range(0, cols).Select(Function(j) "r" & i & "c" & j).ToArray()).ToArray())
+        p.ColHeaderData = Table({"Text"}, Enumerable.Range(0, cols).Select(Function(j) {"C" & j}).ToArray())
+        p.RowHeaderData = Table({"Text"}, Enumerable.Range(0, rows).Select(Function(i) {"H" & i}).ToArray())
+    End Sub
+
     ''' <summary>The save folder of the last NewPrint.</summary>
     Public Dir As String
 
