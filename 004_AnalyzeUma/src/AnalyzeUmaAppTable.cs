@@ -36,10 +36,10 @@ namespace AnalyzeUma
             stcField[1].lngSize = 50;
             stcField[2].lngSize = 50;
             stcField[3].lngSize = 250;
-            stcField[0].enuPrimaryKey = BriraRen.BriraRen.PRIMARY_KEY.PRIMARY_KEY;
-            stcField[1].enuPrimaryKey = BriraRen.BriraRen.PRIMARY_KEY.PRIMARY_KEY;
-            stcField[2].enuPrimaryKey = BriraRen.BriraRen.PRIMARY_KEY.PRIMARY_KEY;
-            stcField[3].enuPrimaryKey = BriraRen.BriraRen.PRIMARY_KEY.NOT_KEY;
+            stcField[0].enuPrimaryKey = BriraRen.BriraRen.PRIMARY_KEY.KEY_ON;
+            stcField[1].enuPrimaryKey = BriraRen.BriraRen.PRIMARY_KEY.KEY_ON;
+            stcField[2].enuPrimaryKey = BriraRen.BriraRen.PRIMARY_KEY.KEY_ON;
+            stcField[3].enuPrimaryKey = BriraRen.BriraRen.PRIMARY_KEY.KEY_OFF;
             return stcField;
         }
         public BriraRen.BriraRen.DataFieldInfo[] GfnGetFieldsAPP_FAVORITE()
@@ -55,11 +55,11 @@ namespace AnalyzeUma
             stcField[2].lngSize = 50;
             stcField[3].lngSize = 250;
             stcField[4].lngSize = 2;
-            stcField[0].enuPrimaryKey = BriraRen.BriraRen.PRIMARY_KEY.PRIMARY_KEY;
-            stcField[1].enuPrimaryKey = BriraRen.BriraRen.PRIMARY_KEY.NOT_KEY;
-            stcField[2].enuPrimaryKey = BriraRen.BriraRen.PRIMARY_KEY.NOT_KEY;
-            stcField[3].enuPrimaryKey = BriraRen.BriraRen.PRIMARY_KEY.NOT_KEY;
-            stcField[4].enuPrimaryKey = BriraRen.BriraRen.PRIMARY_KEY.NOT_KEY;
+            stcField[0].enuPrimaryKey = BriraRen.BriraRen.PRIMARY_KEY.KEY_ON;
+            stcField[1].enuPrimaryKey = BriraRen.BriraRen.PRIMARY_KEY.KEY_OFF;
+            stcField[2].enuPrimaryKey = BriraRen.BriraRen.PRIMARY_KEY.KEY_OFF;
+            stcField[3].enuPrimaryKey = BriraRen.BriraRen.PRIMARY_KEY.KEY_OFF;
+            stcField[4].enuPrimaryKey = BriraRen.BriraRen.PRIMARY_KEY.KEY_OFF;
             return stcField;
         }
         public BriraRen.BriraRen.DataFieldInfo[] GfnGetFieldsAPP_FAVORITEDTL()
@@ -73,10 +73,10 @@ namespace AnalyzeUma
             stcField[1].lngSize = 10;
             stcField[2].lngSize = 10;
             stcField[3].lngSize = 10;
-            stcField[0].enuPrimaryKey = BriraRen.BriraRen.PRIMARY_KEY.PRIMARY_KEY;
-            stcField[1].enuPrimaryKey = BriraRen.BriraRen.PRIMARY_KEY.PRIMARY_KEY;
-            stcField[2].enuPrimaryKey = BriraRen.BriraRen.PRIMARY_KEY.PRIMARY_KEY;
-            stcField[3].enuPrimaryKey = BriraRen.BriraRen.PRIMARY_KEY.NOT_KEY;
+            stcField[0].enuPrimaryKey = BriraRen.BriraRen.PRIMARY_KEY.KEY_ON;
+            stcField[1].enuPrimaryKey = BriraRen.BriraRen.PRIMARY_KEY.KEY_ON;
+            stcField[2].enuPrimaryKey = BriraRen.BriraRen.PRIMARY_KEY.KEY_ON;
+            stcField[3].enuPrimaryKey = BriraRen.BriraRen.PRIMARY_KEY.KEY_OFF;
             return stcField;
         }
         public BriraRen.BriraRen.DataFieldInfo[] GfnGetFieldsAPP_FO_SEARCHCONDITIONS()
@@ -92,11 +92,11 @@ namespace AnalyzeUma
             stcField[2].lngSize = 2;
             stcField[3].lngSize = 2;
             stcField[4].lngSize = 200;
-            stcField[0].enuPrimaryKey = BriraRen.BriraRen.PRIMARY_KEY.PRIMARY_KEY;
-            stcField[1].enuPrimaryKey = BriraRen.BriraRen.PRIMARY_KEY.PRIMARY_KEY;
-            stcField[2].enuPrimaryKey = BriraRen.BriraRen.PRIMARY_KEY.PRIMARY_KEY;
-            stcField[3].enuPrimaryKey = BriraRen.BriraRen.PRIMARY_KEY.NOT_KEY;
-            stcField[4].enuPrimaryKey = BriraRen.BriraRen.PRIMARY_KEY.NOT_KEY;
+            stcField[0].enuPrimaryKey = BriraRen.BriraRen.PRIMARY_KEY.KEY_ON;
+            stcField[1].enuPrimaryKey = BriraRen.BriraRen.PRIMARY_KEY.KEY_ON;
+            stcField[2].enuPrimaryKey = BriraRen.BriraRen.PRIMARY_KEY.KEY_ON;
+            stcField[3].enuPrimaryKey = BriraRen.BriraRen.PRIMARY_KEY.KEY_OFF;
+            stcField[4].enuPrimaryKey = BriraRen.BriraRen.PRIMARY_KEY.KEY_OFF;
             return stcField;
         }
 
