@@ -31,9 +31,10 @@ Public Class IndexInfTest
             key.Year = "2024"
             key.MonthDay = "0114"
             key.SetIndex()
-            Dim count As Long
-            Assert.True(db.DataSelectCount("SE", 1, key.stcIndexInfo, COMPPARE.COMP_EQU, count))
-            Assert.Equal(1L, count)
+            Dim record As Object = ""
+            Assert.True(db.DataSelect("SE", 1, key.stcIndexInfo, record, COMPPARE.COMP_EQU, READMODE.READ_FIRST))
+            Assert.Equal("20240114011234567890", record)
+            Assert.False(db.DataSelect("SE", 1, key.stcIndexInfo, record, COMPPARE.COMP_EQU, READMODE.READ_NEXT))
         Finally
             Directory.Delete(dir, True)
         End Try
