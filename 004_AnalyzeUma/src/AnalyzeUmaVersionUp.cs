@@ -31,8 +31,7 @@ namespace AnalyzeUma
                     //失敗の場合 エラーメッセージを表示
                     Common.LM.ErrLog("バージョン情報取得失敗");
                     Common.SplashWindowForceCloseFlg = true;
-                    Common.LM.MsgBox("バージョンアップに失敗しました。", MessageBoxImage.Error
-                                        , MessageBoxButton.OK, "エラー");
+                    MsgVersionUpError();
                     return false;
                 }
 
@@ -74,8 +73,7 @@ namespace AnalyzeUma
                         {
                             Common.LM.ErrLog("バージョン情報取得失敗");
                             Common.SplashWindowForceCloseFlg = true;
-                            Common.LM.MsgBox("バージョンアップに失敗しました。", MessageBoxImage.Error
-                                                , MessageBoxButton.OK, "エラー");
+                            MsgVersionUpError();
                             return (false);
                         }
                     }
@@ -87,6 +85,13 @@ namespace AnalyzeUma
             {
                 throw exp;
             }
+        }
+
+        //画面表示（WPF）
+        private void MsgVersionUpError()
+        {
+            Common.LM.MsgBox("バージョンアップに失敗しました。", MessageBoxImage.Error
+                                        , MessageBoxButton.OK, "エラー");
         }
     }
 }

@@ -84,6 +84,19 @@ namespace AnalyzeUmaTests
         }
 
         [Fact]
+        public void VersionUpStoresTheProgramVersionAtStart()
+        {
+            AnalyzeUmaAppDb appDb = NewAppDb();
+            int major = 0, minor = 0, build = 0;
+            System.Diagnostics.FileVersionInfo program = System.Diagnostics.FileVersionInfo.GetVersionInfo(typeof(AnalyzeUmaAppDb).Assembly.Location);
+
+            Assert.True(appDb.GfnSetConfigDataVersionInfo(0, 9, 9));
+            Assert.True(new AnalyzeUmaVersionUp().GfnVersionUp());
+            Assert.True(appDb.GfnGetConfigDataVersionInfo(ref major, ref minor, ref build));
+            Assert.Equal(new[] { program.FileMajorPart, program.FileMinorPart, program.FileBuildPart }, new[] { major, minor, build });
+        }
+
+        [Fact]
         public void FavouritesAreWrittenListedUpdatedAndDeleted()
         {
             AnalyzeUmaAppDb appDb = NewAppDb();
