@@ -19,6 +19,8 @@ Public Module JVLink_Stluct_4X0
     '---------------------------------------------------------------------
     '   項目長(JV_O3_ODDS_WIDE, 2654 bytes)
     '---------------------------------------------------------------------
+    Public Const PRIMARYKEY_NO As BriraRen.BriraRen.PRIMARY_KEY = BriraRen.BriraRen.PRIMARY_KEY.NOT_KEY
+    Public Const PRIMARYKEY_YES As BriraRen.BriraRen.PRIMARY_KEY = BriraRen.BriraRen.PRIMARY_KEY.PRIMARY_KEY
     Public Const STRING_LEN As Integer = 2          'レコード種別
     Public Const KUBUN_LEN As Integer = 1           'データ区分
     Public Const DATE_LEN As Integer = 8            '年月日

@@ -34,7 +34,7 @@ Public Class clsJV_TC_INFO
 				' An existing table counts as success, so this can run on every start-up. The
 				' existing table's columns are not compared with the layout from MfnGetFields. Any
 				' other error code returns False.
-				If gBriraRen.ErrCode = BriraRen.BriraRen.ERR_STATUS.RET_ERR_EXISTS_TBL Then
+				If gBriraRen.ErrCode = BriraRen.BriraRen.ERR_STATUS.ERR_TABLE_EXIST Then
 					Return True
 				End If
 				Return False
@@ -189,7 +189,7 @@ Partial Public Class clsJV_TK_TOKUUMA
 			If gBriraRen.TableCreate(gstrTNM_JvTkTokuuma, udtFieldInfo) = False Then
 				' As in GfnJvTcInfoTable, an existing table counts as success and any other error
 				' returns False.
-				If gBriraRen.ErrCode = BriraRen.BriraRen.ERR_STATUS.RET_ERR_EXISTS_TBL Then
+				If gBriraRen.ErrCode = BriraRen.BriraRen.ERR_STATUS.ERR_TABLE_EXIST Then
 					Return True
 				End If
 				Return False
@@ -300,7 +300,7 @@ Public Class clsJV_TM_INFO
 			'個別テーブルの追加
 			If gBriraRen.TableCreate(gstrTNM_JvTmInfo, udtFieldInfo) = False Then
 				' An existing table is reported as success without checking its layout.
-				If gBriraRen.ErrCode = BriraRen.BriraRen.ERR_STATUS.RET_ERR_EXISTS_TBL Then
+				If gBriraRen.ErrCode = BriraRen.BriraRen.ERR_STATUS.ERR_TABLE_EXIST Then
 					Return True
 				End If
 				Return False

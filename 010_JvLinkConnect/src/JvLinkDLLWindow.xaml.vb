@@ -79,6 +79,15 @@ Partial Public Class JvLinkDllWindow
     ''' </summary>
     Private mblnGameFuku As Boolean
     Private mblnCourse As Boolean
+
+    ''' <summary>
+    ''' pstrName: 呼び出し元アプリケーションの名称。pblnGameFuku/pblnCourse: 勝負服・コース画像ボタンを表示するか
+    ''' </summary>
+    Public Sub New(ByVal pstrName As String, ByVal pblnGameFuku As Boolean, ByVal pblnCourse As Boolean)
+        InitializeComponent()
+        mblnGameFuku = pblnGameFuku
+        mblnCourse = pblnCourse
+    End Sub
     ''' <summary>
     ''' Set in Window_Loaded and shown in Window_ContentRendered: 1 means a blank path, 2 a missing
     ''' folder, 3 a blank SID.
@@ -2356,7 +2365,7 @@ Partial Public Class JvLinkDllWindow
 
             ' 指定テーブルの件数取得
             blnDb = clsDbCreate.gBriraRen.DataSelectCount(strTable, 0, stcSelectInfos,
-                                                        BriraRen.BriraRen.COMPPARE.EqualAgree, lngDataCount)
+                                                        BriraRen.BriraRen.COMPPARE.COMP_EQU, lngDataCount)
             ' A database error counts as 0 rows. With a denominator of 0, the download bar stays
             ' at 0 while the scan runs.
             If Not blnDb Then
@@ -2381,7 +2390,7 @@ Partial Public Class JvLinkDllWindow
         Dim blnDataExist As Boolean
         Dim strGetBuff As String = Space(555)    '   データバッファ取得
         Dim objUmaRace As JVLink_Stluct.JV_SE_RACE_UMA = New JVLink_Stluct.JV_SE_RACE_UMA
-        Dim eReadMode As Integer = BriraRen.BriraRen.READMODE.Tbire
+        Dim eReadMode As Integer = BriraRen.BriraRen.READMODE.READ_FIRST
         Dim lngDataCnt As Long = 0
         Dim blnFirstWrite As Boolean = False
         Dim stcFileDownload As frmDllCommon.stcImage = New frmDllCommon.stcImage
@@ -2411,7 +2420,7 @@ Partial Public Class JvLinkDllWindow
 
                 '   データ取得
                 blnDataExist = clsDbCreate.gBriraRen.DataSelect(clsJV_SE_RACE_UMA.gstrTNM_JvSeRaceUma, 0, stcSelectInfos,
-                                                             strGetBuff, BriraRen.BriraRen.COMPPARE.EqualAgree, eReadMode)
+                                                             strGetBuff, BriraRen.BriraRen.COMPPARE.COMP_EQU, eReadMode)
                 'データが存在しない場合
                 If Not blnDataExist Then
                     Exit Do
@@ -2429,7 +2438,7 @@ Partial Public Class JvLinkDllWindow
                     End If
 
                     ' 次レコード読み込みへ
-                    eReadMode = BriraRen.BriraRen.READMODE.Next
+                    eReadMode = BriraRen.BriraRen.READMODE.READ_NEXT
                     frmDllCommon.mlngReadCnt += 1
 
                     Call GsbDownLoadProgress(frmDllCommon.mlngReadCnt, frmDllCommon.mlngReadDataCnt)
@@ -2451,7 +2460,7 @@ Partial Public Class JvLinkDllWindow
         Dim blnDataExist As Boolean
         Dim strGetBuff As String = Space(477)    '   データバッファ取得
         Dim objBanushi As JVLink_Stluct.JV_BN_BANUSI = New JVLink_Stluct.JV_BN_BANUSI
-        Dim eReadMode As Integer = BriraRen.BriraRen.READMODE.Tbire
+        Dim eReadMode As Integer = BriraRen.BriraRen.READMODE.READ_FIRST
         Dim lngDataCnt As Long = 0
         Dim blnFirstWrite As Boolean = False
         Dim stcFileDownload As frmDllCommon.stcImage = New frmDllCommon.stcImage
@@ -2472,7 +2481,7 @@ Partial Public Class JvLinkDllWindow
                 End If
                 '   データ取得
                 blnDataExist = clsDbCreate.gBriraRen.DataSelect(clsJV_BN_BANUSI.gstrTNM_JvBnBanusi, 0, stcSelectInfos,
-                                                             strGetBuff, BriraRen.BriraRen.COMPPARE.EqualAgree, eReadMode)
+                                                             strGetBuff, BriraRen.BriraRen.COMPPARE.COMP_EQU, eReadMode)
                 'データが存在しない場合
                 If Not blnDataExist Then
                     Exit Do
@@ -2490,7 +2499,7 @@ Partial Public Class JvLinkDllWindow
                     End If
 
                     ' 次レコード読み込みへ
-                    eReadMode = BriraRen.BriraRen.READMODE.Next
+                    eReadMode = BriraRen.BriraRen.READMODE.READ_NEXT
                     frmDllCommon.mlngReadCnt += 1
                     Call GsbDownLoadProgress(frmDllCommon.mlngReadCnt, frmDllCommon.mlngReadDataCnt)
                     Call GsbSetDownLoadCountText(frmDllCommon.mlngReadCnt, frmDllCommon.mlngReadDataCnt)
@@ -2511,7 +2520,7 @@ Partial Public Class JvLinkDllWindow
         Dim blnDataExist As Boolean
         Dim strGetBuff As String = Space(6829)
         Dim objCourse As JVLink_Stluct.JV_CS_COURSE = New JVLink_Stluct.JV_CS_COURSE
-        Dim eReadMode As Integer = BriraRen.BriraRen.READMODE.Tbire
+        Dim eReadMode As Integer = BriraRen.BriraRen.READMODE.READ_FIRST
         Dim lngDataCnt As Long = 0
         Dim blnFirstWrite As Boolean = False
         Dim strJV_CS_COURSE As String = ""
@@ -2538,7 +2547,7 @@ Partial Public Class JvLinkDllWindow
                 End If
                 '   データ取得
                 blnDataExist = clsDbCreate.gBriraRen.DataSelect(clsJV_CS_COURSE.gstrTNM_JvCsCourse, 0, stcSelectInfos,
-                                                             strGetBuff, BriraRen.BriraRen.COMPPARE.EqualAgree, eReadMode)
+                                                             strGetBuff, BriraRen.BriraRen.COMPPARE.COMP_EQU, eReadMode)
                 'データが存在しない場合
                 If Not blnDataExist Then
                     Exit Do
@@ -2576,7 +2585,7 @@ Partial Public Class JvLinkDllWindow
                     End If
 
                     ' 次レコード読み込みへ
-                    eReadMode = BriraRen.BriraRen.READMODE.Next
+                    eReadMode = BriraRen.BriraRen.READMODE.READ_NEXT
                     frmDllCommon.mlngReadCnt += 1
                     Call GsbDownLoadProgress(frmDllCommon.mlngReadCnt, frmDllCommon.mlngReadDataCnt)
                     Call GsbSetDownLoadCountText(frmDllCommon.mlngReadCnt, frmDllCommon.mlngReadDataCnt)
@@ -2595,7 +2604,7 @@ Partial Public Class JvLinkDllWindow
         Dim stcSelectInfos() As BriraRen.BriraRen.SelectInfo = Nothing        '   検索テーブル項目設定
         Dim blnDataExist As Boolean
         Dim strGetBuff As String = ""    '   データバッファ取得
-        Dim eReadMode As Integer = BriraRen.BriraRen.READMODE.Tbire
+        Dim eReadMode As Integer = BriraRen.BriraRen.READMODE.READ_FIRST
         Dim lngDataCnt As Long = 0
         Dim blnFirstWrite As Boolean = False
         Dim stcFileDownload As frmDllCommon.stcImage = New frmDllCommon.stcImage
@@ -2620,7 +2629,7 @@ Partial Public Class JvLinkDllWindow
                 End If
                 '   データ取得
                 blnDataExist = clsDbCreate.gBriraRen.DataSelect(clsFUKU_IMG.gstrTNM_FukuImg, 0, stcSelectInfos,
-                                                             strGetBuff, BriraRen.BriraRen.COMPPARE.EqualAgree, eReadMode)
+                                                             strGetBuff, BriraRen.BriraRen.COMPPARE.COMP_EQU, eReadMode)
                 'データが存在しない場合
                 If Not blnDataExist Then
                     Exit Do
@@ -2641,7 +2650,7 @@ Partial Public Class JvLinkDllWindow
                     frmDllCommon.mlngDataCnt += 1
                 End If
                 '   次レコード読み込みへ
-                eReadMode = BriraRen.BriraRen.READMODE.Next
+                eReadMode = BriraRen.BriraRen.READMODE.READ_NEXT
                 ' Tbire starts the scan and Next continues it, so the mode must switch after the
                 ' first row.
                 frmDllCommon.mlngReadCnt += 1
@@ -2661,7 +2670,7 @@ Partial Public Class JvLinkDllWindow
         Dim stcSelectInfos() As BriraRen.BriraRen.SelectInfo = Nothing        '   検索テーブル項目設定
         Dim blnDataExist As Boolean
         Dim strGetBuff As String = ""    '   データバッファ取得
-        Dim eReadMode As Integer = BriraRen.BriraRen.READMODE.Tbire
+        Dim eReadMode As Integer = BriraRen.BriraRen.READMODE.READ_FIRST
         Dim lngDataCnt As Long = 0
         Dim blnFirstWrite As Boolean = False
         Dim stcFileDownload As frmDllCommon.stcImage = New frmDllCommon.stcImage
@@ -2685,7 +2694,7 @@ Partial Public Class JvLinkDllWindow
                 End If
                 '   データ取得
                 blnDataExist = clsDbCreate.gBriraRen.DataSelect(clsCOURSE_IMG.gstrTNM_CourseImg, 0, stcSelectInfos,
-                                                             strGetBuff, BriraRen.BriraRen.COMPPARE.EqualAgree, eReadMode)
+                                                             strGetBuff, BriraRen.BriraRen.COMPPARE.COMP_EQU, eReadMode)
                 'データが存在しない場合
                 If Not blnDataExist Then
                     Exit Do
@@ -2703,7 +2712,7 @@ Partial Public Class JvLinkDllWindow
                 End If
 
                 ' 次レコード読み込みへ
-                eReadMode = BriraRen.BriraRen.READMODE.Next
+                eReadMode = BriraRen.BriraRen.READMODE.READ_NEXT
                 frmDllCommon.mlngReadCnt += 1
                 Call GsbDownLoadProgress(frmDllCommon.mlngReadCnt, frmDllCommon.mlngReadDataCnt)
                 Call GsbSetDownLoadCountText(frmDllCommon.mlngReadCnt, frmDllCommon.mlngReadDataCnt)
@@ -3223,7 +3232,7 @@ Partial Public Class JvLinkDllWindow
                 stcSelectInfos(1) = clsTbCreate.GfnSetSelectFieldInfo("DataShubetu", strDataShubetu)
 
                 bln = clsDbCreate.gBriraRen.DataSelect(clsDL_INFO.gstrTNM_DlInfo, 0, stcSelectInfos,
-                                                    strGetBuff, BriraRen.BriraRen.COMPPARE.EqualAgree, 0)
+                                                    strGetBuff, BriraRen.BriraRen.COMPPARE.COMP_EQU, 0)
                 '   データが存在しない場合
                 If Not bln Then
                     ' ダウンロード日時情報が存在しない場合

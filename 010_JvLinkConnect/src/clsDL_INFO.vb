@@ -113,7 +113,7 @@ Public Class clsDL_INFO
             FnumInfo = MfnGetFields()
             '------------------------------------------------------------
             If gBriraRen.TableCreate(gstrTNM_DlInfo, FnumInfo) = False Then
-                If gBriraRen.ErrCode = BriraRen.BriraRen.ERR_STATUS.INFO_ALREADY_EXIST Then
+                If gBriraRen.ErrCode = BriraRen.BriraRen.ERR_STATUS.ERR_TABLE_EXIST Then
                 Else
                     Return False
                 End If
@@ -221,7 +221,7 @@ Public Class clsDL_INFO
             FnumInfo = MfnGetFields()
             '------------------------------------------------------------
             If gBriraRen.TableCreate(gstrTNM_TmpDlInfo, FnumInfo) = False Then
-                If gBriraRen.ErrCode = BriraRen.BriraRen.ERR_STATUS.INFO_ALREADY_EXIST Then
+                If gBriraRen.ErrCode = BriraRen.BriraRen.ERR_STATUS.ERR_TABLE_EXIST Then
                 Else
                     Return False
                 End If
@@ -232,11 +232,11 @@ Public Class clsDL_INFO
 
             '前回のデータを参照する                
 
-            FreadType = BriraRen.BriraRen.READMODE.DB_EQUAL 'キーを指定して最初のデータを読み込む
+            FreadType = BriraRen.BriraRen.READMODE.READ_FIRST 'キーを指定して最初のデータを読み込む
 
             ' The first read uses DB_EQUAL and later reads use DB_NEXT_EQUAL, which is set at the
             ' end of each pass. The loop ends when DataSelect returns False.
-            Do While gRdBriraRen.DataSelect(gstrTNM_DlInfo, CUShort(0), SelectInfo, strData, BriraRen.BriraRen.COMPPARE.DB_LIKE, FreadType) = True
+            Do While gRdBriraRen.DataSelect(gstrTNM_DlInfo, CUShort(0), SelectInfo, strData, BriraRen.BriraRen.COMPPARE.COMP_GEQ, FreadType) = True
 
                 clsDL_INFO.SetData010000(strData)
 
@@ -296,7 +296,7 @@ Public Class clsDL_INFO
                     End If
                     intIdx += 1
                 Loop While fBLoop
-                FreadType = BriraRen.BriraRen.READMODE.DB_NEXT_EQUAL 'キーを指定して次のデータを読み込む
+                FreadType = BriraRen.BriraRen.READMODE.READ_NEXT 'キーを指定して次のデータを読み込む
             Loop
 
             ' From here until the copy below completes, the converted rows exist only in

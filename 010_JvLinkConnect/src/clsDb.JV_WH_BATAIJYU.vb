@@ -38,7 +38,7 @@ Public Class clsJV_WH_BATAIJYU
             If clsDbCreate.gBriraRen.TableCreate(gstrTNM_JvWhBataijyu, tstrFieldInfo) = False Then
                 ' A table that already exists counts as success, so this can be called each time
                 ' without harm. Any other error code returns False.
-                If clsDbCreate.gBriraRen.ErrCode = ERR_STATUS.ALREADY_EXIST_TABLE Then
+                If clsDbCreate.gBriraRen.ErrCode = ERR_STATUS.ERR_TABLE_EXIST Then
                     Return True
                 End If
                 Return False

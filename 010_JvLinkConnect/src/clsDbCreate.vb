@@ -3,7 +3,7 @@ Option Explicit On
 
 Imports BriraRen
 
-Public Class clsDbCreateXml
+Public Class clsDbCreate
     ''' <summary>
     ''' Starts with a backslash because it is appended directly to Application.StartupPath.
     ''' </summary>
@@ -15,6 +15,10 @@ Public Class clsDbCreateXml
     ''' </summary>
     Public Shared gBriraRen As New BriraRenDiv.BriraRenDiv
     Public Shared gBriraRenImage As New BriraRenDiv.BriraRenDiv
+    ''' <summary>
+    ''' Read handle for a table that is copied while gBriraRen writes another (GfnJvTableTransfer_4X0).
+    ''' </summary>
+    Public Shared gRdBriraRen As New BriraRenDiv.BriraRenDiv
     Public Shared gGalnoLio As New GalnoLio.GalnoLio
 
     Private Shared mstrDbName As String = ""
@@ -61,6 +65,14 @@ Public Class clsDbCreateXml
             Return mstrAplName
         End Get
     End Property
+    ''' <summary>
+    ''' このシステムの名称（データベースを作成・使用するシステム名）
+    ''' </summary>
+    Public Shared ReadOnly Property GstrSystemName() As String
+        Get
+            Return SYSTEM_NAME
+        End Get
+    End Property
 
     ''' <summary>
     ''' データベースコンバートの実行可否
@@ -92,6 +104,11 @@ Public Class clsDbCreateXml
             Return meConvertMsg
         End Get
     End Property
+
+    ''' <summary>
+    ''' データ移行のメッセージタイプ
+    ''' </summary>
+    Public Shared Property GsbAmsExecuteDataTransferMsgShow() As eDbDataTransferMsgType
 
     ''' <summary>
     ''' 坂路調教削除のメッセージタイプ
@@ -151,7 +168,7 @@ Public Class clsDbCreateXml
                 mstrDbVersion = strDbVersion
                 mstrAplName = strAplName
                 Select Case gBriraRen.ErrCode
-                    Case BriraRen.BriraRen.ERR_STATUS.BRIRAREN_ERR_STATUS_NO_DATABASE         'データベース不在
+                    Case BriraRen.BriraRen.ERR_STATUS.ERR_DB_NOT_EXIST         'データベース不在
                         ' The database is created under SYSTEM_NAME, the same name the application
                         ' check below compares against.
                         If gBriraRen.DBCreate(SYSTEM_NAME) = False Then
@@ -166,7 +183,9 @@ Public Class clsDbCreateXml
                             GfnDatabaseCheck = False
                             Exit Function
                         End If
-                    Case BriraRen.BriraRen.ERR_STATUS.BRIRAREN_ERR_STATUS_SUCCESS             '正常
+                        '作成したデータベースの名称・バージョン・システム名を取得する
+                        Call gBriraRen.DBInfoGet(strDbName, strDbVersion, strAplName)
+                    Case BriraRen.BriraRen.ERR_STATUS.NO_ERR             '正常
                         '取得成功時は何もしない
                     Case Else
                         strErrMessage = gBriraRen.ErrCode.ToString + GsbBriraRenErrMessage
@@ -185,7 +204,7 @@ Public Class clsDbCreateXml
             mstrDbVersion = strDbVersion
             mstrAplName = strAplName
 
-            ' strAplName is the value DBInfoGet filled in. It is not read again after DBCreate.
+            ' strAplName is the value DBInfoGet filled in, read again after DBCreate.
             If Trim(strAplName) <> Trim(SYSTEM_NAME) Then
                 Call clsJvCommon.gMessageExclamationShow("データベースとアプリケーションが一致しません。", "警告")
                 Return False
@@ -196,7 +215,7 @@ Public Class clsDbCreateXml
             ' DBInfoGet returned True; a False with that code already ended in the error branch
             ' above.
             Select Case gBriraRen.ErrCode
-                Case BriraRen.BriraRen.ERR_STATUS.BRIRAREN_ERR_STATUS_OTHER_REVISION 'DB未変換
+                Case BriraRen.BriraRen.ERR_STATUS.ERR_DB_CONVERT 'DB未変換
                     ' GsbAmsExecuteConvert defaults to False, so an out-of-date database makes
                     ' this check fail unless the caller turns conversion on first.
                     If mblnConvertExecute = True Then
@@ -210,7 +229,7 @@ Public Class clsDbCreateXml
                         Return False
                     End If
 
-                Case BriraRen.BriraRen.ERR_STATUS.BRIRAREN_ERR_STATUS_SUCCESS             '正常
+                Case BriraRen.BriraRen.ERR_STATUS.NO_ERR             '正常
                     '取得成功時は何もしない
                 Case Else
                     strMessage = gBriraRen.ErrCode.ToString + GsbBriraRenErrMessage
@@ -222,7 +241,7 @@ Public Class clsDbCreateXml
             End Select
 
             'テーブル作成（JRA-VAN提供分）
-            If clsTbCreateXml.GfnJraVanTableCreate() = False Then
+            If clsTbCreate.GfnJraVanTableCreate() = False Then
                 strErrMessage = GsbBriraRenErrMessage
                 If strErrMessage.Trim <> "" Then
                     strErrMessage = Environment.NewLine + strErrMessage
@@ -232,7 +251,7 @@ Public Class clsDbCreateXml
             End If
 
             'テーブル作成（JRA-VAN以外）
-            If clsTbCreateXml.GfnOriginalTableCreate() = False Then
+            If clsTbCreate.GfnOriginalTableCreate() = False Then
                 strErrMessage = GsbBriraRenErrMessage
                 If strErrMessage.Trim <> "" Then
                     strErrMessage = Environment.NewLine + strErrMessage
@@ -276,6 +295,7 @@ Public Class clsDbCreateXml
             ' used.
             gBriraRen.BriraRenPath = strPath
             gBriraRenImage.BriraRenPath = strPath
+            gRdBriraRen.BriraRenPath = strPath
         Catch ex As System.Exception
             Throw ex
         End Try
@@ -304,6 +324,17 @@ Public Class clsDbCreateXml
             Throw ex
         End Try
     End Sub
+
+    ''' <summary>
+    ''' パスのデータベースをコンバートする
+    ''' </summary>
+    ''' <param name="pstrVersion">"":最新までの全てのバージョンアップ（DataConvertが順に行う）</param>
+    ''' <param name="pstrPath">データベース格納パス</param>
+    ''' <returns>判定結果</returns>
+    Public Shared Function GfnDatabaseConvert(ByVal pstrVersion As String, ByVal pstrPath As String) As Boolean
+        Call GsbSetDatabasePath(pstrPath)
+        Return GfnDatabaseConvert()
+    End Function
 
     ''' <summary>
     ''' データベースをコンバートチェックする
@@ -433,10 +464,10 @@ Public Class clsDbCreateXml
 
             ' ReDim (3) makes four elements, indexes 0 to 3, one for each field set below.
             ReDim aSelectInfos(3)
-            aSelectInfos(0) = clsTbCreateXml.GfnSetSelectFieldInfo("TresenKubun", "")
-            aSelectInfos(1) = clsTbCreateXml.GfnSetSelectFieldInfo("ChokyoDate", "")
-            aSelectInfos(2) = clsTbCreateXml.GfnSetSelectFieldInfo("ChokyoTime", "")
-            aSelectInfos(3) = clsTbCreateXml.GfnSetSelectFieldInfo("KettoNum", "")
+            aSelectInfos(0) = clsTbCreate.GfnSetSelectFieldInfo("TresenKubun", "")
+            aSelectInfos(1) = clsTbCreate.GfnSetSelectFieldInfo("ChokyoDate", "")
+            aSelectInfos(2) = clsTbCreate.GfnSetSelectFieldInfo("ChokyoTime", "")
+            aSelectInfos(3) = clsTbCreate.GfnSetSelectFieldInfo("KettoNum", "")
 
             'データーの取得
             Do While gBriraRen.DataSelect(clsJV_HC_HANRO.gstrTNM_JvHcHanro, 0, aSelectInfos, strOrderBy, 0, sreReadMode)
@@ -517,6 +548,15 @@ Public Class clsDbCreateXml
         ''' <summary>
         ''' 確認メッセージ　(押されたらする)
         ''' </summary>
+        YesNoMsg = 2
+    End Enum
+
+    ''' <summary>
+    ''' データ移行のメッセージのタイプ
+    ''' </summary>
+    Public Enum eDbDataTransferMsgType
+        None = 0
+        InfoMsg = 1
         YesNoMsg = 2
     End Enum
 

@@ -23,7 +23,7 @@ Public Class clsFUKU_IMG
             Fukusyoku = MidB2S(strB, 1, 60)
             ' The image is whatever follows the code, so its length is the record's byte length
             ' less 60 and varies per row.
-            ImageData = MidB2B(strB, 60, strB.Length - 60)
+            ImageData = MidB2B(strB, 61, strB.Length - 60)
         End Sub
     End Structure
     '-------------------------------------------------------------------------------
@@ -34,7 +34,7 @@ Public Class clsFUKU_IMG
             FnumInfo = MfnGetFields()
             '------------------------------------------------------------
             If gBriraRen.TableCreate(gstrTNM_FukuImg, FnumInfo) = False Then
-                If gBriraRen.ErrCode = BriraRen.BriraRen.ERR_STATUS.INFO_ALREADY_EXIST Then
+                If gBriraRen.ErrCode = BriraRen.BriraRen.ERR_STATUS.ERR_TABLE_EXIST Then
                 Else
                     Return False
                 End If

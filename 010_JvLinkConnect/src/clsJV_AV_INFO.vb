@@ -15,7 +15,7 @@ Public Class clsJV_AV_INFO
             FnumInfo = MfnGetFields()
             '------------------------------------------------------------
             If gBriraRen.TableCreate(gstrTNM_JvAvInfo, FnumInfo) = False Then
-                If gBriraRen.ErrCode = BriraRen.BriraRen.ERR_STATUS.INFO_ALREADY_EXIST Then
+                If gBriraRen.ErrCode = BriraRen.BriraRen.ERR_STATUS.ERR_TABLE_EXIST Then
                 Else
                     Return False
                 End If

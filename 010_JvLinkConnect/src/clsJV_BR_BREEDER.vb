@@ -34,7 +34,7 @@ Public Class clsJV_BR_BREEDER
             ' returns False.
             If Not clsDbCreate.gBriraRen.TableCreate(gstrTNM_JvBrBreeder, udtFieldInfos) Then
 
-                If clsDbCreate.gBriraRen.ErrCode = ERR_STATUS.ERR_FD_ALREADY Then
+                If clsDbCreate.gBriraRen.ErrCode = ERR_STATUS.ERR_TABLE_EXIST Then
                     Return True
                 Else
                     Return False

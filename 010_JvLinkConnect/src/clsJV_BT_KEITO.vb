@@ -31,7 +31,7 @@ Public Class clsJV_BT_KEITO
             ' returns False.
             If Not clsDbCreate.gBriraRen.TableCreate(gstrTNM_JvBtKeito, udtFieldInfos) Then
 
-                If clsDbCreate.gBriraRen.ErrCode = ERR_STATUS.ERR_FD_ALREADY Then
+                If clsDbCreate.gBriraRen.ErrCode = ERR_STATUS.ERR_TABLE_EXIST Then
                     Return True
                 Else
                     Return False

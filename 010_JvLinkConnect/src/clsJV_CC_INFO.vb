@@ -23,7 +23,7 @@ Public Class clsJV_CC_INFO
             If clsDbCreate.gBriraRen.TableCreate(gstrTNM_JvCcInfo, strFields) = False Then
                 ' A failure with this error code is still reported as success; any other failure
                 ' returns False.
-                If clsDbCreate.gBriraRen.ErrCode = ERR_STATUS.AMDB_DATAFLDNAME_ERR Then Return True
+                If clsDbCreate.gBriraRen.ErrCode = ERR_STATUS.ERR_TABLE_EXIST Then Return True
 
                 Return False
             End If

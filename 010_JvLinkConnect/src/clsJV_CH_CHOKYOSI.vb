@@ -36,7 +36,7 @@ Public Class clsJV_CH_CHOKYOSI
             If clsDbCreate.gBriraRen.TableCreate(gstrTNM_JvChChokyosi, uFieldInfo) = False Then
                 ' An existing table counts as success, so this can run on every start and still
                 ' returns True after the first run. Any other error code returns False.
-                If clsDbCreate.gBriraRen.ErrCode = BriraRen.BriraRen.ERR_STATUS.SQL_AREADY_EXIS Then
+                If clsDbCreate.gBriraRen.ErrCode = BriraRen.BriraRen.ERR_STATUS.ERR_TABLE_EXIST Then
                     Return True
                 Else
                     Return False

@@ -34,7 +34,7 @@ Public Class clsJV_DM_INFO
                 '正常終了
             Else
                 '正常終了（追加要求に変更この表の追加時のエラーは再CREATE（正常）なのに失敗扱いになるのを避ける）
-                If clsDbCreate.gBriraRen.ErrCode = BriraRen.BriraRen.ERR_STATUS.ERROR_ALREADY_EXISTS Then
+                If clsDbCreate.gBriraRen.ErrCode = BriraRen.BriraRen.ERR_STATUS.ERR_TABLE_EXIST Then
                     ' An existing table is not treated as an error, so this call can be
                     ' repeated safely. Any other create failure returns False.
                     Return True

@@ -29,7 +29,7 @@ Partial Public Class clsJV_H1_HYOSU_ZENKAKE
                 '正常終了
             Else
                 '正常終了（追加要求に変更この表の追加時のエラーは再CREATE（正常）なのに失敗扱いになるのを避ける）
-                If clsDbCreate.gBriraRen.ErrCode = BriraRen.BriraRen.ERR_STATUS.ERROR_ALREADY_EXISTS Then
+                If clsDbCreate.gBriraRen.ErrCode = BriraRen.BriraRen.ERR_STATUS.ERR_TABLE_EXIST Then
                     ' An existing table counts as success, so creation can be repeated. Any
                     ' other create failure returns False.
                     Return True

@@ -34,7 +34,7 @@ Public Class clsJV_HC_HANRO
             If clsDbCreate.gBriraRen.TableCreate(gstrTNM_JvHcHanro, HEN_HanroField) = False Then
                 ' A table that already exists counts as success. True is then returned before
                 ' index 1 is added.
-                If clsDbCreate.gBriraRen.ErrCode <> BriraRen.BriraRen.ERR_STATUS.ERR_SAME_NAME Then
+                If clsDbCreate.gBriraRen.ErrCode <> BriraRen.BriraRen.ERR_STATUS.ERR_TABLE_EXIST Then
                     'エラーの場合、異常終了
                     Exit Function
                 End If
@@ -47,7 +47,7 @@ Public Class clsJV_HC_HANRO
             ' Index number 1 must list the same four key fields as MfnGetFields, with matching
             ' widths. An index that already exists counts as success.
             If clsDbCreate.gBriraRen.TableAddIndex(gstrTNM_JvHcHanro, 1, HEN_HanroIndex1) = False Then
-                If clsDbCreate.gBriraRen.ErrCode <> BriraRen.BriraRen.ERR_STATUS.ERR_SAME_INDEX Then
+                If clsDbCreate.gBriraRen.ErrCode <> BriraRen.BriraRen.ERR_STATUS.ERR_INDEX_EXIST Then
                     '失敗の場合、異常終了
                     Exit Function
                 End If

@@ -25,7 +25,7 @@ Public Class clsJV_HN_HANSYOKU
 
             'テーブル生成
             If clsDbCreate.gBriraRen.TableCreate(gstrTNM_JvHnHansyoku, HEN_HNField) = False Then
-                If clsDbCreate.gBriraRen.ErrCode <> BriraRen.BriraRen.ERR_STATUS.ERR_SAME_NAME Then
+                If clsDbCreate.gBriraRen.ErrCode <> BriraRen.BriraRen.ERR_STATUS.ERR_TABLE_EXIST Then
                     'エラーの場合、異常終了
                     Exit Function
                 End If

@@ -31,7 +31,7 @@ Public Class clsJV_HR_PAY
             'テーブル作成
             If clsDbCreate.gBriraRen.TableCreate(gstrTNM_JvHrPay, agFieldInf) = False Then
                 'Tableが存在していたらスルー
-                If clsDbCreate.gBriraRen.ErrCode = BriraRen.BriraRen.ERR_STATUS.BRIRAREN_ERROR_ALREADYCREATED Then
+                If clsDbCreate.gBriraRen.ErrCode = BriraRen.BriraRen.ERR_STATUS.ERR_TABLE_EXIST Then
                     ' An existing table counts as success whatever its layout, so this call can
                     ' run on every start. Changing the layout of a table that already exists is
                     ' left to GfnHaraiModoshiTableUpdate_4X0.

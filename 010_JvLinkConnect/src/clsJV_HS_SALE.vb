@@ -26,7 +26,7 @@ Public Class clsJV_HS_SALE
             If clsDbCreate.gBriraRen.TableCreate(gstrTNM_JvHsSale, ofld) = False Then
                 ' A table that already exists counts as success, so repeated runs still return
                 ' True. Any other create error returns False.
-                If clsDbCreate.gBriraRen.ErrCode = BriraRen.BriraRen.ERR_STATUS.DB_ERR_EXST Then
+                If clsDbCreate.gBriraRen.ErrCode = BriraRen.BriraRen.ERR_STATUS.ERR_TABLE_EXIST Then
                 Else
                     Return False
                 End If

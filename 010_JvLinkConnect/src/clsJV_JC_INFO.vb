@@ -21,7 +21,7 @@ Public Class clsJV_JC_INFO
             'データベース上にテーブルを新規作成する
             If clsDbCreate.gBriraRen.TableCreate(gstrTNM_JvJcInfo, ofld) = False Then
                 ' An existing table counts as success. Any other create error returns False.
-                If clsDbCreate.gBriraRen.ErrCode = BriraRen.BriraRen.ERR_STATUS.DB_ERR_EXST Then
+                If clsDbCreate.gBriraRen.ErrCode = BriraRen.BriraRen.ERR_STATUS.ERR_TABLE_EXIST Then
                 Else
                     Return False
                 End If

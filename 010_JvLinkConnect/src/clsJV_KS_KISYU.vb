@@ -35,7 +35,7 @@ Public Class clsJV_KS_KISYU
                 ' makes the method safe to call on every start: an existing table is left exactly
                 ' as it is, even if its layout differs from MfnGetFields. Layout changes go
                 ' through GfnKsKisyuTableUpdate_4X0 instead.
-                If clsDbCreate.gBriraRen.ErrCode = BriraRen.BriraRen.ERR_STATUS.ERR_ALREADY_EXISTS Then
+                If clsDbCreate.gBriraRen.ErrCode = BriraRen.BriraRen.ERR_STATUS.ERR_TABLE_EXIST Then
                     ' An existing table counts as success here, so a second call with the same
                     ' layout has no effect.
                     Return True

@@ -34,7 +34,7 @@ Public Class clsJV_O1_ODDS_TANFUKUWAKU
             If clsDbCreate.gBriraRen.TableCreate(gstrTNM_JvO1OddsTanFukuWaku, Fields) = False Then
 
                 ' すでにテーブルが存在している場合は正常終了する
-                If clsDbCreate.gBriraRen.ErrCode = BriraRen.BriraRen.ERR_STATUS.gADS_ERR_ALREADY_TABLE Then
+                If clsDbCreate.gBriraRen.ErrCode = BriraRen.BriraRen.ERR_STATUS.ERR_TABLE_EXIST Then
 
                     ' An existing table is accepted whatever columns it has, so calling this again
                     ' is not an error. Bringing an existing table to the current field list is

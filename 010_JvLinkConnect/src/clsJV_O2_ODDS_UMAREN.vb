@@ -45,7 +45,7 @@ Public Class clsJV_O2_ODDS_UMAREN
                 ' An existing table counts as success, so this function can run every time without
                 ' failing once the table is there. The existing table's columns are not compared
                 ' with MfnGetFields, so a table with an older layout is left as it is.
-                If clsDbCreate.gBriraRen.ErrCode = BriraRen.BriraRen.ERR_STATUS.ERROR_EXIST_TABLE Then
+                If clsDbCreate.gBriraRen.ErrCode = BriraRen.BriraRen.ERR_STATUS.ERR_TABLE_EXIST Then
                     Return True
 
                 Else

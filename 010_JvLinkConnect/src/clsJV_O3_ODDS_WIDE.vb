@@ -38,7 +38,7 @@ Public Class clsJV_O3_ODDS_WIDE
                 ' does nothing further to an existing table. Its layout is not compared with
                 ' MfnGetFields. A table still in the old layout also passes here, and only
                 ' GfnOdds3TableUpdate_4X0 changes it. Any other create failure returns False.
-                If gBriraRen.ErrCode = BriraRen.BriraRen.ERR_STATUS.BRIRAREN_TABLE_ALREADY_EXISTS Then
+                If gBriraRen.ErrCode = BriraRen.BriraRen.ERR_STATUS.ERR_TABLE_EXIST Then
                     'テーブルがすでに存在した場合
                     Return True
                 Else

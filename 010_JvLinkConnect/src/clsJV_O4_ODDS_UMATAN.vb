@@ -29,7 +29,7 @@ Partial Public Class clsJV_O4_ODDS_UMATAN
                                                = False Then
                 ' An existing table counts as success, so setup can rerun on a prepared database;
                 ' any other failure returns False.
-                If clsDbCreate.gBriraRen.ErrCode = BriraRen.BriraRen.ERR_STATUS.eDB_TABLE_ALREADY_EXIST Then
+                If clsDbCreate.gBriraRen.ErrCode = BriraRen.BriraRen.ERR_STATUS.ERR_TABLE_EXIST Then
                     Return True
                 Else
                     Return False

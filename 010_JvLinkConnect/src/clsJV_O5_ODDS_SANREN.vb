@@ -22,7 +22,7 @@ Partial Public Class clsJV_O5_ODDS_SANREN
             If clsDbCreate.gBriraRen.TableCreate(gstrTNM_JvO5OddsSanren, sFldInfo) = False Then
                 ' An existing table is accepted, so repeated calls are harmless; any other create
                 ' error returns False.
-                If clsDbCreate.gBriraRen.ErrCode = ERR_STATUS.RC_DB_TABLE_ALREADY_EXIST Then
+                If clsDbCreate.gBriraRen.ErrCode = ERR_STATUS.ERR_TABLE_EXIST Then
                     'スルー
                 Else
                     Return False

@@ -22,7 +22,7 @@ Partial Public Class clsJV_O6_ODDS_SANRENTAN
             If clsDbCreate.gBriraRen.TableCreate(gstrTNM_JvO6OddsSanrentan, sFldInfo) = False Then
                 ' Only the already-exists error is treated as success, so this can run on every
                 ' start; other errors return False.
-                If clsDbCreate.gBriraRen.ErrCode = ERR_STATUS.RC_DB_TABLE_ALREADY_EXIST Then
+                If clsDbCreate.gBriraRen.ErrCode = ERR_STATUS.ERR_TABLE_EXIST Then
                     'スルー
                 Else
                     Return False

@@ -27,7 +27,7 @@ Public Class clsJV_RC_RECORD
             If Not clsDbCreate.gBriraRen.TableCreate(gstrTNM_JvRcRecord, AryFields) Then
                 ' If the table already exists, that counts as success, so this can run at
                 ' every start. Any other create error returns False.
-                If clsDbCreate.gBriraRen.ErrCode = BriraRen.BriraRen.ERR_STATUS.ERR_DATAEXIST Then
+                If clsDbCreate.gBriraRen.ErrCode = BriraRen.BriraRen.ERR_STATUS.ERR_TABLE_EXIST Then
                     Return True '既存データ
                 End If
                 Return False

@@ -34,7 +34,7 @@ objNewTable = MfnGetFields()
 If Not clsDbCreate.gBriraRen.TableCreate(gstrTNM_JvSeRaceUma, objNewTable) Then
 	' An existing table is accepted as it is. Its columns are not compared with
 	' the definition from MfnGetFields.
-	If clsDbCreate.gBriraRen.ErrCode = BriraRen.BriraRen.ERR_STATUS.BRIRAREN_ERR_TABLE_EXIST Then
+	If clsDbCreate.gBriraRen.ErrCode = BriraRen.BriraRen.ERR_STATUS.ERR_TABLE_EXIST Then
 		'テーブルが存在していたら、OKとする
 		Return True
 	Else

@@ -33,7 +33,7 @@ Public Class clsJV_SK_SANKU
             If Not clsDbCreate.gBriraRen.TableCreate(gstrTNM_JvSkSanku, objNewTable) Then
                 ' An existing table is kept as it is, without checking its columns against
                 ' MfnGetFields.
-                If clsDbCreate.gBriraRen.ErrCode = BriraRen.BriraRen.ERR_STATUS.BRIRAREN_ERR_TABLE_EXIST Then
+                If clsDbCreate.gBriraRen.ErrCode = BriraRen.BriraRen.ERR_STATUS.ERR_TABLE_EXIST Then
                     'テーブルが存在していたら、OKとする
                     Return True
                 Else

@@ -36,7 +36,7 @@ Public Class clsJV_WE_WEATHER
             If (Not clsDbCreate.gBriraRen.TableCreate(gstrTNM_JvWeWeather, udtFields)) Then
                 ' A table that already exists counts as created, so calling this again is
                 ' harmless; any other create error returns False.
-                If (clsDbCreate.gBriraRen.ErrCode = ERR_STATUS.SQL_TABLE_DUPLI) Then
+                If (clsDbCreate.gBriraRen.ErrCode = ERR_STATUS.ERR_TABLE_EXIST) Then
                     '↓添付資料に記載している事象の対策（テーブルロックされてCREATEに失敗する場合がある）ため、2018.11.14
                     Return True
                 Else

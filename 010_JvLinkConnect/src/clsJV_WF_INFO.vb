@@ -37,7 +37,7 @@ Public Class clsJV_WF_INFO
                 ' If the table already exists, that counts as success, so this function can be
                 ' called on every start. The existing layout is never compared with MfnGetFields.
                 ' A changed layout has to go through GfnJvWfInfoTableUpdate_4X0 instead.
-                If clsDbCreate.gBriraRen.ErrCode = ERR_STATUS.AMS_ERR_ALREADY Then
+                If clsDbCreate.gBriraRen.ErrCode = ERR_STATUS.ERR_TABLE_EXIST Then
                     Return True
                 Else
                     ' Any error code other than AMS_ERR_ALREADY is reported as False. ErrCode is

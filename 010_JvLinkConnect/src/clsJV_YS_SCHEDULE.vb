@@ -21,7 +21,7 @@ Public Class clsJV_YS_SCHEDULE
             If Not clsDbCreate.gBriraRen.TableCreate(gstrTNM_JvYsSchedule, FieldInfos) Then
                 ' An existing table counts as success, so this can run on every start. Its layout
                 ' is not compared with the fields here.
-                If clsDbCreate.gBriraRen.ErrCode = BriraRen.BriraRen.ERR_STATUS.DB_ERR_ALREADY_TABLE_EXISTS Then
+                If clsDbCreate.gBriraRen.ErrCode = BriraRen.BriraRen.ERR_STATUS.ERR_TABLE_EXIST Then
                     Return True
                 End If
                 Return False

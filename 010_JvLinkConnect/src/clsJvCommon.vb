@@ -40,7 +40,6 @@ Public Class clsJvCommon
     ''' <remarks></remarks>
     Public Shared Sub gMessageInfoShow(ByVal PstrMessage As String, Optional ByVal PstrTitle As String = "情報")
 
-        Dim peMsgWin As MsgWindow
         ' Any exception while showing the dialog is swallowed, and the caller gets no signal.
         Try
             If wpfFlag = False Then
@@ -54,13 +53,7 @@ Public Class clsJvCommon
                     Case eSplashWindowExecType.ForceClose
                         RaiseEvent SplashWindowForceCloseEvent()       'スプラッシュウィンドウ強制クローズデリゲート
                 End Select
-                peMsgWin = New MsgWindow
-                peMsgWin.MsgTitle = PstrTitle
-                peMsgWin.MsgNaiyou = PstrMessage
-                peMsgWin.MsgIcon = System.Windows.MessageBoxImage.Information
-                peMsgWin.MsgButton = System.Windows.MessageBoxButton.OK
-                peMsgWin.MsgInit()
-                peMsgWin.ShowDialog()
+                Call MsbInfoMsgWindowShow(PstrMessage, PstrTitle)
             End If
         Catch ex As Exception
         End Try
@@ -74,7 +67,6 @@ Public Class clsJvCommon
     ''' <remarks></remarks>
     Public Shared Sub gMessageExclamationShow(ByVal PstrMessage As String, Optional ByVal PstrTitle As String = "警告")
 
-        Dim peMsgWin As MsgWindow
         Try
             If wpfFlag = False Then
                 MessageBox.Show(PstrMessage, PstrTitle, MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
@@ -85,13 +77,7 @@ Public Class clsJvCommon
                     Case eSplashWindowExecType.ForceClose
                         RaiseEvent SplashWindowForceCloseEvent()       'スプラッシュウィンドウ強制クローズデリゲート
                 End Select
-                peMsgWin = New MsgWindow
-                peMsgWin.MsgTitle = PstrTitle
-                peMsgWin.MsgNaiyou = PstrMessage
-                peMsgWin.MsgIcon = System.Windows.MessageBoxImage.Exclamation
-                peMsgWin.MsgButton = System.Windows.MessageBoxButton.OK
-                peMsgWin.MsgInit()
-                peMsgWin.ShowDialog()
+                Call MsbExclamationMsgWindowShow(PstrMessage, PstrTitle)
             End If
         Catch ex As Exception
         End Try
@@ -105,7 +91,6 @@ Public Class clsJvCommon
     ''' <remarks></remarks>
     Public Shared Sub gMessageErrorShow(ByVal PstrMessage As String, Optional ByVal PstrTitle As String = "エラー")
 
-        Dim peMsgWin As MsgWindow
         Try
             If wpfFlag = False Then
                 MessageBox.Show(PstrMessage, PstrTitle, MessageBoxButtons.OK, MessageBoxIcon.Error, MessageBoxDefaultButton.Button1)
@@ -116,13 +101,7 @@ Public Class clsJvCommon
                     Case eSplashWindowExecType.ForceClose
                         RaiseEvent SplashWindowForceCloseEvent()       'スプラッシュウィンドウ強制クローズデリゲート
                 End Select
-                peMsgWin = New MsgWindow
-                peMsgWin.MsgTitle = PstrTitle
-                peMsgWin.MsgNaiyou = PstrMessage
-                peMsgWin.MsgIcon = System.Windows.MessageBoxImage.Error
-                peMsgWin.MsgButton = System.Windows.MessageBoxButton.OK
-                peMsgWin.MsgInit()
-                peMsgWin.ShowDialog()
+                Call MsbErrorMsgWindowShow(PstrMessage, PstrTitle)
             End If
         Catch ex As Exception
         End Try
@@ -134,7 +113,6 @@ Public Class clsJvCommon
     ''' <param name="pex">例外</param>
     ''' <remarks></remarks>
     Public Shared Sub gExceptionMessage(ByVal pex As Exception)
-        Dim peMsgWin As MsgWindow
         Try
             If wpfFlag = False Then
                 ' The title is fixed, and only the exception message is shown.
@@ -146,13 +124,7 @@ Public Class clsJvCommon
                     Case eSplashWindowExecType.ForceClose
                         RaiseEvent SplashWindowForceCloseEvent()       'スプラッシュウィンドウ強制クローズデリゲート
                 End Select
-                peMsgWin = New MsgWindow
-                peMsgWin.MsgTitle = "Exceptionエラー"
-                peMsgWin.MsgNaiyou = pex.Message
-                peMsgWin.MsgIcon = System.Windows.MessageBoxImage.Error
-                peMsgWin.MsgButton = System.Windows.MessageBoxButton.OK
-                peMsgWin.MsgInit()
-                peMsgWin.ShowDialog()
+                Call MsbExceptionMsgWindowShow(pex)
             End If
         Catch ex As Exception
         End Try
@@ -168,7 +140,6 @@ Public Class clsJvCommon
     Public Shared Function gfnOkCancelMessage(ByVal PstrMessage As String, Optional ByVal PstrTitle As String = "確認") As MsgBoxResult
         ' Any exception, or any answer other than OK, returns Cancel.
         Dim RetValue As MsgBoxResult = MsgBoxResult.Cancel
-        Dim peMsgWin As MsgWindow
 
         Try
             If wpfFlag = False Then
@@ -182,18 +153,7 @@ Public Class clsJvCommon
                     Case eSplashWindowExecType.ForceClose
                         RaiseEvent SplashWindowForceCloseEvent()       'スプラッシュウィンドウ強制クローズデリゲート
                 End Select
-                peMsgWin = New MsgWindow
-                peMsgWin.MsgTitle = PstrTitle
-                peMsgWin.MsgNaiyou = PstrMessage
-                peMsgWin.MsgIcon = System.Windows.MessageBoxImage.Question
-                peMsgWin.MsgButton = System.Windows.MessageBoxButton.OKCancel
-                peMsgWin.MsgInit()
-                peMsgWin.ShowDialog()
-
-                ' On this path only OK is mapped, and everything else keeps Cancel.
-                If peMsgWin.MsgResult = System.Windows.MessageBoxResult.OK Then
-                    RetValue = MsgBoxResult.Ok
-                End If
+                Call MsbOkCancelMsgWindowShow(PstrMessage, PstrTitle, RetValue)
             End If
         Catch ex As Exception
         End Try
@@ -210,7 +170,6 @@ Public Class clsJvCommon
     Public Shared Function gfnYesNoMessage(ByVal PstrMessage As String, Optional ByVal PstrTitle As String = "確認") As MsgBoxResult
         ' Any exception, or any answer other than Yes, returns No.
         Dim RetValue As MsgBoxResult = MsgBoxResult.No
-        Dim peMsgWin As MsgWindow
 
         Try
             If wpfFlag = False Then
@@ -223,22 +182,105 @@ Public Class clsJvCommon
                     Case eSplashWindowExecType.ForceClose
                         RaiseEvent SplashWindowForceCloseEvent()       'スプラッシュウィンドウ強制クローズデリゲート
                 End Select
-                peMsgWin = New MsgWindow
-                peMsgWin.MsgTitle = PstrTitle
-                peMsgWin.MsgNaiyou = PstrMessage
-                peMsgWin.MsgIcon = System.Windows.MessageBoxImage.Question
-                peMsgWin.MsgButton = System.Windows.MessageBoxButton.YesNo
-                peMsgWin.MsgInit()
-                peMsgWin.ShowDialog()
-
-                If peMsgWin.MsgResult = System.Windows.MessageBoxResult.Yes Then
-                    RetValue = MsgBoxResult.Yes
-                End If
+                Call MsbYesNoMsgWindowShow(PstrMessage, PstrTitle, RetValue)
             End If
         Catch ex As Exception
         End Try
         Return RetValue
     End Function
+
+    ''' <summary>
+    ''' gMessageInfoShow のMsgWindow表示（WPFの行のみ）
+    ''' </summary>
+    Private Shared Sub MsbInfoMsgWindowShow(ByVal PstrMessage As String, ByVal PstrTitle As String)
+        Dim peMsgWin As MsgWindow
+        peMsgWin = New MsgWindow
+        peMsgWin.MsgTitle = PstrTitle
+        peMsgWin.MsgNaiyou = PstrMessage
+        peMsgWin.MsgIcon = System.Windows.MessageBoxImage.Information
+        peMsgWin.MsgButton = System.Windows.MessageBoxButton.OK
+        peMsgWin.MsgInit()
+        peMsgWin.ShowDialog()
+    End Sub
+
+    ''' <summary>
+    ''' gMessageExclamationShow のMsgWindow表示（WPFの行のみ）
+    ''' </summary>
+    Private Shared Sub MsbExclamationMsgWindowShow(ByVal PstrMessage As String, ByVal PstrTitle As String)
+        Dim peMsgWin As MsgWindow
+        peMsgWin = New MsgWindow
+        peMsgWin.MsgTitle = PstrTitle
+        peMsgWin.MsgNaiyou = PstrMessage
+        peMsgWin.MsgIcon = System.Windows.MessageBoxImage.Exclamation
+        peMsgWin.MsgButton = System.Windows.MessageBoxButton.OK
+        peMsgWin.MsgInit()
+        peMsgWin.ShowDialog()
+    End Sub
+
+    ''' <summary>
+    ''' gMessageErrorShow のMsgWindow表示（WPFの行のみ）
+    ''' </summary>
+    Private Shared Sub MsbErrorMsgWindowShow(ByVal PstrMessage As String, ByVal PstrTitle As String)
+        Dim peMsgWin As MsgWindow
+        peMsgWin = New MsgWindow
+        peMsgWin.MsgTitle = PstrTitle
+        peMsgWin.MsgNaiyou = PstrMessage
+        peMsgWin.MsgIcon = System.Windows.MessageBoxImage.Error
+        peMsgWin.MsgButton = System.Windows.MessageBoxButton.OK
+        peMsgWin.MsgInit()
+        peMsgWin.ShowDialog()
+    End Sub
+
+    ''' <summary>
+    ''' gExceptionMessage のMsgWindow表示（WPFの行のみ）
+    ''' </summary>
+    Private Shared Sub MsbExceptionMsgWindowShow(ByVal pex As Exception)
+        Dim peMsgWin As MsgWindow
+        peMsgWin = New MsgWindow
+        peMsgWin.MsgTitle = "Exceptionエラー"
+        peMsgWin.MsgNaiyou = pex.Message
+        peMsgWin.MsgIcon = System.Windows.MessageBoxImage.Error
+        peMsgWin.MsgButton = System.Windows.MessageBoxButton.OK
+        peMsgWin.MsgInit()
+        peMsgWin.ShowDialog()
+    End Sub
+
+    ''' <summary>
+    ''' gfnOkCancelMessage のMsgWindow表示（WPFの行のみ）
+    ''' </summary>
+    Private Shared Sub MsbOkCancelMsgWindowShow(ByVal PstrMessage As String, ByVal PstrTitle As String, ByRef RetValue As MsgBoxResult)
+        Dim peMsgWin As MsgWindow
+        peMsgWin = New MsgWindow
+        peMsgWin.MsgTitle = PstrTitle
+        peMsgWin.MsgNaiyou = PstrMessage
+        peMsgWin.MsgIcon = System.Windows.MessageBoxImage.Question
+        peMsgWin.MsgButton = System.Windows.MessageBoxButton.OKCancel
+        peMsgWin.MsgInit()
+        peMsgWin.ShowDialog()
+
+        ' On this path only OK is mapped, and everything else keeps Cancel.
+        If peMsgWin.MsgResult = System.Windows.MessageBoxResult.OK Then
+            RetValue = MsgBoxResult.Ok
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' gfnYesNoMessage のMsgWindow表示（WPFの行のみ）
+    ''' </summary>
+    Private Shared Sub MsbYesNoMsgWindowShow(ByVal PstrMessage As String, ByVal PstrTitle As String, ByRef RetValue As MsgBoxResult)
+        Dim peMsgWin As MsgWindow
+        peMsgWin = New MsgWindow
+        peMsgWin.MsgTitle = PstrTitle
+        peMsgWin.MsgNaiyou = PstrMessage
+        peMsgWin.MsgIcon = System.Windows.MessageBoxImage.Question
+        peMsgWin.MsgButton = System.Windows.MessageBoxButton.YesNo
+        peMsgWin.MsgInit()
+        peMsgWin.ShowDialog()
+
+        If peMsgWin.MsgResult = System.Windows.MessageBoxResult.Yes Then
+            RetValue = MsgBoxResult.Yes
+        End If
+    End Sub
 
 #End Region
 
@@ -481,7 +523,7 @@ Public Class clsJvCommon
         Try
             ' The record is first inserted with update off. Only a duplicate-key error goes on to
             ' the update path.
-            If pBriraRen.DataWrite(pstrTableName, pstrBuff, False, pstrDivColumnNm) = False AndAlso pBriraRen.ErrCode = BriraRen.BriraRen.ERR_STATUS.BRIRAREN_ERR_ADD_UNIQUE Then
+            If pBriraRen.DataWrite(pstrTableName, pstrBuff, False, pstrDivColumnNm) = False AndAlso pBriraRen.ErrCode = BriraRen.BriraRen.ERR_STATUS.ERR_WRITE_DATA_FOUND Then
                 '新規追加重複エラーのとき
                 If pblnUpdateFlag = False Then
                     Return True
@@ -519,10 +561,10 @@ Public Class clsJvCommon
                 Return True
             End If
             '第二キーの最大レコード数を取得する
-            If Not clsDbCreate.gBriraRen.DataSelectCount(dstTableName, 0, dstFld, BriraRen.BriraRen.COMPPARE.EQ, datacnt) Then
+            If Not clsDbCreate.gBriraRen.DataSelectCount(dstTableName, 0, dstFld, BriraRen.BriraRen.COMPPARE.COMP_EQU, datacnt) Then
                 ' NOFOUND is accepted, and the count stays as it was. Any other failure ends the
                 ' transfer.
-                If clsDbCreate.gBriraRen.ErrCode = BriraRen.BriraRen.ERR_STATUS.BRIRAREN_ERR_NOFOUND Then
+                If clsDbCreate.gBriraRen.ErrCode = BriraRen.BriraRen.ERR_STATUS.ERR_DATA_NOT_FOUND Then
                     '見つからなかったもの以外はエラー
                 Else
                     'エラー
@@ -531,8 +573,8 @@ Public Class clsJvCommon
             End If
 
             '不要データを除いたデータ数を取得する
-            If Not clsDbCreate.gRdBriraRen.DataSelectCount(srcTableName, 0, srcFld, BriraRen.BriraRen.COMPPARE.EQ, readcnt) Then
-                If clsDbCreate.gRdBriraRen.ErrCode = BriraRen.BriraRen.ERR_STATUS.BRIRAREN_ERR_NOFOUND Then
+            If Not clsDbCreate.gRdBriraRen.DataSelectCount(srcTableName, 0, srcFld, BriraRen.BriraRen.COMPPARE.COMP_EQU, readcnt) Then
+                If clsDbCreate.gRdBriraRen.ErrCode = BriraRen.BriraRen.ERR_STATUS.ERR_DATA_NOT_FOUND Then
                     '見つからなかったもの以外はエラー
                 Else
                     'エラー
@@ -578,7 +620,7 @@ Public Class clsJvCommon
                     Exit Do
                 End If
                 'データの読込みを行う
-                If clsDbCreate.gRdBriraRen.DataSelect(srcTableName, 0, srcFld, strReadBuff, BriraRen.BriraRen.COMPPARE.EQ, flag) = False Then
+                If clsDbCreate.gRdBriraRen.DataSelect(srcTableName, 0, srcFld, strReadBuff, BriraRen.BriraRen.COMPPARE.COMP_EQU, flag) = False Then
                     Exit Do
                 End If
                 If convertFlag = False Then

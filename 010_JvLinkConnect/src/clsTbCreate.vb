@@ -236,7 +236,7 @@ Public Class clsTbCreate
     '****************************************************************************
     Public Shared Function GfnSetFieldInfo(ByVal PstrName As String, _
                                            ByVal PlngSize As Long, _
-                                           ByVal PeKey As PRIMARY_KEY) _
+                                           Optional ByVal PeKey As PRIMARY_KEY = PRIMARY_KEY.NOT_KEY) _
                                            As DataFieldInfo
 
         Dim stFieldInfo As New DataFieldInfo
@@ -266,7 +266,7 @@ Public Class clsTbCreate
     '* 備考    : 
     '****************************************************************************
     Public Shared Function GfnSetSelectFieldInfo(ByVal PstrName As String, _
-                                                 ByVal PstrValue As String) _
+                                                 Optional ByVal PstrValue As String = "") _
                                                  As SelectInfo
 
         Dim stSelectInfo As New SelectInfo

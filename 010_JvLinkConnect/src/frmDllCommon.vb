@@ -886,7 +886,7 @@ Public Class frmDllCommon
             ' matches the "1", "2" or "3" mode character stored in the row.
             stcSelectInfo(0) = clsTbCreate.GfnSetSelectFieldInfo("SetupMode", pintReadType)
             stcSelectInfo(1) = clsTbCreate.GfnSetSelectFieldInfo("DataShubetu", stDataShubetu)
-            If clsDbCreate.gBriraRen.DataSelect(clsDL_INFO.gstrTNM_DlInfo, 0, stcSelectInfo, strTmpBuff, BriraRen.BriraRen.COMPPARE.EQUAL, BriraRen.BriraRen.READMODE.NORMAL) = True Then
+            If clsDbCreate.gBriraRen.DataSelect(clsDL_INFO.gstrTNM_DlInfo, 0, stcSelectInfo, strTmpBuff, BriraRen.BriraRen.COMPPARE.COMP_EQU, BriraRen.BriraRen.READMODE.READ_FIRST) = True Then
 
                 'セットアップモードに格納されている値によってセットする値が異なる
                 stcDL_INFO.SetData(strTmpBuff)
@@ -1047,7 +1047,7 @@ Public Class frmDllCommon
             ' only when mfnMakeDateCheck accepts the buffer, is the write repeated with True.
             ' PlngResult is set to -2 and False is returned only when that second write fails.
             If pBriraRen.DataWrite(pstrTableName, pstrBuff, False, pstrDivColumnNm) = False Then
-                If pBriraRen.ErrCode = BriraRen.BriraRen.ERR_STATUS.ERROR_DEF_INCORRECT Then
+                If pBriraRen.ErrCode = BriraRen.BriraRen.ERR_STATUS.ERR_WRITE_DATA_FOUND Then
                     If clsJvCommon.mfnMakeDateCheck(pBriraRen, pstrBuff) = True Then
                         If pBriraRen.DataWrite(pstrTableName, pstrBuff, True, pstrDivColumnNm) = False Then
                             PlngResult = -2
@@ -1482,7 +1482,7 @@ Public Class frmDllCommon
             ' The key is the whole record buffer, fixed at 60 characters with trailing spaces.
             strKeyValue = Left(strKeyValue.Trim & Space(60), 60)
             If clsDbCreate.gBriraRenImage.DataWrite(strTableName, strKeyValue, False, "") = False Then
-                If clsDbCreate.gBriraRen.ErrCode = BriraRen.BriraRen.ERR_STATUS.ERROR_DEF_INCORRECT Then
+                If clsDbCreate.gBriraRen.ErrCode = BriraRen.BriraRen.ERR_STATUS.ERR_WRITE_DATA_FOUND Then
                     Return blnImageFlg
                 End If
             End If

@@ -169,7 +169,7 @@ Public Class frmJvLinkDll
         Dim strVersion As String = ""
         Try
             JvLinkDll = New frmJvLinkDll()
-            BackgroundWorker = BackgroundWorker1
+            frmDllCommon.BackgroundWorker = BackgroundWorker1
             ProgressImport = prgImport
             ImportCountString = lblImportCountString
 
@@ -1798,7 +1798,7 @@ Public Class frmJvLinkDll
                     mlngDataCnt += 1
                 End If
 
-                pReadMode = BriraRen.BriraRen.READMODE.NEXT
+                pReadMode = BriraRen.BriraRen.READMODE.READ_NEXT
                 mlngReadCnt = mlngReadCnt + 1
                 'プログレスバーの表示を行う
                 Me.GsbDownLoadProgress(mlngReadCnt, mlngReadDataCnt)
@@ -1853,7 +1853,7 @@ Public Class frmJvLinkDll
                     mlngDataCnt += 1
                 End If
 
-                pReadMode = BriraRen.BriraRen.READMODE.NEXT
+                pReadMode = BriraRen.BriraRen.READMODE.READ_NEXT
                 mlngReadCnt = mlngReadCnt + 1
                 'プログレスバーの表示を行う
                 Me.GsbDownLoadProgress(mlngReadCnt, mlngReadDataCnt)
@@ -1930,7 +1930,7 @@ Public Class frmJvLinkDll
                     mlngDataCnt += 1
                 End If
 
-                pReadMode = BriraRen.BriraRen.READMODE.NEXT
+                pReadMode = BriraRen.BriraRen.READMODE.READ_NEXT
                 mlngReadCnt = mlngReadCnt + 1
                 'プログレスバーの表示を行う
                 Me.GsbDownLoadProgress(mlngReadCnt, mlngReadDataCnt)
@@ -1987,7 +1987,7 @@ Public Class frmJvLinkDll
                     mlngDataCnt += 1
                 End If
 
-                pReadMode = BriraRen.BriraRen.READMODE.NEXT
+                pReadMode = BriraRen.BriraRen.READMODE.READ_NEXT
                 mlngReadCnt = mlngReadCnt + 1
                 'プログレスバーの表示を行う
                 Me.GsbDownLoadProgress(mlngReadCnt, mlngReadDataCnt)
@@ -2046,7 +2046,7 @@ Public Class frmJvLinkDll
                     mlngDataCnt += 1
                 End If
 
-                pReadMode = BriraRen.BriraRen.READMODE.NEXT
+                pReadMode = BriraRen.BriraRen.READMODE.READ_NEXT
                 mlngReadCnt = mlngReadCnt + 1
                 'プログレスバーの表示を行う
                 Me.GsbDownLoadProgress(mlngReadCnt, mlngReadDataCnt)

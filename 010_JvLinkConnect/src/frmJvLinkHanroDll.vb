@@ -180,7 +180,7 @@ Public Class frmJvLinkHanroDll
     ''' <remarks>DBの（システムを表す）アプリケーション名を返す</remarks>
     Public ReadOnly Property DbAplName() As String
         Get
-            Return clsDbCreate.GsbDraderexAplName
+            Return clsDbCreate.GsbAmsAplName
         End Get
     End Property
 
@@ -273,7 +273,7 @@ Public Class frmJvLinkHanroDll
     ''' </summary>
     Public WriteOnly Property HanroDelMsgShow() As clsDbCreate.eHanroDelMsgType
         Set(value As clsDbCreate.eHanroDelMsgType)
-            clsDbCreate.GsbDraderexHanroDelMsgShow = value
+            clsDbCreate.GsbAmsHanroDelMsgShow = value
         End Set
     End Property
 
@@ -283,7 +283,7 @@ Public Class frmJvLinkHanroDll
     ''' </summary>
     Public WriteOnly Property HanroDataDeletePattern() As clsDbCreate.eHanroDelPattern
         Set(value As clsDbCreate.eHanroDelPattern)
-            clsDbCreate.GsbDraderexHanroDataDeletePattern = value
+            clsDbCreate.GsbAmsHanroDataDeletePattern = value
         End Set
     End Property
 

@@ -32,7 +32,7 @@ Partial Class frmJvLinkSokuhouDll
         Me.btnExecute = New System.Windows.Forms.Button
         Me.lblVersion = New System.Windows.Forms.Label
         Me.lblKaisaiDate = New System.Windows.Forms.Label
-        Me.txtKaisaiData = New MiroTia.AMSDateBox
+        Me.txtKaisaiData = New MiroTia.DRADEREXDateBox
         Me.chkAutoSokuhou = New MiroTia.AMSCheckBox
         CType(Me.AxJVLink1, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.SuspendLayout()
@@ -174,6 +174,6 @@ Partial Class frmJvLinkSokuhouDll
     Friend WithEvents btnExecute As System.Windows.Forms.Button
     Friend WithEvents lblVersion As System.Windows.Forms.Label
     Friend WithEvents lblKaisaiDate As System.Windows.Forms.Label
-    Friend WithEvents txtKaisaiData As MiroTia.AMSDateBox
+    Friend WithEvents txtKaisaiData As MiroTia.DRADEREXDateBox
     Friend WithEvents chkAutoSokuhou As MiroTia.AMSCheckBox
 End Class
