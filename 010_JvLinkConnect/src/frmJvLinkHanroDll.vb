@@ -979,7 +979,8 @@ Public Class frmJvLinkHanroDll
                         Next intLoopCtr
                     End If
                     '#20602 Add E
-                    If strDatasyubetu.Trim <> "" Then
+                    ' With TargetKettoNo set, only the listed horses are written.
+                    If strDatasyubetu.Trim <> "" AndAlso (IsNothing(Me.mstrKettoNo) OrElse blnHanroSkipFlg) Then
 
                         'Add Start #14468
 

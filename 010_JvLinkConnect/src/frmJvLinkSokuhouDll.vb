@@ -608,6 +608,7 @@ Public Class frmJvLinkSokuhouDll
     Private Function MfnJvDataSokuhouReadBgw(ByVal pintReadType As geReadType, ByRef PlngResult As Long) As Boolean
         Dim strDataSpace As String = ""
         Dim blnDownLoadFlg As Boolean = False
+        Dim blnDataFound As Boolean = False
         Dim strFileTimeStamp As String = ""
         Dim lngLoopCnt As Long = 0
         Dim lngLoopCnt2 As Long = 0
@@ -700,6 +701,7 @@ Public Class frmJvLinkSokuhouDll
                 blnDownLoadFlg = False
                 If mfnJvDataSokuhouDownLoadBgw(pintReadType, strDataSpace, strFileTimeStamp, PlngResult, strSokuhouKey) Then
                     blnDownLoadFlg = True
+                    blnDataFound = True
 
                     'データベースへ書き込み
                     If mfnJvDataSokuhouToDataBaseBgw(pintReadType, PlngResult, lngLoopCnt - 1, lngLoopCnt2) Then
@@ -779,6 +781,7 @@ Public Class frmJvLinkSokuhouDll
                             'レース単位の速報（単勝～三連単）をダウンロード
                             If mfnJvDataSokuhouDownLoadBgw(pintReadType, strDataSpace, strFileTimeStamp, PlngResult, strRaceKey) Then
                                 blnDownLoadFlg = True
+                                blnDataFound = True
 
                                 '速報（レース）系データをデータベースへ書き込み
                                 If mfnJvDataSokuhouToDataBaseBgw(pintReadType, PlngResult, lngLoopCnt, lngLoopCnt2) Then
@@ -829,7 +832,8 @@ Public Class frmJvLinkSokuhouDll
             Call Me.GsbDownLoadProgress(lngLoopCnt2, lngLoopCnt2)
             Call Me.GsbSetDownLoadCountText(lngLoopCnt2, lngLoopCnt2)
 
-            MfnJvDataSokuhouReadBgw = True
+            ' When no data kind had data, False keeps result 5 (no data) for the closing message.
+            MfnJvDataSokuhouReadBgw = blnDataFound
         Catch ex As Exception
             Throw ex
         Finally

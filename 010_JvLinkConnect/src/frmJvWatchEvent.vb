@@ -1122,6 +1122,8 @@ Public Class frmJvWatchEvent
                 GsbSetTxtOut("■■■↓↓↓　イベント通知を開始　↓↓↓■■■" & vbNewLine)
                 'フラグセット
                 mblnFormCloseFlg = True
+                ' Receiving is on with the watch, as the button's text below says.
+                mblnJvRTOpenFlg = True
 
                 'イベント受信開始ボタンの文字列設定
                 Call GsbSetEventButtonText("イベント受信停止")
