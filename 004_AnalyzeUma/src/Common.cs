@@ -237,7 +237,16 @@ namespace AnalyzeUma
         public static SearchWindow Search { get { return (SearchWindow)_Search; } set { _Search = value; } }
         public static AnswerWindow Answer { get { return (AnswerWindow)_Answer; } set { _Answer = value; } }
         public static MapWindow Map { get { return (MapWindow)_Map; } set { _Map = value; } }
-        public static WaitWindow Wait { get { return (WaitWindow)_Wait; } set { _Wait = value; } }
+        //処理中画面（最初に使う時に作成）
+        public static WaitWindow Wait
+        {
+            get
+            {
+                if (_Wait == null) _Wait = new WaitWindow();
+                return (WaitWindow)_Wait;
+            }
+            set { _Wait = value; }
+        }
         #endregion
 
         #region フラグ
@@ -473,7 +482,7 @@ namespace AnalyzeUma
         {
             AppClose = true;
             MsgWindow.AppClose = true;
-            foreach (Window win in new Window[] { Menu, Favorite, Operation, Search, Answer, Map, Wait })
+            foreach (Window win in new Window[] { Menu, Favorite, Operation, Search, Answer, Map, (WaitWindow)_Wait })
             {
                 if (win != null) win.Close();
             }
@@ -605,7 +614,6 @@ namespace AnalyzeUma
             bool result = false;
             Exception procException = null;
 
-            if (Wait == null) Wait = new WaitWindow();
             Wait.CancelUse = cancelUse;
             Wait.CancelFlag = false;
             WaitWindowOpenFlg = true;
@@ -638,7 +646,7 @@ namespace AnalyzeUma
         public static void GsbWaitClose()
         {
             WaitWindowOpenFlg = false;
-            if (Wait != null && Wait.IsVisible) Wait.Hide();
+            if (_Wait != null && Wait.IsVisible) Wait.Hide();
         }
 
         //画像出力先フォルダを開く
