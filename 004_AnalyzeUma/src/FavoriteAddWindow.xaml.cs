@@ -58,6 +58,7 @@ namespace AnalyzeUma
             try
             {
                 InitializeComponent();
+                _fo_param = new Common.FO_Parameter();
 
                 //テキストボックスクリア
                 ItemClear();

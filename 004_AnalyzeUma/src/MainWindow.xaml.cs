@@ -456,6 +456,12 @@ namespace AnalyzeUma
                 Topmost = false;
                 Microsoft.Win32.SystemEvents.DisplaySettingsChanged += new EventHandler(SystemEvents_DisplaySettingsChanged);
                 Application.Current.MainWindow = this;
+
+                //メニュー・お気に入り・操作履歴・回答の画面（閉じても隠すだけで使い回す）
+                Common.Menu = new MenuWindow();
+                Common.Favorite = new FavoriteWindow();
+                Common.Operation = new OperationWindow();
+                Common.Answer = new AnswerWindow();
             }
             catch (Exception err)
             {

@@ -80,6 +80,7 @@ namespace AnalyzeUma
 			try
 			{
 				this.InitializeComponent();
+				this._fo_param = new Common.FO_Parameter();
 
 				this.mapType		= MapType;
 				this.windowType		= WindowType;

@@ -353,12 +353,15 @@ namespace AnalyzeUma
                             switch (i)
                             {
                                 case 0:
+                                    this.btn1.Content = mstrBtnName[i];
                                     this.btn1.Visibility = Visibility.Visible;
                                     break;
                                 case 1:
+                                    this.btn2.Content = mstrBtnName[i];
                                     this.btn2.Visibility = Visibility.Visible;
                                     break;
                                 case 2:
+                                    this.btn3.Content = mstrBtnName[i];
                                     this.btn3.Visibility = Visibility.Visible;
                                     break;
                             }

@@ -140,6 +140,7 @@ namespace AnalyzeUma
             try
             {
                 InitializeComponent();
+                _fo_param = new Common.FO_Parameter();
                
                 //ウィンドウ位置指定
                 SetWindowShowPoint();

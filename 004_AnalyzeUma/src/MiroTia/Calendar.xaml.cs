@@ -102,6 +102,11 @@ namespace MiroTia
                     this._buttonsDay.Add(this.btn40);
                     this._buttonsDay.Add(this.btn41);
                     this._buttonsDay.Add(this.btn42);
+                    foreach (Button ctrlButton in this._buttonsDay)
+                    {
+                        ctrlButton.Click += this.btnDay_Click;
+                        ctrlButton.MouseMove += this.btnDay_MouseMove;
+                    }
                 }
             }
             catch (Exception ex)

@@ -2,11 +2,20 @@ using System.Windows;
 using System.Windows.Controls;
 using System.Windows.Media.Imaging;
 
+//PushButtonの既定スタイルはThemes/Generic.xaml
+[assembly: ThemeInfo(ResourceDictionaryLocation.None, ResourceDictionaryLocation.SourceAssembly)]
+
 namespace MiroTia
 {
     //押下状態を記憶するボタン
     public class PushButton : System.Windows.Controls.Button
     {
+        //既定スタイル（押下状態・画像・文字位置を描く）
+        static PushButton()
+        {
+            DefaultStyleKeyProperty.OverrideMetadata(typeof(MiroTia.PushButton), new FrameworkPropertyMetadata(typeof(MiroTia.PushButton)));
+        }
+
         //ボタンの押下フラグ
         public static DependencyProperty PushedProperty =
             DependencyProperty.Register("Pushed", typeof(bool), typeof(MiroTia.PushButton));
