@@ -53,6 +53,8 @@ Public Class AxJVLink
     Private ReadOnly mVersion As String
     Private mInit As Boolean
     Private mOpen As Boolean
+    ' Set by an open that found no data: reading then ends at once (0) instead of failing.
+    Private mNoData As Boolean
     Private mFiles As New List(Of String)
     Private mIndex As Integer
     Private mReader As StreamReader
@@ -148,7 +150,8 @@ Public Class AxJVLink
                 found.Sort(Function(a, b) String.CompareOrdinal(Path.GetFileName(a), Path.GetFileName(b)))
                 files.AddRange(found)
             Next
-            If files.Count = 0 Then Return -1
+            mNoData = (files.Count = 0)
+            If mNoData Then Return -1
             StartFiles(files, fromTime)
             readCount = files.Count
             downloadCount = files.Count
@@ -173,7 +176,8 @@ Public Class AxJVLink
                 found.Sort(StringComparer.Ordinal)
                 files.AddRange(found)
             Next
-            If files.Count = 0 Then Return -1
+            mNoData = (files.Count = 0)
+            If mNoData Then Return -1
             StartFiles(files, "")
             Return 0
         End SyncLock
@@ -196,7 +200,7 @@ Public Class AxJVLink
     ''' </summary>
     Public Function JVRead(ByRef buff As String, ByRef size As Integer, ByRef fileName As String) As Integer
         SyncLock mLock
-            If Not mOpen Then Return -203
+            If Not mOpen Then Return If(mNoData, 0, -203)
             Do
                 If mIndex >= mFiles.Count Then
                     fileName = Path.GetFileName(mFiles(mFiles.Count - 1))
@@ -240,6 +244,7 @@ Public Class AxJVLink
             CloseReader()
             mFiles = New List(Of String)
             mOpen = False
+            mNoData = False
             Return 0
         End SyncLock
     End Function
@@ -341,7 +346,7 @@ Public Class AxJVLink
             g.Clear(Color.White)
             g.DrawRectangle(Pens.Black, 0, 0, width - 1, height - 1)
             g.DrawString(text, Control.DefaultFont, Brushes.Black, New RectangleF(4, 4, width - 8, height - 8))
-            bmp.Save(filepath, format)
+            bmp.Save(Path.GetFullPath(filepath), format)
         End Using
         Return 0
     End Function
