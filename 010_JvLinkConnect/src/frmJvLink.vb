@@ -275,6 +275,7 @@ Public Class frmJvLink
         Try
             'データベースパスの設定
             Call clsDbCreate.GsbSetDatabasePath(frmDllCommon.mstrDbPath)
+            frmDllCommon.JvLinkDll = Me
 
             ' A blank SID is replaced before any JVInit, since JVInit receives mstrJvLinkSid.
             If frmDllCommon.mstrJvLinkSid.Trim = "" Then
@@ -751,7 +752,7 @@ Public Class frmJvLink
             'ＤＬ実績書込みマスタ更新処理
             'DBデータの更新がなかったときは行わない
             If pintReadType < 4 And blnDlWriteFlg = True Then
-                If frmDllCommon.gfnUpdateDlInfo(pintReadType, strDataSpace, strFromDate _
+                If frmDllCommon.gfnUpdateDlInfo(pintReadType, strDataSpace.Substring(0, 4), strFromDate _
                             , strLastFileStamp, strOldFilename _
                             , blnSetupCancelFlg, False) = False Then
 
@@ -988,7 +989,7 @@ Public Class frmJvLink
             Call frmDllCommon.gsbGetInitDate(pintReadType, strFromDate)
 
             '前回処理時のOldFileName取得
-            Call frmDllCommon.gsbGetLastDateDlInfo(pintReadType, PstrDataSpace, strFromDate, strOldFilename)
+            Call frmDllCommon.gsbGetLastDateDlInfo(pintReadType, PstrDataSpace.Substring(0, 4), strFromDate, strOldFilename)
 
             Select Case pintReadType
                 Case frmDllCommon.geReadType.ReadTypeNormal
@@ -1398,7 +1399,7 @@ Public Class frmJvLink
                     ' with the name of the file just read. A later failure or cancel therefore
                     ' does not undo the files already passed.
                     If frmDllCommon.gfnUpdateDlInfo(pintReadType, _
-                                                PstrDataSpace, _
+                                                PstrDataSpace.Substring(0, 4), _
                                                 strYear, _
                                                 strMonthDay, _
                                                 strReadFileName, _
@@ -3028,7 +3029,7 @@ Public Class frmJvLink
             btyName = System.Text.Encoding.GetEncoding(932).GetBytes(pstcImage.strName)
 
             'ファイルパスからImageデータ作成
-            image = System.Drawing.Image.FromFile(pstcImage.strFullFilePath)
+            image = System.Drawing.Image.FromFile(Path.GetFullPath(pstcImage.strFullFilePath))
             ima = New System.Drawing.ImageConverter
 
             'Imageデータをバイト配列に変換

@@ -2201,7 +2201,7 @@ Public Class frmJvLinkDll
         Try
             strName = System.Text.Encoding.GetEncoding(932).GetBytes(pstcImage.strName)
 
-            objImg = System.Drawing.Image.FromFile(pstcImage.strFullFilePath)
+            objImg = System.Drawing.Image.FromFile(Path.GetFullPath(pstcImage.strFullFilePath))
             inc = New System.Drawing.ImageConverter
             bytData = inc.ConvertTo(objImg, GetType(Byte()))
 
