@@ -3,7 +3,7 @@
 Module Program
     Function Main(args As String()) As Integer
         If args.Length = 0 Then
-            Console.Error.WriteLine("usage: Example COMMAND [ARGS]   (commands: log, controls, codes, db, print)")
+            Console.Error.WriteLine("usage: Example COMMAND [ARGS]   (commands: log, controls, codes, db, print, jvlink)")
             Return 2
         End If
         Dim rest() As String = args.Skip(1).ToArray()
@@ -13,6 +13,7 @@ Module Program
             Case "codes" : Return CmdCodes.Run(rest)
             Case "db" : Return CmdDb.Run(rest)
             Case "print" : Return CmdPrint.Run(rest)
+            Case "jvlink" : Return CmdJvLink.Run(rest)
         End Select
         Console.Error.WriteLine("unknown command: " & args(0))
         Return 2
