@@ -755,7 +755,7 @@ namespace AnalyzeUma
                             {
                                 if (Column > 3)
                                 {
-                                    switch (_ColCodeData[Column - 4].ToString())
+                                    switch (_ColCodeData[Column - 4].ToString().PadLeft(2, '0'))
                                     {
                                         case "01":
                                         case "02":
@@ -1085,6 +1085,7 @@ namespace AnalyzeUma
                     for (int Col = 0; Col < _ColCodeData.Length; Col++)
                     {
                         IsData = false;
+                        wFastestTime = "";
 
                         //--  レース数分繰り返し
                         for (int Rnt = 0; Rnt < UmaDataDtl.Count; Rnt++)

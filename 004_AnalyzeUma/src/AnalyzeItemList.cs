@@ -271,8 +271,10 @@ namespace AnalyzeUma
                 }
 
                 //印刷
-                Common.Wait.Messege = "印刷中";
-                Common.Wait.CancelUse = false;
+                if (Common.WaitWindowOpenFlg)
+                {
+                    WaitPrintMessage();
+                }
 
                 string[] vPageInfo = new string[1];
                 string[][] vItemInfo = new string[1][];
@@ -347,13 +349,30 @@ namespace AnalyzeUma
             RItemInfo = (string[])arrItemInfo.ToArray(typeof(string));
         }
 
+        // 処理中画面（WPF）のキャンセル押下状態：処理中画面が開いている時だけ読む
+        private static bool WaitCancelFlag()
+        {
+            if (Common.Wait.CancelFlag.Equals(true))
+            {
+                return true;
+            }
+            return false;
+        }
+
+        // 処理中画面（WPF）を印刷中の表示にする：処理中画面が開いている時だけ呼ぶ
+        private static void WaitPrintMessage()
+        {
+            Common.Wait.Messege = "印刷中";
+            Common.Wait.CancelUse = false;
+        }
+
         private bool CancelCheck()
         {
             bool bRes = false;
 
             try
             {
-                if (Common.Wait.CancelFlag.Equals(true))
+                if (Common.WaitWindowOpenFlg && WaitCancelFlag())
                 {
                     _CancelFlag = true;
                     bRes = true;

@@ -276,8 +276,10 @@ namespace AnalyzeUma
                     return false;
                 }
 
-                Common.Wait.Messege = "印刷中";
-                Common.Wait.CancelUse = false;
+                if (Common.WaitWindowOpenFlg)
+                {
+                    WaitPrintMessage();
+                }
 
                 //出力前整形・体裁変更
                 aCom.ColInitNameLastMove(aCom.AnalyzeTable);
@@ -343,6 +345,23 @@ namespace AnalyzeUma
 
         #region 非公開メソッド
 
+        // 処理中画面（WPF）のキャンセル押下状態：処理中画面が開いている時だけ読む
+        private static bool WaitCancelFlag()
+        {
+            if (Common.Wait.CancelFlag.Equals(true))
+            {
+                return true;
+            }
+            return false;
+        }
+
+        // 処理中画面（WPF）を印刷中の表示にする：処理中画面が開いている時だけ呼ぶ
+        private static void WaitPrintMessage()
+        {
+            Common.Wait.Messege = "印刷中";
+            Common.Wait.CancelUse = false;
+        }
+
         /// <summary>
         /// キャンセル確認を行う
         /// </summary>
@@ -352,7 +371,7 @@ namespace AnalyzeUma
 
             try
             {
-                if (Common.Wait.CancelFlag.Equals(true))
+                if (Common.WaitWindowOpenFlg && WaitCancelFlag())
                 {
                     this._CancelFlag = true;
                     ret = true;

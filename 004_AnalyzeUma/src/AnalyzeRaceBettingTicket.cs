@@ -142,8 +142,10 @@ namespace AnalyzeUma
                 }
 
                 #region 印刷処理
-                Common.Wait.Messege = "印刷中";
-                Common.Wait.CancelUse = false;
+                if (Common.WaitWindowOpenFlg)
+                {
+                    WaitPrintMessage();
+                }
 
                 //印刷ページフォーマットと項目情報
                 string[] tmpHeaderInfo = new string[1];
@@ -447,6 +449,23 @@ namespace AnalyzeUma
             RItemInfo = (string[])ItemData.ToArray(typeof(string));
         }
 
+        // 処理中画面（WPF）のキャンセル押下状態：処理中画面が開いている時だけ読む
+        private static bool WaitCancelFlag()
+        {
+            if (Common.Wait.CancelFlag.Equals(true))
+            {
+                return true;
+            }
+            return false;
+        }
+
+        // 処理中画面（WPF）を印刷中の表示にする：処理中画面が開いている時だけ呼ぶ
+        private static void WaitPrintMessage()
+        {
+            Common.Wait.Messege = "印刷中";
+            Common.Wait.CancelUse = false;
+        }
+
         /// <summary>
         /// キャンセル判定
         /// </summary>
@@ -456,7 +475,7 @@ namespace AnalyzeUma
             bool retCan = false;
             try
             {
-                if (Common.Wait.CancelFlag.Equals(true))
+                if (Common.WaitWindowOpenFlg && WaitCancelFlag())
                 {
                     _CancelFlag = true;
                     retCan = true;

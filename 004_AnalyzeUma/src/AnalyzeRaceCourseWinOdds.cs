@@ -170,8 +170,10 @@ namespace AnalyzeUma
 				{
 					return false;
 				}
-				AnalyzeUma.Common.Wait.Messege = "印刷中";
-				AnalyzeUma.Common.Wait.CancelUse = false;
+				if (AnalyzeUma.Common.WaitWindowOpenFlg)
+				{
+					WaitPrintMessage();
+				}
 				string[] strPageInfo = new string[1];
 				string[][] strItemInfo = new string[1][];
 				GetPrintFormatData(AnalyzeUma.Properties.Resources.AnalyzeRaceCourseFrameOrder, ref strPageInfo, ref strItemInfo[0]);
@@ -329,12 +331,29 @@ namespace AnalyzeUma
 			RItemInfo = (string[])al.ToArray(typeof(string));
 		}
 
+		// 処理中画面（WPF）のキャンセル押下状態：処理中画面が開いている時だけ読む
+		private static bool WaitCancelFlag()
+		{
+			if (AnalyzeUma.Common.Wait.CancelFlag.Equals(true))
+			{
+				return true;
+			}
+			return false;
+		}
+
+		// 処理中画面（WPF）を印刷中の表示にする：処理中画面が開いている時だけ呼ぶ
+		private static void WaitPrintMessage()
+		{
+			AnalyzeUma.Common.Wait.Messege = "印刷中";
+			AnalyzeUma.Common.Wait.CancelUse = false;
+		}
+
 		private bool CancelCheck()
 		{
 			bool RtnFlag = false;
 			try
 			{
-				if (AnalyzeUma.Common.Wait.CancelFlag.Equals(true))
+				if (AnalyzeUma.Common.WaitWindowOpenFlg && WaitCancelFlag())
 				{
 					_CancelFlag = true;
 					RtnFlag = true;

@@ -209,8 +209,10 @@ namespace AnalyzeUma
                         RankingSort(ref ResultData);
 
                         // 印刷
-                        Common.Wait.Messege = "印刷中";
-                        Common.Wait.CancelUse = false;
+                        if (Common.WaitWindowOpenFlg)
+                        {
+                            WaitPrintMessage();
+                        }
 
                         // タイトル印刷内容
                         dtTitle.Columns.Add("ItemName", typeof(string));
@@ -461,6 +463,10 @@ namespace AnalyzeUma
                                     continue;
                             }
 
+                            // 出走回数カウントアップ
+                            TanshoRaceCnt = TanshoRaceCnt + 1;
+                            FukushoRaceCnt = FukushoRaceCnt + 1;
+
                             // 着順が1～3着出なければ次へ
                             if (!int.Parse(JvSeUma.KakuteiJyuni).Equals(1) &&
                                 !int.Parse(JvSeUma.KakuteiJyuni).Equals(2) &&
@@ -677,6 +683,10 @@ namespace AnalyzeUma
                                 case "2":
                                     continue;
                             }
+
+                            // 出走回数カウントアップ
+                            TanshoRaceCnt = TanshoRaceCnt + 1;
+                            FukushoRaceCnt = FukushoRaceCnt + 1;
 
                             // 着順が1～3着出なければ次へ
                             if (!int.Parse(JvSeUma.KakuteiJyuni).Equals(1) &&
@@ -895,6 +905,10 @@ namespace AnalyzeUma
                                     continue;
                             }
 
+                            // 出走回数カウントアップ
+                            TanshoRaceCnt = TanshoRaceCnt + 1;
+                            FukushoRaceCnt = FukushoRaceCnt + 1;
+
                             // 着順が1～3着出なければ次へ
                             if (!int.Parse(JvSeUma.KakuteiJyuni).Equals(1) &&
                                 !int.Parse(JvSeUma.KakuteiJyuni).Equals(2) &&
@@ -996,9 +1010,6 @@ namespace AnalyzeUma
                     {
                         if (tmp.PayTansyo[i].Umaban.Equals(JvSeUma.Umaban))
                         {
-                            // 出走回数カウントアップ
-                            TanshoRaceCnt = TanshoRaceCnt + 1;
-
                             // 単勝払戻金加算
                             TanshoMoney = TanshoMoney + long.Parse(tmp.PayTansyo[i].Pay);
 
@@ -1037,9 +1048,6 @@ namespace AnalyzeUma
                     {
                         if (tmp.PayFukusyo[i].Umaban.Equals(JvSeUma.Umaban))
                         {
-                            // 出走回数カウントアップ
-                            FukushoRaceCnt = FukushoRaceCnt + 1;
-
                             // 複勝払戻金加算
                             FukushoMoney = FukushoMoney + long.Parse(tmp.PayFukusyo[i].Pay);
 
@@ -1228,6 +1236,23 @@ namespace AnalyzeUma
             RItemInfo = (string[])items.ToArray(typeof(string));
         }
 
+        // 処理中画面（WPF）のキャンセル押下状態：処理中画面が開いている時だけ読む
+        private static bool WaitCancelFlag()
+        {
+            if (Common.Wait.CancelFlag.Equals(true))
+            {
+                return true;
+            }
+            return false;
+        }
+
+        // 処理中画面（WPF）を印刷中の表示にする：処理中画面が開いている時だけ呼ぶ
+        private static void WaitPrintMessage()
+        {
+            Common.Wait.Messege = "印刷中";
+            Common.Wait.CancelUse = false;
+        }
+
         /// --------------------------------------------------------------------
         /// <summary>
         /// キャンセルキー判定を行う
@@ -1241,7 +1266,7 @@ namespace AnalyzeUma
             try
             {
                 // キャンセルされた場合
-                if (Common.Wait.CancelFlag.Equals(true))
+                if (Common.WaitWindowOpenFlg && WaitCancelFlag())
                 {
                     _CancelFlag = true;
                     RetBool = true;

@@ -307,6 +307,8 @@ namespace AnalyzeUma
                                 default:
                                     if (ListJvSeUmaOrderBy[cnt_start].KettoNum.Equals(tmp_JvSeUma.KettoNum))
                                     {
+                                        TanshoRaceCnt += 1;
+                                        FukushoRaceCnt += 1;
                                         //１～３着のみ抽出
                                         if (!int.Parse(tmp_JvSeUma.KakuteiJyuni).Equals(1))
                                         {
@@ -381,8 +383,10 @@ namespace AnalyzeUma
                     if (ListPrintData.Count() > 0)
                     {
                         //待機画面を表示
-                        Common.Wait.Messege = "印刷中";
-                        Common.Wait.CancelUse = false;
+                        if (Common.WaitWindowOpenFlg)
+                        {
+                            WaitPrintMessage();
+                        }
 
                         #region 印刷処理
                         //列情報の定義
@@ -492,7 +496,6 @@ namespace AnalyzeUma
                     {
                         if (JvHr.PayTansyo[i].Umaban.Equals(JvSeUma.Umaban))
                         {
-                            TanshoRaceCnt += 1;
                             TanshoMoney += Int64.Parse(JvHr.PayTansyo[i].Pay);
                             return;
                         }
@@ -521,7 +524,6 @@ namespace AnalyzeUma
                     {
                         if (JvHr.PayFukusyo[i].Umaban.Equals(JvSeUma.Umaban))
                         {
-                            FukushoRaceCnt += 1;
                             FukushoMoney += Int64.Parse(JvHr.PayFukusyo[i].Pay);
                             return;
                         }
@@ -585,6 +587,23 @@ namespace AnalyzeUma
         #endregion
 
         #region 連携処理
+        // 処理中画面（WPF）のキャンセル押下状態：処理中画面が開いている時だけ読む
+        private static bool WaitCancelFlag()
+        {
+            if (Common.Wait.CancelFlag.Equals(true))
+            {
+                return true;
+            }
+            return false;
+        }
+
+        // 処理中画面（WPF）を印刷中の表示にする：処理中画面が開いている時だけ呼ぶ
+        private static void WaitPrintMessage()
+        {
+            Common.Wait.Messege = "印刷中";
+            Common.Wait.CancelUse = false;
+        }
+
         /// <summary>
         /// キャンセル処理チェック
         /// </summary>
@@ -593,7 +612,7 @@ namespace AnalyzeUma
             bool bReturn = false;
             try
             {
-                if (Common.Wait.CancelFlag.Equals(true))
+                if (Common.WaitWindowOpenFlg && WaitCancelFlag())
                 {
                     _CancelFlag = true;
                     bReturn = true;

@@ -723,6 +723,7 @@ namespace AnalyzeUma
             {
                 jv_se_race_umaWk = new JV_SE_RACE_UMA();
                 readMode = BriraRen.BriraRen.READMODE.READ_FIRST;
+                ResultData = null;
 
                 // ＪＲＡＶＡＮデータ情報
                 SelectInfoArray = new BriraRen.BriraRen.SelectInfo[8];
@@ -1645,6 +1646,7 @@ namespace AnalyzeUma
             {
                 jv_hr_payWk = new JV_HR_PAY();
                 readMode = BriraRen.BriraRen.READMODE.READ_FIRST;
+                ResultData = null;
 
                 // ＪＲＡＶＡＮデータ情報
                 SelectInfoArray = new BriraRen.BriraRen.SelectInfo[6];

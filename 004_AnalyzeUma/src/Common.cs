@@ -214,7 +214,8 @@ namespace AnalyzeUma
     {
         #region 定数
         public const string APP_NAME = "AnalyzeUma";
-        public const string JRAVAN_NAME = "AnalyzeUmaJRAVAN";
+        //JVデータベースを作成したアプリ名（010が作成時に書き込む名前）
+        public const string JRAVAN_NAME = JvLinkConnect.clsDbCreate.SYSTEM_NAME;
         public const string SYSTEM_ERR_MESSAGE1 = "システムエラーが発生しました。プログラムを終了します。";
         public const string SYSTEM_ERR_MESSAGE2 = "環境設定でエラーが発生しました。プログラムを終了します。";
         //印刷ページ数の警告を出すページ数
@@ -426,17 +427,17 @@ namespace AnalyzeUma
             Retire = 1,
         }
 
-        //券種（払戻の券種番号）
+        //券種（馬券別配当の集計表・行の位置 0～7）
         public enum BetTicketShikibetsu
         {
-            Tansyo = 1,
-            Fukusyo = 2,
-            Wakuren = 3,
-            Umaren = 4,
-            Wide = 5,
-            Umatan = 6,
-            Sanrenpuku = 7,
-            Sanrentan = 8,
+            Tansyo = 0,
+            Fukusyo = 1,
+            Wakuren = 2,
+            Umaren = 3,
+            Wide = 4,
+            Umatan = 5,
+            Sanrenpuku = 6,
+            Sanrentan = 7,
         }
 
         //回収率ランキングの対象（馬・騎手・調教師）
