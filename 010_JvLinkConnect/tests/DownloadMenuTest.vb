@@ -243,6 +243,7 @@ Public Class DownloadMenuTest
             Click(run, frm, "btnJvDataNormal")
             Assert.Equal({" JV-Data読み込み（通常）を実行しますか？", Done}, run.Messages)
             Assert.Contains("全ファイル読み込み完了", Find(Of TextBox)(frm, "txtOut").Text)
+            Assert.Contains("インデックスソート終了時間", Find(Of TextBox)(frm, "txtOut").Text)
             Assert.True(RaceHas("TEST KINEN"))
             Assert.True(Has(GetType(clsJV_UM_UMA), clsJV_UM_UMA.gstrTNM_JvUmUma, "TEST HORSE"))
             ' The run is recorded, so the next one finds nothing newer.
