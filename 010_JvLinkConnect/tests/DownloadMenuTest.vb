@@ -233,10 +233,12 @@ Public Class DownloadMenuTest
     End Sub
 
     <Fact>
-    Public Sub OlderMenuCreatesTheDatabaseAndDownloadsAllKindsInOneRun()
+    Public Sub OlderMenuCreatesTheDatabaseDownloadsAllKindsInOneRunAndStoresImages()
         Using run As New DialogRun(), frm As New frmJvLink() With {.DbPath = Path.Combine(run.DbDir, "new"), .JvLinkSID = "UNITTEST"}
-            run.DataFile("RACE" & Stamp(Now.AddDays(-2)) & ".txt", Ra("Hondai=TEST KINEN"))
+            run.DataFile("RACE" & Stamp(Now.AddDays(-2)) & ".txt", Ra("Hondai=TEST KINEN"),
+                         DialogRun.RaceRec(GetType(clsJV_SE_RACE_UMA), "SE", "Umaban=01", "KettoNum=2020100001", "Fukusyoku=BLUE WHITE STAR"))
             run.DataFile("DIFF" & Stamp(Now.AddDays(-1)) & ".txt", DialogRun.Rec(GetType(clsJV_UM_UMA), "UM", "KettoNum=2020100001", "Bamei=TEST HORSE"))
+            run.DataFile("COMM" & Stamp(Now.AddDays(-1)) & ".txt", DialogRun.Rec(GetType(clsJV_CS_COURSE), "CS", "JyoCD=05", "Kyori=2400", "TrackCD=11", "KaishuDate=20230101"))
             frm.Show()
             Click(run, frm, "btnTableCreate")
             Assert.Contains("データベース作成終了時間", Find(Of TextBox)(frm, "txtOut").Text)
@@ -249,6 +251,11 @@ Public Class DownloadMenuTest
             ' The run is recorded, so the next one finds nothing newer.
             Click(run, frm, "btnJvDataNormal")
             Assert.Equal("取り込むデータは存在しません。", run.Messages.Last())
+            Click(run, frm, "btnJvGameFuku")
+            Click(run, frm, "btnJvCourse")
+            Assert.Equal({"勝負服画像更新が終了しました。", "コース画像更新が終了しました。"}, {run.Messages(5), run.Messages(7)})
+            Assert.Equal("BM", Text.Encoding.ASCII.GetString(Image(clsFUKU_IMG.gstrTNM_FukuImg, "Fukusyoku", "BLUE WHITE STAR"), 0, 2))
+            Assert.Equal("GIF", Text.Encoding.ASCII.GetString(Image(clsCOURSE_IMG.gstrTNM_CourseImg, "Course", "2023010105240011"), 0, 3))
             Click(run, frm, "btnEnd")
         End Using
     End Sub
