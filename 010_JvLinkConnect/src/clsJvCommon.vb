@@ -333,6 +333,7 @@ Public Class clsJvCommon
         Dim inxFld() As BriraRen.BriraRen.FieldInfo = Nothing
         Dim selectInfo() As BriraRen.BriraRen.SelectInfo = Nothing
         Dim m, j As Integer
+        Dim allNames() As String = Nothing
 
         Try
 
@@ -380,6 +381,15 @@ Public Class clsJvCommon
                     Return False
                 End If
                 j += 1
+            Next
+
+            ' The sub-tables of a divided table (name+value) are listed only by BriraRen itself.
+            ' Each is moved as a table of its own before the files are copied, or its rows are lost.
+            CType(clsDbCreate.gBriraRen, BriraRen.BriraRen).TableNameGet(allNames)
+            For Each subName As String In If(allNames, {})
+                If subName.StartsWith(srcTableName & "+") AndAlso Not gfnTableMove(subName, dstTableName & subName.Substring(srcTableName.Length)) Then
+                    Return False
+                End If
             Next
 
             ' This matches every file in the database folder whose name begins with the source

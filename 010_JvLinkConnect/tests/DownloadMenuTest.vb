@@ -184,11 +184,11 @@ Public Class DownloadMenuTest
 
     ''' <summary>
     ''' Tables of the 4.x layout as the conversion leaves them: each moved aside under JV4X0_ and
-    ''' created anew, the old race table holding a race (one table, not divided by year).
+    ''' created anew, the old race table holding a race (divided by year, as races are written).
     ''' </summary>
     Private Shared Sub OldLayoutTables(raceNum As String)
         Assert.True(clsTbCreate.GfnJraVanTableUpdate_4X0())
-        Assert.True(clsDbCreate.gBriraRen.DataWrite(clsJV_RA_RACE.gstrTNM_BkupJvRaRace, Ra("RaceNum=" & raceNum, "Hondai=MOVED RACE") & vbCrLf, False, ""))
+        Assert.True(clsDbCreate.gBriraRen.DataWrite(clsJV_RA_RACE.gstrTNM_BkupJvRaRace, Ra("RaceNum=" & raceNum, "Hondai=MOVED RACE") & vbCrLf, False, "Year"))
     End Sub
 
     <Fact>

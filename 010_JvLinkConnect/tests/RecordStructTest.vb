@@ -4,7 +4,6 @@ Imports Xunit
 ''' <summary>
 ''' Record lines parsed into fields by the download's own callers.
 ''' </summary>
-<Collection("clsDbCreate")>
 Public Class RecordStructTest
     ''' <summary>
     ''' A downloaded SE record gives its silks code (bytes 169-228), a CS record its course key

@@ -5,11 +5,11 @@ Imports Xunit
 ''' <summary>
 ''' The 4.x update: every table is moved aside and made anew, then its rows come back.
 ''' </summary>
-<Collection("clsDbCreate")>
 Public Class Transfer4X0Test
     ''' <summary>
     ''' An old-layout UM table (1577-byte rows) comes back in the current 1609-byte layout with the
-    ''' shared fields in place and the added width blank, and no JV4X0_ table is left.
+    ''' shared fields in place and the added width blank; a year-divided RA table's row comes back
+    ''' as it was; no JV4X0_ table is left.
     ''' </summary>
     <Fact>
     Public Sub OldLayoutRowsComeBackInTheCurrentLayout()
@@ -21,6 +21,8 @@ Public Class Transfer4X0Test
                                         Field("KettoNum", 10, PRIMARY_KEY.PRIMARY_KEY), Field("Rest", 1554), Field("crlf", 2)}))
         Dim oldUm As Object = Line(1577, 1, "UM1", 4, "20070101", 12, "2004100001", 47, "OLDHORSE", 1570, "END")
         Assert.True(db.DataWrite(um, oldUm, False))
+        Dim ra As Object = Line(1272, 1, "RA7", 4, "20070101", 12, "2007010106010101", 698, "1600")
+        Assert.True(db.DataWrite(clsJV_RA_RACE.gstrTNM_JvRaRace, ra, False, "Year"))
 
         Assert.True(clsTbCreate.GfnJraVanTableUpdate_4X0())
         Assert.True(clsTbCreate.GfnJraVanTableTransferCheck_4X0())
@@ -31,6 +33,7 @@ Public Class Transfer4X0Test
         Dim uma As New JVLink_Stluct.JV_UM_UMA
         uma.SetData(umRows(0))
         Assert.Equal("OLDHORSE", uma.Bamei.Trim())
+        Assert.Equal({CStr(ra)}, Rows(clsJV_RA_RACE.gstrTNM_JvRaRace, "Year", "MonthDay", "JyoCD", "Kaiji", "Nichiji", "RaceNum"))
         Assert.False(clsTbCreate.GfnJraVanTableTransferCheck_4X0())
     End Sub
 End Class
