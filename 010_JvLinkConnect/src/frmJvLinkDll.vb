@@ -168,7 +168,7 @@ Public Class frmJvLinkDll
 
         Dim strVersion As String = ""
         Try
-            JvLinkDll = New frmJvLinkDll()
+            JvLinkDll = Me
             frmDllCommon.BackgroundWorker = BackgroundWorker1
             ProgressImport = prgImport
             ImportCountString = lblImportCountString
