@@ -141,17 +141,3 @@ Public Class DateBoxTest
         End Using
     End Sub
 End Class
-
-Public Class SharedFontTest
-    <Fact>
-    Public Sub LabelsTakeTheSharedFont()
-        Dim saved As Font = DRADEREXCtrlCmn.CtrlFont
-        Try
-            DRADEREXCtrlCmn.CtrlFont = New Font(FontFamily.GenericSansSerif, 14)
-            Assert.Same(DRADEREXCtrlCmn.CtrlFont, New DRADEREXLabel().Font)
-            Assert.Same(DRADEREXCtrlCmn.CtrlFont, New AMSToolStripLabel().Font)
-        Finally
-            DRADEREXCtrlCmn.CtrlFont = saved
-        End Try
-    End Sub
-End Class

@@ -1508,7 +1508,7 @@ Partial Public Class JvLinkDllWindow
             btnJvCourse.IsEnabled = True
             btnGcCollect.IsEnabled = True
             btnSetJvLink.IsEnabled = True
-            btnDataTransfer.IsEnabled = False
+            btnDataTransfer.IsEnabled = True
 
             ' Outside data transfer mode, GfnJraVanTableTransferCheck_4X0 decides whether the
             ' transfer button is visible. In that mode the button stays hidden.

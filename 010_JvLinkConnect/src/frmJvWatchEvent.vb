@@ -57,8 +57,8 @@ Public Class frmJvWatchEvent
     Private mblnJvWeatherStatus As Boolean = False
     Private mblnJvWeightStatus As Boolean = False
     ''' <summary>
-    ''' True while queued notices may be dispatched. Set by GfnReceiveStart and cleared by
-    ''' GfnReceiveEnd and FormClosed.
+    ''' True while queued notices may be dispatched. Set by GfnReceiveStart, and by gfnJvInit
+    ''' once its watch starts (the Load path); cleared by GfnReceiveEnd and FormClosed.
     ''' </summary>
     Private mblnJvRTOpenFlg As Boolean = False
     ''' <summary>

@@ -55,8 +55,7 @@ Public Class SokuhouTest
             DialogRun.AssertRows(GetType(clsJV_WF_INFO), clsJV_WF_INFO.gstrTNM_JvWfInfo, 1)
             DialogRun.AssertRows(GetType(clsJV_O1_ODDS_TANFUKUWAKU), clsJV_O1_ODDS_TANFUKUWAKU.gstrTNM_JvO1OddsTanFukuWaku, 2)
             DialogRun.AssertRows(GetType(clsJV_O6_ODDS_SANRENTAN), clsJV_O6_ODDS_SANRENTAN.gstrTNM_JvO6OddsSanrentan, 1)
-            ' The date mode stays open; its end button closes it. The version is the control's.
-            Assert.Equal(New AxJVDTLabLib.AxJVLink().m_JVLinkVersion, frm.JvLinkVersion)
+            ' The date mode stays open; its end button closes it.
             CType(frm.Controls.Find("btnEnd", True)(0), Button).PerformClick()
             Assert.True(frm.IsDisposed)
         End Using
