@@ -8,8 +8,11 @@ if ! command -v cupsd >/dev/null 2>&1 || ! command -v lpadmin >/dev/null 2>&1; t
   apt-get update -qq
   DEBIAN_FRONTEND=noninteractive apt-get install -y -qq cups-daemon cups-client >/dev/null
 fi
-pgrep -x cupsd >/dev/null || cupsd
-for i in $(seq 50); do lpstat -r >/dev/null 2>&1 && break; sleep 0.2; done
+# Asks the scheduler itself: a killed cupsd may stay behind as a zombie that pgrep still finds, and
+# `lpstat -r` exits 0 whether or not the scheduler runs.
+running() { LC_ALL=C lpstat -r 2>/dev/null | grep -qx 'scheduler is running'; }
+running || cupsd
+for i in $(seq 50); do running && break; sleep 0.2; done
 ppd=$(mktemp --suffix=.ppd)
 cat >"$ppd" <<'PPD'
 *PPD-Adobe: "4.3"
@@ -46,6 +49,6 @@ cat >"$ppd" <<'PPD'
 *PaperDimension A4/A4: "595.5 842"
 *PaperDimension Letter/Letter: "612 792"
 PPD
-lpadmin -p AmsPrintStandIn -E -v file:/dev/null -P "$ppd" 2>/dev/null
+lpadmin -p AmsPrintStandIn -E -v file:/dev/null -P "$ppd"
 lpadmin -d AmsPrintStandIn
 rm -f "$ppd"
