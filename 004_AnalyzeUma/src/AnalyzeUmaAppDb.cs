@@ -805,7 +805,7 @@ namespace AnalyzeUma
 
                     for (int intLoopBh = 0; intLoopBh < wkPriority.Length; intLoopBh++)
                     { 
-                        intPriTemp = wkPriority[intLoopBh];
+                        intPriTemp = wkPriority[intmin];
 
                         //優先順位をチェックして、保持内容に最大値があれば、保持場所を記録する
                         for (int intLoopBh2 = intLoopBh + 1; intLoopBh2 < wkPriority.Length; intLoopBh2++)

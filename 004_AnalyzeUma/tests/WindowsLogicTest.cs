@@ -52,6 +52,11 @@ namespace AnalyzeUmaTests
             Assert.Equal(new[] { "E", "A", "B", "C" }, buttons);
             Assert.Equal(new[] { "05", "01", "02", "03" }, keys);
 
+            // B moved last: B's slot, which holds the lowest-ranked of the four read first, makes room for E, not D's
+            Assert.True(appDb.FavoriteDataUpdWrite("02", "B", "B", "", 6));
+            Assert.True(appDb.GetFavoriteMenuButtonData(ref buttons, ref keys));
+            Assert.Equal(new[] { "E", "A", "C", "D" }, buttons);
+
             // ItemSelectWindos (favourites, other): every favourite, from the fourth on after sorting
             List<AnalyzeUmaAppTable.APP_FAVORITE> all = null;
             Assert.True(appDb.GetFavoriteAllData(ref all));
