@@ -201,7 +201,7 @@ namespace AnalyzeUma
                 //コピー元のディレクトリを削除
                 foreach (string sCopyFolder in strSubDirs.Reverse())
                 {
-                    if (wstrDest != sCopyFolder + Path.DirectorySeparatorChar)
+                    if (!wstrDest.StartsWith(sCopyFolder + Path.DirectorySeparatorChar, StringComparison.Ordinal) && !(sCopyFolder + Path.DirectorySeparatorChar).StartsWith(wstrDest, StringComparison.Ordinal))
                     {
                         Directory.Delete(sCopyFolder, true);
                     }

@@ -83,6 +83,25 @@ namespace AnalyzeUmaTests
             }
         }
 
+        // ConfigSetWindow moves the JV data when its folder changes, here to a folder two levels below the old one
+        [Fact]
+        public void JvDataMovesToAFolderBelowTheOldOne()
+        {
+            string old = Path.Combine(Path.GetTempPath(), "jvmove" + System.Guid.NewGuid().ToString("N"));
+            string moved = Path.Combine(old, "DATA", "NEW");
+            Directory.CreateDirectory(Path.Combine(old, "DATA"));
+            File.WriteAllText(Path.Combine(old, "DATA", "RA.dat"), "RA");
+            File.WriteAllText(Path.Combine(old, "SE.dat"), "SE");
+
+            AnalyzeUmaConfigSet configSet = new AnalyzeUmaConfigSet();
+            configSet.SourceFolder = old;
+            configSet.DestFolder = moved;
+            Assert.True(configSet.GfnCopyDirectory());
+            Assert.Equal("RA", File.ReadAllText(Path.Combine(moved, "DATA", "RA.dat")));
+            Assert.Equal("SE", File.ReadAllText(Path.Combine(moved, "SE.dat")));
+            Directory.Delete(old, true);
+        }
+
         [Fact]
         public void VersionUpStoresTheProgramVersionAtStart()
         {
