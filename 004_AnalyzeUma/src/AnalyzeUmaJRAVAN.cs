@@ -451,7 +451,7 @@ namespace AnalyzeUma
                     readMode = BriraRen.BriraRen.READMODE.READ_NEXT;
                 }
 
-                blnRetc = true;
+                blnRetc = (readMode == BriraRen.BriraRen.READMODE.READ_NEXT);
 
                 return blnRetc;
             }
@@ -691,7 +691,7 @@ namespace AnalyzeUma
                     readMode = BriraRen.BriraRen.READMODE.READ_NEXT;
                 }
 
-                blnRetc = true;
+                blnRetc = (readMode == BriraRen.BriraRen.READMODE.READ_NEXT);
 
                 return blnRetc;
             }
