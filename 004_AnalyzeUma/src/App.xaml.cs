@@ -134,9 +134,11 @@ namespace AnalyzeUma
         //バックグラウンドタスク内でハンドルされなかった未処理例外が発生したとき
         private void TaskScheduler_UnobservedTaskException(object sender, UnobservedTaskExceptionEventArgs e)
         {
+            bool createdLM = false;
             if (Common.LM == null)
             {
                 Common.LM = new AnalyzeUmuLogMessage();
+                createdLM = true;
             }
             try
             {
@@ -151,7 +153,10 @@ namespace AnalyzeUma
             }
             finally
             {
-                Common.LM = null;
+                if (createdLM)
+                {
+                    Common.LM = null;
+                }
             }
         }
         //ハンドルされなかった未処理例外が発生したとき
