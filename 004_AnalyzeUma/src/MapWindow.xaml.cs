@@ -284,9 +284,13 @@ namespace AnalyzeUma
 								}
 							}
 						}
-						else
+						else if( i == mapNo )
 						{
 							nextPageNo = i;
+						}
+						else if( CheckHoldingJo( i ) )
+						{
+							return( true );
 						}
 					}
 				}
