@@ -211,6 +211,7 @@ namespace AMSMessage
 
                 if (iconOk == true)
                 {
+                    icon = (Icon)icon.Clone();
                     ImgIcon.Source = Imaging.CreateBitmapSourceFromHIcon(icon.Handle, System.Windows.Int32Rect.Empty, BitmapSizeOptions.FromEmptyOptions());
                     icon.Dispose();
                 }
