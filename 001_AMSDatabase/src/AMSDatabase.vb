@@ -206,8 +206,8 @@ Public Class AMSDatabase
         ' Trim throws if the source FolderPath is Nothing. This instance keeps its own new
         ' BriraRenDiv; only settings are copied, and the source's BriraRenDiv is not shared.
         MclsBriraRen.BriraRenPath = MstrFolderPath.Trim
-        ' MblnExclusion is not copied from clsObject and is never assigned before this line, so
-        ' this always passes False.
+        ' MblnExclusion is copied from clsObject, so this passes the source's setting.
+        MblnExclusion = clsObject.ExclusionDisable
         MclsBriraRen.ExclusionDisable = MblnExclusion
     End Sub
 #End Region
