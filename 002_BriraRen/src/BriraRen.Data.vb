@@ -732,7 +732,7 @@ Partial Public Class BriraRen
 		Dim lngTDPos As Long
 		Dim fioAmsIdxRead As FileStream = Nothing
 		Dim bytWrite() As Byte
-		Dim chrIndex() As Char
+		Dim bytIndex() As Byte
 
 		Dim blnSetInf As Boolean
 
@@ -742,10 +742,10 @@ Partial Public Class BriraRen
 		Dim strIdxFileName As String = ""
 		Dim strTableFlag As String = ""
 		Dim strReadLine As String
-		Dim sbTrsc As StreamReader = Nothing
+		Dim sbTrsc As FileStream = Nothing
 		Dim sbAmsTD As StreamWriter = Nothing
 
-		chrIndex = New Char((60) - 1) {}
+		bytIndex = New Byte((60) - 1) {}
 		blnSetInf = False
 		DataDelete = False
 		Try
@@ -786,13 +786,12 @@ Partial Public Class BriraRen
 				Else
 					If shtIdx = 0 OrElse (MblnExIndexRemake AndAlso shtIdx > 0) Then
 						lngTDIdx = 0
-						' The key width is the sum of the field sizes in characters 51-60 of each
-						' 60-character item descriptor. For example, fields of 8 and 12 give a
+						' The key width is the sum of the field sizes in bytes 51-60 of each
+						' 60-byte item descriptor. For example, fields of 8 and 12 give a
 						' width of 20.
-						sbTrsc = New StreamReader(MstrBriraRenPath & strIdxFileName & IDXITEM_EXT, DEF_Encoding)
-						While Not (sbTrsc.EndOfStream)
-							sbTrsc.ReadBlock(chrIndex, 0, chrIndex.Length)
-							strReadLine = New String(chrIndex)
+						sbTrsc = New FileStream(MstrBriraRenPath & strIdxFileName & IDXITEM_EXT, FileMode.Open, FileAccess.Read)
+						While sbTrsc.Read(bytIndex, 0, bytIndex.Length) = bytIndex.Length
+							strReadLine = DEF_Encoding.GetString(bytIndex)
 							lngTDIdx = lngTDIdx + CLng(MidB(strReadLine, 51, 10))
 						End While
 						sbTrsc.Close()

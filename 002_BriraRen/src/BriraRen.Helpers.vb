@@ -90,10 +90,10 @@ Partial Public Class BriraRen
                                      ByRef RhtFiledSize As Hashtable, _
                                      ByRef RhtFiledPrimaryKey As Hashtable, _
                                      ByRef RlngDataSize As Long) As Boolean
-        Dim srFieldInf As StreamReader = Nothing   'ストリームリーダー
-        ' A bound of 60 gives 61 characters per definition, one more than the index definition
-        ' readers below use. ReadBlock does not stop at line ends.
-        Dim chrReadBuf(60) As Char                          '読込用
+        Dim srFieldInf As FileStream = Nothing   'ファイルストリーム
+        ' A bound of 60 gives 61 bytes per definition, one more than the index definition
+        ' readers below use.
+        Dim bytReadBuf(60) As Byte                          '読込用
         Dim strReadBuf As String                            '読込データバッファ
 
         Dim lngOffset As Long
@@ -109,10 +109,9 @@ Partial Public Class BriraRen
             RhtFiledPrimaryKey.Clear()
 
             lngOffset = 0
-            srFieldInf = New StreamReader(MstrBriraRenPath & VstrDatFileName & TBLITEM_EXT, DEF_Encoding)
-            Do While srFieldInf.EndOfStream() = False
-                srFieldInf.ReadBlock(chrReadBuf, 0, chrReadBuf.Length)
-                strReadBuf = New String(chrReadBuf)
+            srFieldInf = New FileStream(MstrBriraRenPath & VstrDatFileName & TBLITEM_EXT, FileMode.Open, FileAccess.Read)
+            Do Until srFieldInf.Read(bytReadBuf, 0, bytReadBuf.Length) <> bytReadBuf.Length
+                strReadBuf = DEF_Encoding.GetString(bytReadBuf)
 
 
                 strFieldName = Trim(MidB(strReadBuf, 1, 50))    '項目名
@@ -141,21 +140,20 @@ Partial Public Class BriraRen
     End Function
 
     ''' <summary>
-    ''' Sums the index field lengths into MlngIdxDataSize, reading 60 characters per definition.
+    ''' Sums the index field lengths into MlngIdxDataSize, reading 60 bytes per definition.
     ''' </summary>
     Private Function GetIndexFieldSize(ByVal VstrIdxFileName As String) As Boolean
-        Dim srFieldInf As StreamReader = Nothing   'ストリームリーダー
-        Dim chrReadBuf(59) As Char                          '読込用
+        Dim srFieldInf As FileStream = Nothing   'ファイルストリーム
+        Dim bytReadBuf(59) As Byte                          '読込用
         Dim strReadBuf As String                            '読込データバッファ
         Dim lngSize As Long
 
         GetIndexFieldSize = False
         Try
             MlngIdxDataSize = 0
-            srFieldInf = New StreamReader(MstrBriraRenPath & VstrIdxFileName & IDXITEM_EXT, DEF_Encoding)
-            Do While srFieldInf.EndOfStream() = False
-                srFieldInf.ReadBlock(chrReadBuf, 0, chrReadBuf.Length)
-                strReadBuf = New String(chrReadBuf)
+            srFieldInf = New FileStream(MstrBriraRenPath & VstrIdxFileName & IDXITEM_EXT, FileMode.Open, FileAccess.Read)
+            Do Until srFieldInf.Read(bytReadBuf, 0, bytReadBuf.Length) <> bytReadBuf.Length
+                strReadBuf = DEF_Encoding.GetString(bytReadBuf)
                 lngSize = CLng(MidB(strReadBuf, 51, 10))        '項目長さ
                 MlngIdxDataSize = MlngIdxDataSize + lngSize
             Loop
@@ -179,8 +177,8 @@ Partial Public Class BriraRen
     ''' key width of 14.
     ''' </summary>
     Private Function GetIndexFieldInfo(ByVal VstrIdxFileName As String) As Boolean
-        Dim srFieldInf As StreamReader = Nothing   'ストリームリーダー
-        Dim chrReadBuf(59) As Char                          '読込用
+        Dim srFieldInf As FileStream = Nothing   'ファイルストリーム
+        Dim bytReadBuf(59) As Byte                          '読込用
         Dim strReadBuf As String                            '読込データバッファ
         Dim lngSize As Long
         Dim strFieldName As String
@@ -192,10 +190,9 @@ Partial Public Class BriraRen
             MlngIdxDataSize = 0
             MsdcIndexPosLen.Clear()
             MarlIndexItem.Clear()
-            srFieldInf = New StreamReader(MstrBriraRenPath & VstrIdxFileName & IDXITEM_EXT, DEF_Encoding)
-            Do While srFieldInf.EndOfStream() = False
-                srFieldInf.ReadBlock(chrReadBuf, 0, chrReadBuf.Length)
-                strReadBuf = New String(chrReadBuf)
+            srFieldInf = New FileStream(MstrBriraRenPath & VstrIdxFileName & IDXITEM_EXT, FileMode.Open, FileAccess.Read)
+            Do Until srFieldInf.Read(bytReadBuf, 0, bytReadBuf.Length) <> bytReadBuf.Length
+                strReadBuf = DEF_Encoding.GetString(bytReadBuf)
                 MarlIndexItem.Add(strReadBuf)                              '全項目
                 strFieldName = Trim(MidB(strReadBuf, 1, 50))
                 lngSize = CLng(MidB(strReadBuf, 51, 10))        '項目長さ

@@ -30,7 +30,7 @@ Partial Public Class BriraRen
         Dim Rtn As Boolean                      'Return Code
         Dim fs As FileStream = Nothing
         Dim rs1 As FileStream = Nothing
-        Dim stmInput1 As StreamReader = Nothing
+        Dim stmInput1 As FileStream = Nothing
         Dim intWrk As Integer
         Dim strWrk As String
         Dim strFiledName As String
@@ -68,7 +68,7 @@ Partial Public Class BriraRen
         Dim bytTblName(149) As Char             'テーブル定義
         Dim bytNew(149) As Char                 '追加するインデックス
         Dim bytIdxItm(59) As Char               'アイテム定義(アイテムファイル)
-        Dim bytBufferKey(59) As Char            'アイテム定義(キー項目:一時項目バッファー)
+        Dim bytBufferKey(59) As Byte            'アイテム定義(キー項目:一時項目バッファー)
         '-----------------------------------------------------------------------
 
         Rtn = False
@@ -197,7 +197,7 @@ Partial Public Class BriraRen
                 For intWrk = 0 To UBound(VstcIndexFieldInfo)
                     'フィールド名の設定
                     strFiledName = MidB(VstcIndexFieldInfo(intWrk).strFiledName & Space(50), 1, 50)
-                    ' Item file rows are 60 characters: name padded to 50 plus a 10-digit size.
+                    ' Item file rows are 60 bytes: name padded to 50 plus a 10-digit size.
                     ' For example, "CODE" with size 8 gives "CODE" + 46 spaces + "0000000008".
                     strWrk = Format(VstcIndexFieldInfo(intWrk).lngSize, "0000000000")        'フィールドサイズ
                     strDataRecord0 = strFiledName & strWrk
@@ -224,10 +224,9 @@ Partial Public Class BriraRen
                 Exit Try
             End If
             lngldxDataLen = 0                         'データレングス
-            stmInput1 = New StreamReader(MstrBriraRenPath & cIniLName & IDXITEM_EXT, DEF_Encoding)
-            Do Until stmInput1.EndOfStream
-                stmInput1.ReadBlock(bytBufferKey, 0, bytBufferKey.Length)
-                strDataRecord0 = New String(bytBufferKey)
+            stmInput1 = New FileStream(MstrBriraRenPath & cIniLName & IDXITEM_EXT, FileMode.Open, FileAccess.Read)
+            Do Until stmInput1.Read(bytBufferKey, 0, bytBufferKey.Length) <> bytBufferKey.Length
+                strDataRecord0 = DEF_Encoding.GetString(bytBufferKey)
                 'レコードレングスの設定
                 lngldxDataLen = lngldxDataLen + CLng(MidB(strDataRecord0, 51, 10))
             Loop

@@ -413,9 +413,9 @@ Partial Public Class BriraRen
                     fs.Close()
                 End If
                 sw = New StreamWriter(MstrBriraRenPath & strDataName & TBLITEM_EXT, True, DEF_Encoding)
-                ' Each field record is 61 characters with no separator: name 50, size 10
+                ' Each field record is 61 bytes with no separator: name 50, size 10
                 ' zero-padded, primary key flag 1. Example: size 8 gives "0000000008".
-                ' TableFieldInfoGet reads the file back in 61-character blocks.
+                ' TableFieldInfoGet reads the file back in 61-byte blocks.
                 For lngCnt = 0 To UBound(VstcDataFieldInfo)
                     'データ項目レコード
                     'フィールド名'50 Byte
@@ -774,12 +774,12 @@ Partial Public Class BriraRen
     ''' </summary>
     Public Function TableFieldInfoGet(ByVal VstrTableName As String, ByRef RstcDataFieldInfo() As DataFieldInfo) As Boolean
 
-        Dim sr As StreamReader = Nothing                                        'ストリームリーダー
         Dim strDataDir As String = ""                                           'データディレクトリ
         Dim strTBLITEM As String = ""                                           'テーブル項目名ファイル名
         Dim strIdxItem As String = ""                                           'インデックスアイテム
-        ' 61 characters, one field record: 50 name, 10 size, 1 primary key flag.
-        Dim ByteRdDT(0 To 60) As Char                                           'レコードエリア
+        ' 61 bytes, one field record: 50 name, 10 size, 1 primary key flag.
+        Dim ByteRdDT(0 To 60) As Byte                                           'レコードエリア
+        Dim fs As FileStream = Nothing                                          'ファイルストリーム
         Dim chrReadData As String                                               'Read読込みデータエリア
         Dim atlList As New ArrayList                                            'DataFieldInfo要素格納配列変数
         Dim retTableFieldInfoGet As Boolean = False                             'リターン値　項目情報取得
@@ -807,13 +807,11 @@ Partial Public Class BriraRen
             atlList.Clear()
 
             'テーブル項目ファイルオープン
-            sr = New StreamReader(MstrBriraRenPath & strDataDir & TBLITEM_EXT, DEF_Encoding)
+            fs = New FileStream(MstrBriraRenPath & strDataDir & TBLITEM_EXT, FileMode.Open, FileAccess.Read, FileShare.ReadWrite)
 
-            Do Until sr.EndOfStream = True
-                ' A short last block leaves characters from the previous record in the unused part
-                ' of the buffer.
-                sr.ReadBlock(ByteRdDT, 0, ByteRdDT.Length)
-                chrReadData = New String(ByteRdDT)
+            ' A short last block is not a whole record and ends the loop.
+            Do Until fs.Read(ByteRdDT, 0, ByteRdDT.Length) <> ByteRdDT.Length
+                chrReadData = DEF_Encoding.GetString(ByteRdDT)
                 cf.strFiledName = Trim(MidB(chrReadData, 1, 50))
                 ' A non-numeric size or flag throws here and ends in ERR_SYSTEM.
                 cf.lngSize = CLng(MidB(chrReadData, 51, 10))                    'フィールドサイズを数値変換(Ver.4.4.0)
@@ -823,7 +821,7 @@ Partial Public Class BriraRen
                 atlList.Add(cf)
             Loop
 
-            sr.Close()
+            fs.Close()
 
             If atlList.Count > 0 Then
                 'コレクションに情報が登録されている場合
@@ -841,9 +839,9 @@ Partial Public Class BriraRen
                 '解除忘れた場合解除する
                 retTableFieldInfoGet = MfnLockTableInfoFlagFinally(VstrTableName, 2, False, retTableFieldInfoGet)
             End If
-            If IsNothing(sr) = False Then
-                sr.Close()
-                sr.Dispose()
+            If IsNothing(fs) = False Then
+                fs.Close()
+                fs.Dispose()
             End If
             atlList = Nothing
         End Try

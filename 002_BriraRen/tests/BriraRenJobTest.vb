@@ -41,6 +41,15 @@ Public Class BriraRenJobTest
         Assert.True(db.TableDelete("T"))
         Assert.False(db.TableNameGet(names))
         Assert.Equal(ERR_STATUS.ERR_TABLE_NOT_EXIST, db.ErrCode)
+
+        ' Field names of two-byte characters are padded in bytes, and are read back in bytes.
+        Dim data As Object = ""
+        Assert.True(db.TableCreate("W", {Field("馬番", 2, PRIMARY_KEY.PRIMARY_KEY), Field("馬名", 6, PRIMARY_KEY.NOT_KEY)}))
+        Assert.True(db.TableFieldInfoGet("W", fields))
+        Assert.Equal({"馬番", "馬名"}, fields.Select(Function(f) f.strFiledName))
+        Assert.True(db.DataWrite("W", "01ABCDEF"), db.ErrMessage)
+        Assert.True(db.DataSelect("W", 0, Sel("馬番", "01"), data, COMPPARE.COMP_EQU, READMODE.READ_FIRST))
+        Assert.Equal("01ABCDEF", data)
     End Sub
 
     <Fact>
