@@ -139,7 +139,7 @@ Partial Public Class BriraRen
                             End If
 
                             If intIdxCount = VshtIndexNumber Then
-                                strldxItemRecord = MidB(VstrTableName & Format(intIdxCount, "00") & Space(50), 1, 50)
+                                strldxItemRecord = MidB(Trim(VstrTableName) & Format(intIdxCount, "00") & Space(50), 1, 50)
                                 strDataRecord0 = strTableName & strldxFName & strldxItemRecord & "0000000000" 'インデックス名                       'インデックスアイテムレコード
                                 bytNew = strDataRecord0.ToCharArray
                                 stmOutputTmp1.Write(bytNew, 0, bytNew.Length) '(5.1.0)
@@ -162,7 +162,7 @@ Partial Public Class BriraRen
                 End If
 
                 If intIdxCount = VshtIndexNumber Then
-                    strldxItemRecord = MidB(VstrTableName & Format(intIdxCount, "00") & Space(50), 1, 50)
+                    strldxItemRecord = MidB(Trim(VstrTableName) & Format(intIdxCount, "00") & Space(50), 1, 50)
                     strDataRecord0 = strTableName & strldxFName & strldxItemRecord & "0000000000" 'インデックス名                       'インデックスアイテムレコード
                     bytNew = strDataRecord0.ToCharArray
                     stmOutputTmp1.Write(bytNew, 0, bytTblName.Length) '(5.1.0)
@@ -308,7 +308,7 @@ Partial Public Class BriraRen
                 ' Writes the same layout that was read above: key with position, then the 10-digit
                 ' data length and a CR. Record length is therefore the new key size + 21.
                 strDataRecord0 = strKeyData & Format(colIndexLen(colIndexPos.Item(strKeyData)), "0000000000") & vbCr
-                stmOutputTmp1.Write(strDataRecord0, 0, strDataRecord0.Length)
+                stmOutputTmp1.Write(strDataRecord0)
             Next
             stmOutputTmp1.Close()
 
