@@ -66,9 +66,6 @@ Public Class DRADEREXFolderBrowserDlg
     Private Declare Function SendMessage Lib "user32.dll" Alias "SendMessageA" (ByVal hWnd As IntPtr, ByVal wMsg As Integer, ByVal wParam As Integer, ByVal lParam As IntPtr) As Integer
     Private Declare Function SendMessage Lib "user32.dll" Alias "SendMessageA" (ByVal hWnd As IntPtr, ByVal wMsg As Integer, ByVal wParam As Integer, ByVal lParam As String) As Integer
 
-    'メモリ開放
-    Private Declare Function CoTaskMemFree Lib "ole32.dll" (ByVal pv As Integer) As Integer
-
     Private m_BInfo As BROWSEINFO
     Private m_Owner As IntPtr
     Private m_InitDirectory As String
@@ -106,7 +103,7 @@ Public Class DRADEREXFolderBrowserDlg
             SHGetPathFromIDList(hPath, sPath)
             ' The item list returned by SHBrowseForFolder is freed once the path has been copied
             ' out.
-            CoTaskMemFree(CInt(hPath))
+            Runtime.InteropServices.Marshal.FreeCoTaskMem(hPath)
             ' Storing the result makes the next ShowDialog open at the chosen folder.
             m_InitDirectory = sPath.Replace(vbNullChar, "")
             ShowDialog = DialogResult.OK
@@ -155,7 +152,7 @@ Public Class DRADEREXFolderBrowserDlg
             If Right(Value, 1) = "\" Then
                 Value = Left(Value, Value.Length - 1)
             End If
-            m_InitDirectory = Value & vbNullChar
+            m_InitDirectory = Value
         End Set
     End Property
 
