@@ -271,7 +271,7 @@ Public Class ucMonthCalendar
         Set(ByVal value As String)
             strNowYoubiCD = dtmNowDate.ToString("ddd")
             Dim i As Long
-            For i = 0 To dtmSetDate.Count - 1 Step 1
+            For i = 0 To If(IsNothing(dtmSetDate), 0, dtmSetDate.Count) - 1 Step 1
                 ' SetYoubiCD is read in step with SetDays: index i of one belongs to index i of
                 ' the other.
                 If dtmNowDate = dtmSetDate(i) Then
