@@ -317,7 +317,7 @@ Public Module JVData_IndexInf
             stcIndexInfo(3).strFindStr = Kaiji
             stcIndexInfo(4).strFiledName = "Nichiji"
             stcIndexInfo(4).strFindStr = Nichiji
-            stcIndexInfo(5).strFiledName = "Umaban"
+            stcIndexInfo(5).strFiledName = "RaceNum"
             stcIndexInfo(5).strFindStr = RaceNum
 
         End Sub
