@@ -427,6 +427,8 @@ Public Class BriraRenDiv
     '	戻値： 無し   
     '-------------------------------------------------------------------------------
     Public Sub Dispose()
+        MsbInit("Dispose")
+        MyBase.Dispose()
         GC.SuppressFinalize(Me)
     End Sub
 
@@ -1501,6 +1503,9 @@ Public Class BriraRenDiv
                 If MlngSelectTblPos >= 0 Then
                     strTable = MstcSelectTblInf(MlngSelectTblPos).strTableName
                     blnRet = MstcSelectTblInf(MlngSelectTblPos).clsBriraRen.DataDelete(strTable)
+                    MstrErrCode = MstcSelectTblInf(MlngSelectTblPos).clsBriraRen.ErrCode
+                    MstrErrMessage = MstcSelectTblInf(MlngSelectTblPos).clsBriraRen.ErrMessage
+                    Exit Try
                 Else
                     blnRet = MyBase.DataDelete(VstrTableName)
                 End If
