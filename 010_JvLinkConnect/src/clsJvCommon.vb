@@ -532,8 +532,11 @@ Public Class clsJvCommon
 
         Try
             ' The record is first inserted with update off. Only a duplicate-key error goes on to
-            ' the update path.
-            If pBriraRen.DataWrite(pstrTableName, pstrBuff, False, pstrDivColumnNm) = False AndAlso pBriraRen.ErrCode = BriraRen.BriraRen.ERR_STATUS.ERR_WRITE_DATA_FOUND Then
+            ' the update path. An identical stored record counts as written; any other error
+            ' returns False.
+            If pBriraRen.DataWrite(pstrTableName, pstrBuff, False, pstrDivColumnNm) = False Then
+                If pBriraRen.ErrCode = BriraRen.BriraRen.ERR_STATUS.ERR_WRITE_DATA_SAME Then Return True
+                If pBriraRen.ErrCode <> BriraRen.BriraRen.ERR_STATUS.ERR_WRITE_DATA_FOUND Then Return False
                 '新規追加重複エラーのとき
                 If pblnUpdateFlag = False Then
                     Return True

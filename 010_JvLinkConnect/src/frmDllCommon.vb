@@ -1045,7 +1045,8 @@ Public Class frmDllCommon
         Try
             ' The first write passes False as the third argument. Only on ERROR_DEF_INCORRECT, and
             ' only when mfnMakeDateCheck accepts the buffer, is the write repeated with True.
-            ' PlngResult is set to -2 and False is returned only when that second write fails.
+            ' PlngResult is set to -2 and False is returned when that second write fails, or when
+            ' the first write fails with any other error code than an identical stored record.
             If pBriraRen.DataWrite(pstrTableName, pstrBuff, False, pstrDivColumnNm) = False Then
                 If pBriraRen.ErrCode = BriraRen.BriraRen.ERR_STATUS.ERR_WRITE_DATA_FOUND Then
                     If clsJvCommon.mfnMakeDateCheck(pBriraRen, pstrBuff) = True Then
@@ -1056,6 +1057,11 @@ Public Class frmDllCommon
                             Return False
                         End If
                     End If
+                ElseIf pBriraRen.ErrCode <> BriraRen.BriraRen.ERR_STATUS.ERR_WRITE_DATA_SAME Then
+                    PlngResult = -2
+                    Call JvLinkDll.GsbSetTxtOut("エラーコード：" & pBriraRen.ErrCode.ToString & vbCrLf)
+                    Call JvLinkDll.GsbSetTxtOut("エラーメッセージ：" & pBriraRen.ErrMessage.ToString & vbCrLf)
+                    Return False
                 End If
             End If
 

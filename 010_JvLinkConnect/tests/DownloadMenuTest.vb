@@ -112,9 +112,10 @@ Public Class DownloadMenuTest
                 Assert.Equal({"NEW"}, DialogRun.Rows(GetType(clsJV_RA_RACE), clsJV_RA_RACE.gstrTNM_JvRaRace).Select(Function(r) Mid(r, 33, 60).Trim()))
                 Assert.Equal(Stamp(second), DlInfo("1", "RACE").N_FromTime)
 
-                ' A file no later than the one recorded is not read again; a later one is.
+                ' A file no later than the one recorded is not read again; a later one is, and a
+                ' record in it that is already stored as it is counts as read.
                 run.DataFile("RACE" & Stamp(first.AddHours(1)) & ".txt", Ra("RaceNum=12"))
-                run.DataFile("RACE" & Stamp(second.AddHours(1)) & ".txt", Ra("RaceNum=10"))
+                run.DataFile("RACE" & Stamp(second.AddHours(1)) & ".txt", Ra("RaceNum=10"), Ra("MakeDate=20240312", "Hondai=NEW"))
                 Click(run, frm, "btnJvDataNormal")
                 Assert.Equal(Done, run.Messages.Last())
                 Assert.False(RaceHas("2024031505010212"))
