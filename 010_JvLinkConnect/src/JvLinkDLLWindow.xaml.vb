@@ -1118,7 +1118,7 @@ Partial Public Class JvLinkDllWindow
             End If
 
             'ダウンロードバーの設定
-            GsbSetDownLoadProgressInit(100)
+            GsbSetDownLoadProgressInit(If(intDownloadCount > 0 AndAlso intDownloadCount < 100, intDownloadCount, 100))
 
             '   JVStatus
             If intDownloadCount > 0 Then
@@ -1613,15 +1613,15 @@ Partial Public Class JvLinkDllWindow
                     Exit Select
 
                 Case gebgwExec.FukuImg, gebgwExec.CourseImg
-                    ' On success lngErr holds the number of distinct images, so any count of zero
-                    ' or more becomes result 0 and only a negative value is passed on. On failure,
-                    ' -1 brings up the JV-Link error dialog.
+                    ' On success lngErr holds the number of distinct images: a count above zero
+                    ' becomes result 0, and none gives result 1, no data. On failure, -1 brings
+                    ' up the JV-Link error dialog.
                     If MfnGetImage(mbgwExec, lngErr) = False Then
                         e.Result = lngErr
                         Exit Select
 
                     ElseIf lngErr <= 0 Then
-                        e.Result = lngErr
+                        e.Result = 1
                         Exit Select
 
                     End If
@@ -2191,6 +2191,7 @@ Partial Public Class JvLinkDllWindow
 
         Catch ex As Exception
             Call clsJvCommon.gExceptionMessage(ex)
+            plngDataCnt = 999
         End Try
 
         Return blnRtn

@@ -1041,7 +1041,7 @@ Public Class frmJvLink
             End If
 
             '進捗バーの設定
-            GsbSetDownLoadProgressInit(100)
+            GsbSetDownLoadProgressInit(If(lngFileSize > 0 AndAlso lngFileSize < 100, lngFileSize, 100))
 
             'データダウンロード
             If lngFileSize > 0 Then
@@ -1626,7 +1626,7 @@ Public Class frmJvLink
                         e.Result = lngDataCnt
                     ElseIf lngDataCnt <= 0 Then
                         'DL対象なし
-                        e.Result = lngDataCnt
+                        e.Result = 1
                     Else
                         e.Result = 0
                     End If
@@ -2205,9 +2205,10 @@ Public Class frmJvLink
             End If
 
         Catch ex As Exception
-            ' Exceptions are shown and swallowed here, so DoWork's 999 path is not reached. The
-            ' caller sees False and whatever plngDataCnt last held.
+            ' Exceptions are shown and swallowed here, so DoWork's Catch is not reached. The
+            ' caller sees False with plngDataCnt set to 999, the generic failure result.
             Call clsJvCommon.gExceptionMessage(ex)
+            plngDataCnt = 999
         End Try
 
         Return blnRtn

@@ -714,7 +714,7 @@ Public Class frmJvLinkDll
             End If
 
             '進捗バー表示の初期化処理
-            Me.GsbSetDownLoadProgressInit(100)
+            Me.GsbSetDownLoadProgressInit(If(intDownloadCount > 0 AndAlso intDownloadCount < 100, intDownloadCount, 100))
 
             'ダウンロードするデータがある場合
             If intDownloadCount > 0 Then
@@ -1119,7 +1119,7 @@ Public Class frmJvLinkDll
                     If Not MfnGetImage(mbgwExec, PlngResult) Then
                         e.Result = PlngResult
                     ElseIf PlngResult <= 0 Then
-                        e.Result = PlngResult
+                        e.Result = 1
                     Else
                         e.Result = 0
                     End If
@@ -1585,6 +1585,7 @@ Public Class frmJvLinkDll
             End If
         Catch ex As Exception
             clsJvCommon.gExceptionMessage(ex)
+            plngDataCnt = 999
         End Try
     End Function
 

@@ -794,7 +794,7 @@ Public Class frmJvLinkHanroDll
             End If
 
             'プログレスバーの最大値の初期化
-            Call GsbSetDownLoadProgressInit(100)
+            Call GsbSetDownLoadProgressInit(If(lngDownloadCount > 0 AndAlso lngDownloadCount < 100, lngDownloadCount, 100))
 
             If lngDownloadCount > 0 Then
                 ' Polls JVStatus every 120 ms until it reaches the download count. The loop
