@@ -2253,9 +2253,7 @@ Partial Public Class JvLinkDllWindow
 
             'JV-Linkで保存した画像ファイルをバイナリデータに変換してデータベースに登録する
             If Not MfnWriteJvDownLoadFile(pePtn) Then
-                ' lngRet still holds what mfnGetJvFileDownLoad left, which is 0 after a successful
-                ' download.
-                plngDataCnt = lngRet
+                plngDataCnt = 999
                 Return False
             End If
             'キャンセルボタン押下処理
@@ -2949,7 +2947,7 @@ Partial Public Class JvLinkDllWindow
         Finally
             bytFile = Nothing
             cvFileBin = Nothing
-            cvImage.Dispose()
+            If cvImage IsNot Nothing Then cvImage.Dispose()
             cvImage = Nothing
             bytLittleEndian = Nothing
         End Try
@@ -3322,7 +3320,7 @@ Partial Public Class JvLinkDllWindow
         Catch ex As Exception
             Throw ex
         Finally
-            Call GsbImportProgress(strTable.Length, strTable.Length)
+            If strTable IsNot Nothing Then Call GsbImportProgress(strTable.Length, strTable.Length)
 
         End Try
     End Function

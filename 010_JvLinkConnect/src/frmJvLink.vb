@@ -2283,7 +2283,7 @@ Public Class frmJvLink
             'ダウンロードした物をDBに登録
             If Not MfnWriteJvDownLoadFile(pePtn) Then
                 '登録時に失敗した
-                plngDataCnt = plngDbRes
+                plngDataCnt = 999
                 Return False
             End If
             If Me.BackgroundWorker1.CancellationPending Then
@@ -3345,7 +3345,7 @@ Public Class frmJvLink
         Catch ex As Exception
             Throw ex
         Finally
-            Call GsbImportProgress(AryTables.Length, AryTables.Length)
+            If AryTables IsNot Nothing Then Call GsbImportProgress(AryTables.Length, AryTables.Length)
         End Try
 
     End Function

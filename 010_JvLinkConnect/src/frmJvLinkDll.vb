@@ -175,17 +175,23 @@ Public Class frmJvLinkDll
 
             If mstrDbPath.Trim = "" Then
                 clsJvCommon.gMessageExclamationShow("保存先の指定がありません。", "警告")
+                mblnFormCloseFlg = True
                 Me.Close()
+                Exit Sub
             End If
 
             If Not Directory.Exists(mstrDbPath.Trim()) Then
                 clsJvCommon.gMessageExclamationShow("保存先が存在しません。", "警告")
+                mblnFormCloseFlg = True
                 Me.Close()
+                Exit Sub
             End If
 
             If mstrJvLinkSid.Trim = "" Then
                 clsJvCommon.gMessageExclamationShow("ＳＩＤの指定がありません。", "警告")
+                mblnFormCloseFlg = True
                 Me.Close()
+                Exit Sub
             End If
 
             clsDbCreate.GsbSetDatabasePath(mstrDbPath)
@@ -1644,7 +1650,7 @@ Public Class frmJvLinkDll
 
             'JV-LinkよりイメージデータをDB取り込み可能な形にする
             If Not MfnWriteJvDownLoadFile(pePtn) Then
-                plngDataCnt = lngResult
+                plngDataCnt = 999
                 Return False
             End If
 
@@ -2238,7 +2244,7 @@ Public Class frmJvLinkDll
         Finally
             bytData = Nothing
             inc = Nothing
-            objImg.Dispose()
+            If objImg IsNot Nothing Then objImg.Dispose()
             objImg = Nothing
             strName = Nothing
         End Try
@@ -2380,6 +2386,7 @@ Public Class frmJvLinkDll
                     Exit While
                 End If
 
+                dblStartTime = Now
                 GsbSetTxtOut("データスペース回数：" & intKaisu.ToString & "回目" & vbCrLf)
                 GsbSetTxtOut("データスペース：" & strKeyWk & vbCrLf)
                 GsbSetTxtOut("JV-Data読み込み（" & strTitle & "）" & vbCrLf)
@@ -2552,7 +2559,7 @@ Public Class frmJvLinkDll
         Catch ex As Exception
             Throw ex
         Finally
-            Me.GsbImportProgress(pastrTableNames.Length, pastrTableNames.Length)
+            If pastrTableNames IsNot Nothing Then Me.GsbImportProgress(pastrTableNames.Length, pastrTableNames.Length)
         End Try
 
     End Function

@@ -362,21 +362,29 @@ Public Class frmJvLinkHanroDll
             ' 連携処理開始前必須情報を設定する
             If frmDllCommon.mstrDbPath.Trim = "" Then
                 clsJvCommon.gMessageExclamationShow("保存先の指定がありません。", "警告")
+                mblnFormCloseFlg = True
                 Me.Close()
+                Exit Sub
             End If
             If Not System.IO.Directory.Exists(frmDllCommon.mstrDbPath.Trim) Then
                 clsJvCommon.gMessageExclamationShow("保存先が存在しません。", "警告")
+                mblnFormCloseFlg = True
                 Me.Close()
+                Exit Sub
             End If
             If frmDllCommon.mstrJvLinkSid.Trim = "" Then
                 clsJvCommon.gMessageExclamationShow("ＳＩＤの指定がありません。", "警告")
+                mblnFormCloseFlg = True
                 Me.Close()
+                Exit Sub
             End If
 
             '#15062 #15117
             If mstrHanroStartKey.Trim = "" Then
                 clsJvCommon.gMessageExclamationShow("坂路調教キーの指定がありません。", "警告")  '#15117
+                mblnFormCloseFlg = True
                 Me.Close()
+                Exit Sub
             End If
 
             ' ダウンロード処理区分により、処理実行区分を設定

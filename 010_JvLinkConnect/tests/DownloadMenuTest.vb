@@ -230,6 +230,12 @@ Public Class DownloadMenuTest
             Assert.False(RaceHas("2024"))
             Click(run, frm, "btnEnd")
             Assert.True(frm.IsDisposed)
+
+            ' Without a save folder the dialog warns and closes at once.
+            Dim noFolder As New frmJvLinkDll() With {.DbPath = "", .JvLinkSID = "UNITTEST"}
+            noFolder.Show()
+            run.WaitFor(Function() noFolder.IsDisposed, "the dialog without a save folder closes")
+            Assert.Equal("保存先の指定がありません。", run.Messages.Last())
         End Using
     End Sub
 
