@@ -363,22 +363,30 @@ Public Class frmJvLinkSokuhouDll
             ' Each missing or invalid argument shows a warning and asks the form to close.
             If frmDllCommon.mstrDbPath.Trim = "" Then
                 clsJvCommon.gMessageExclamationShow("保存先の指定がありません。", "警告")
+                mblnFormCloseFlg = True
                 Me.Close()
+                Exit Sub
             End If
 
             If System.IO.Directory.Exists(frmDllCommon.mstrDbPath.Trim) = False Then
                 clsJvCommon.gMessageExclamationShow("保存先が存在しません。", "警告")
+                mblnFormCloseFlg = True
                 Me.Close()
+                Exit Sub
             End If
 
             If frmDllCommon.mstrJvLinkSid.Trim = "" Then
                 clsJvCommon.gMessageExclamationShow("ＳＩＤの指定がありません。", "警告")
+                mblnFormCloseFlg = True
                 Me.Close()
+                Exit Sub
             End If
 
             If mstrSokuhouKey.Trim = "" Then
                 clsJvCommon.gMessageExclamationShow("速報キーの指定がありません。", "警告")
+                mblnFormCloseFlg = True
                 Me.Close()
+                Exit Sub
             End If
 
             ' Date mode shows the picker and takes its date from the key. Race and Odds hide it,
@@ -456,7 +464,7 @@ Public Class frmJvLinkSokuhouDll
             If clsJvCommon.gfnYesNoMessage(" JV-Data読み込み（速報）を実行しますか？", "確認") = MsgBoxResult.No Then Exit Sub
 
             mblnCancel = False
-            frmDllCommon.mblnDlExecuteFlg = True
+            frmDllCommon.mblnDlExecuteFlg = False
 
             '進捗関連クリア
             Call mProgressMaxValueTextClear()
@@ -1276,6 +1284,7 @@ Public Class frmJvLinkSokuhouDll
                             'mstcJvErrInfoの値を参照して警告メッセージを表示
                             Call clsJvCommon.gMessageExclamationShow(mstcJvErrInfo.strMethodName, "警告")
                         Case 0
+                            frmDllCommon.mblnDlExecuteFlg = True
                             Call clsJvCommon.gMessageInfoShow("JV-Data読み込み（" & strMsg & "）が終了しました。", "情報")
                         Case 1
                             Call clsJvCommon.gMessageInfoShow("JV-Data読み込み（" & strMsg & "）の対象データが存在しません。", "情報")
