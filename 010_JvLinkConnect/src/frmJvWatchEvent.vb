@@ -348,6 +348,11 @@ Public Class frmJvWatchEvent
             If IsNothing(mthrReceive) = False Then
                 If mthrReceive.IsAlive = True Then
                     mthrReceive.Abort()
+                    ' Messages are pumped while waiting, because the thread still calls back
+                    ' through Invoke until it has ended.
+                    Do While mthrReceive.IsAlive = True
+                        Application.DoEvents()
+                    Loop
                     mthrReceive = Nothing
                     GsbSetTxtOut("受信スレッドが動作中のため強制終了しました。" + vbCrLf)
                 End If
@@ -802,6 +807,7 @@ Public Class frmJvWatchEvent
 
             GsbSetTxtOut(ex.ToString & vbCrLf)
             e.Result = 999
+            e.Cancel = True
             BackgroundWorker1.CancelAsync()
         Finally
             GsbSetTxtOut("イベント受信バックグラウンドワーカー　実行イベント完了" + vbCrLf)
@@ -837,7 +843,11 @@ Public Class frmJvWatchEvent
             clsEventData.strKey = ""
 
             'イベント設定ディクショナリをイベント設定テーブルに移動
-            hashImajinishi = e.Result
+            If e.Cancelled = False AndAlso e.Error Is Nothing Then
+                hashImajinishi = e.Result
+            Else
+                hashImajinishi = New Hashtable
+            End If
             ' Only keys processed by DoWork are removed, so notices queued during the run stay for
             ' Timer1.
             For Each strKey In hashImajinishi.Keys
@@ -877,7 +887,7 @@ Public Class frmJvWatchEvent
                     mblnJvWeightStatus = False
             End Select
 
-            If e.Cancelled Then
+            If e.Cancelled OrElse e.Error IsNot Nothing Then
                 If clsEventData.strLogTitle.Trim <> "" Then
                     strMessage = clsEventData.strLogTitle & "が"
                 End If
@@ -1585,19 +1595,21 @@ Public Class frmJvWatchEvent
 
         Try
 
-            While True
-                ' Keys are timestamps to the millisecond. When the table already holds this key,
-                ' the loop spins until the clock gives a new value, so two notices in the same
-                ' millisecond are both queued.
-                strEventKey = Now().ToString("yyyyMMddhhmmssfff")
-                If mhashEvent.ContainsKey(strEventKey) = False Then
-                    Exit While
-                End If
-            End While
+            SyncLock mhashEvent.SyncRoot
+                While True
+                    ' Keys are timestamps to the millisecond. When the table already holds this key,
+                    ' the loop spins until the clock gives a new value, so two notices in the same
+                    ' millisecond are both queued.
+                    strEventKey = Now().ToString("yyyyMMddhhmmssfff")
+                    If mhashEvent.ContainsKey(strEventKey) = False Then
+                        Exit While
+                    End If
+                End While
 
-            ' The structure is stored boxed as a copy, so later changes to the caller's variable
-            ' do not alter the queued entry.
-            mhashEvent.Add(strEventKey, pstcEventData)
+                ' The structure is stored boxed as a copy, so later changes to the caller's variable
+                ' do not alter the queued entry.
+                mhashEvent.Add(strEventKey, pstcEventData)
+            End SyncLock
 
         Catch ex As Exception
             Throw ex
@@ -1722,12 +1734,14 @@ Public Class frmJvWatchEvent
 
 
             'データ取得対象をテーブルより辞書型に移動
-            For Each str In mhashEvent.Keys
-                'データ読み込み・取り込み実行
-                clsEventData = mhashEvent.Item(str)
-                'データセット
-                hashImajinishi.Add(str, clsEventData)
-            Next
+            SyncLock mhashEvent.SyncRoot
+                For Each str In mhashEvent.Keys
+                    'データ読み込み・取り込み実行
+                    clsEventData = mhashEvent.Item(str)
+                    'データセット
+                    hashImajinishi.Add(str, clsEventData)
+                Next
+            End SyncLock
 
             ' Work runs on the copy of the queue taken above. Entries the UI thread adds while
             ' downloads run are not in the copy and stay queued for the next round.
@@ -1741,49 +1755,55 @@ Public Class frmJvWatchEvent
             GsbSetTxtOut("ＪＶデータ読み込み／書き込み完了" + vbCrLf)
 
             'データ消し込み
-            For Each strKey In hashImajinishi.Keys
-                'データ読み込み・取り込み実行
-                clsEventData = hashImajinishi.Item(strKey)
+            SyncLock mhashEvent.SyncRoot
+                For Each strKey In hashImajinishi.Keys
+                    'データ読み込み・取り込み実行
+                    clsEventData = hashImajinishi.Item(strKey)
 
-                'データ消し込み
-                If mhashEvent.ContainsKey(strKey) = True Then
-                    ' Only keys from the copy are removed, so entries added during the run survive
-                    ' for Timer1.
-                    mhashEvent.Remove(strKey)
-                End If
-            Next
+                    'データ消し込み
+                    If mhashEvent.ContainsKey(strKey) = True Then
+                        ' Only keys from the copy are removed, so entries added during the run survive
+                        ' for Timer1.
+                        mhashEvent.Remove(strKey)
+                    End If
+                Next
+            End SyncLock
             GsbSetTxtOut("イベント受信情報データ残件数：" & mhashEvent.Count & " 件" + vbCrLf)
 
             'イベント受信状態のイベント終了
             mblnEventStatus = False
 
-            '現在受信イベントフラグ設定
-            Select Case clsEventData.intEventId
-                Case 1
-                    '出走取消・競走除外通知イベント受信中　中止
-                    mblnJvAvoidStatus = False
-                Case 2
-                    'コース変更通知イベント受信中　中止
-                    mblnJvCourseChangeStatus = False
-                Case 3
-                    '騎手変更通知イベント受信中　中止
-                    mblnJvJockeyChangeStatus = False
-                Case 4
-                    '払戻確定通知イベント受信中　中止
-                    mblnJvPayStatus = False
-                Case 5
-                    '発走時刻変更通知イベント受信中　中止
-                    mblnJvTimeChangeStatus = False
-                Case 6
-                    '天候馬場状態変更通知イベント受信中　中止
-                    mblnJvWeatherStatus = False
-                Case 7
-                    '馬体重発表通知イベント受信中　中止
-                    mblnJvWeightStatus = False
-            End Select
+            For Each strKey In hashImajinishi.Keys
+                clsEventData = hashImajinishi.Item(strKey)
 
-            'イベント設定情報のデータスペース名のデータ確定処理実行
-            RaiseEvent JvRealTimeEvent(Me, New EventArgs, clsEventData.strEventTitle, clsEventData.strDataSpace)
+                '現在受信イベントフラグ設定
+                Select Case clsEventData.intEventId
+                    Case 1
+                        '出走取消・競走除外通知イベント受信中　中止
+                        mblnJvAvoidStatus = False
+                    Case 2
+                        'コース変更通知イベント受信中　中止
+                        mblnJvCourseChangeStatus = False
+                    Case 3
+                        '騎手変更通知イベント受信中　中止
+                        mblnJvJockeyChangeStatus = False
+                    Case 4
+                        '払戻確定通知イベント受信中　中止
+                        mblnJvPayStatus = False
+                    Case 5
+                        '発走時刻変更通知イベント受信中　中止
+                        mblnJvTimeChangeStatus = False
+                    Case 6
+                        '天候馬場状態変更通知イベント受信中　中止
+                        mblnJvWeatherStatus = False
+                    Case 7
+                        '馬体重発表通知イベント受信中　中止
+                        mblnJvWeightStatus = False
+                End Select
+
+                'イベント設定情報のデータスペース名のデータ確定処理実行
+                RaiseEvent JvRealTimeEvent(Me, New EventArgs, clsEventData.strEventTitle, clsEventData.strDataSpace)
+            Next
 
         Catch ex As ThreadAbortException
             ' ThreadAbortException comes from FormClosed while the thread is alive. It is raised
@@ -1865,12 +1885,14 @@ Public Class frmJvWatchEvent
             GsbSetTxtOut("ウェイトフォーム表示イベント発行完了" + vbCrLf)
 
             'データ取得対象をテーブルより辞書型に移動
-            For Each str In mhashEvent.Keys
-                'データ読み込み・取り込み実行
-                clsEventData = mhashEvent.Item(str)
-                'データセット
-                hashImajinishi.Add(str, clsEventData)
-            Next
+            SyncLock mhashEvent.SyncRoot
+                For Each str In mhashEvent.Keys
+                    'データ読み込み・取り込み実行
+                    clsEventData = mhashEvent.Item(str)
+                    'データセット
+                    hashImajinishi.Add(str, clsEventData)
+                Next
+            End SyncLock
 
             For Each strKey In hashImajinishi.Keys
                 'データ読み込み・取り込み実行
@@ -1887,47 +1909,53 @@ Public Class frmJvWatchEvent
             End If
 
             'データ消し込み
-            For Each strKey In hashImajinishi.Keys
-                'データ読み込み・取り込み実行
-                clsEventData = hashImajinishi.Item(strKey)
+            SyncLock mhashEvent.SyncRoot
+                For Each strKey In hashImajinishi.Keys
+                    'データ読み込み・取り込み実行
+                    clsEventData = hashImajinishi.Item(strKey)
 
-                'データ消し込み
-                If mhashEvent.ContainsKey(strKey) = True Then
-                    mhashEvent.Remove(strKey)
-                End If
-            Next
+                    'データ消し込み
+                    If mhashEvent.ContainsKey(strKey) = True Then
+                        mhashEvent.Remove(strKey)
+                    End If
+                Next
+            End SyncLock
             GsbSetTxtOut("イベント受信情報データ残件数：" & mhashEvent.Count & " 件" + vbCrLf)
 
             'イベント受信状態のイベント終了
             mblnEventStatus = False
 
-            '現在受信イベントフラグ設定
-            Select Case clsEventData.intEventId
-                Case 1
-                    '出走取消・競走除外通知イベント受信中　中止
-                    mblnJvAvoidStatus = False
-                Case 2
-                    'コース変更通知イベント受信中　中止
-                    mblnJvCourseChangeStatus = False
-                Case 3
-                    '騎手変更通知イベント受信中　中止
-                    mblnJvJockeyChangeStatus = False
-                Case 4
-                    '払戻確定通知イベント受信中　中止
-                    mblnJvPayStatus = False
-                Case 5
-                    '発走時刻変更通知イベント受信中　中止
-                    mblnJvTimeChangeStatus = False
-                Case 6
-                    '天候馬場状態変更通知イベント受信中　中止
-                    mblnJvWeatherStatus = False
-                Case 7
-                    '馬体重発表通知イベント受信中　中止
-                    mblnJvWeightStatus = False
-            End Select
+            For Each strKey In hashImajinishi.Keys
+                clsEventData = hashImajinishi.Item(strKey)
 
-            'イベント設定情報のデータスペース名のデータ確定処理実行
-            RaiseEvent JvRealTimeEvent(Me, New EventArgs, clsEventData.strEventTitle, clsEventData.strDataSpace)
+                '現在受信イベントフラグ設定
+                Select Case clsEventData.intEventId
+                    Case 1
+                        '出走取消・競走除外通知イベント受信中　中止
+                        mblnJvAvoidStatus = False
+                    Case 2
+                        'コース変更通知イベント受信中　中止
+                        mblnJvCourseChangeStatus = False
+                    Case 3
+                        '騎手変更通知イベント受信中　中止
+                        mblnJvJockeyChangeStatus = False
+                    Case 4
+                        '払戻確定通知イベント受信中　中止
+                        mblnJvPayStatus = False
+                    Case 5
+                        '発走時刻変更通知イベント受信中　中止
+                        mblnJvTimeChangeStatus = False
+                    Case 6
+                        '天候馬場状態変更通知イベント受信中　中止
+                        mblnJvWeatherStatus = False
+                    Case 7
+                        '馬体重発表通知イベント受信中　中止
+                        mblnJvWeightStatus = False
+                End Select
+
+                'イベント設定情報のデータスペース名のデータ確定処理実行
+                RaiseEvent JvRealTimeEvent(Me, New EventArgs, clsEventData.strEventTitle, clsEventData.strDataSpace)
+            Next
 
         Catch ex As ThreadAbortException
             GsbSetTxtOut("スレッド強制終了が発生しました。" & vbCrLf)

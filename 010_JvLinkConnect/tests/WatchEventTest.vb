@@ -54,15 +54,17 @@ Public Class WatchEventTest
             Assert.Equal("イベント受信開始", btnEvent.Text)
             Assert.False(frm.JvRTOpenStatus)
 
-            ' While stopped an event is queued, not read.
+            ' While stopped events are queued, not read.
+            Dim queue As Hashtable = CType(GetType(frmJvWatchEvent).GetField("mhashEvent", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(frm), Hashtable)
             DropEvent(run, "Weight")
-            run.WaitFor(Function() frm.JvEvtWeightStatus, "the weight event is queued")
+            DropEvent(run, "Pay")
+            run.WaitFor(Function() frm.JvEvtWeightStatus AndAlso queue.Count = 2, "the weight and pay events are queued")
             DialogRun.AssertRows(GetType(clsJV_WH_BATAIJYU), clsJV_WH_BATAIJYU.gstrTNM_JvWhBataijyu, 0)
 
-            ' Starting again lets the timer read the queue.
+            ' Starting again lets the timer read the queue, and the host hears of each kind.
             btnEvent.PerformClick()
             Assert.Equal("イベント受信停止", btnEvent.Text)
-            run.WaitFor(Function() Has(seen, "馬体重発表通知イベント:0B11"), "the weight data is read")
+            run.WaitFor(Function() Has(seen, "馬体重発表通知イベント:0B11") AndAlso Has(seen, "払戻確定通知イベント:0B12"), "the weight and pay data are read")
             Assert.False(frm.JvEvtWeightStatus)
             DialogRun.AssertRows(GetType(clsJV_WH_BATAIJYU), clsJV_WH_BATAIJYU.gstrTNM_JvWhBataijyu, 1)
             CType(frm.Controls.Find("btnClose", True)(0), Button).PerformClick()
