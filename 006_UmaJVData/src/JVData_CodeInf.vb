@@ -1317,9 +1317,8 @@ Public Module JVData_CodeInf
     End Sub
 
     ''' <summary>
-    ''' The first block holds six codes and the second holds five. Code 100 appears only in the
-    ''' first block, so it stores a single name. Codes 001 to 099 are not stored; the getters build
-    ''' their names instead.
+    ''' Two blocks of six codes: 0 Japanese and 1 English. Codes 001 to 099 are not stored; the
+    ''' getters build their names instead.
     ''' </summary>
     Public Sub GsbCreateData_JyokenCD()
         '競走条件コード(5分類)
@@ -1332,6 +1331,7 @@ Public Module JVData_CodeInf
             nvcJyokenCD.Add("703", "未勝利")
             nvcJyokenCD.Add("999", "オープン")
             nvcJyokenCD.Add("000", "")
+            nvcJyokenCD.Add("100", "100,000,000 && LESS")
             nvcJyokenCD.Add("701", "NEWCOMER")
             nvcJyokenCD.Add("702", "UNRACED")
             nvcJyokenCD.Add("703", "MAIDEN")
@@ -3056,7 +3056,8 @@ Public Module JVData_CodeInf
         '性別名称（英字２種類）
 
         Dim reading_index As Integer
-        reading_index = VstrBirthDate
+        ' C/F/G (block 1) up to four years old this year, H/M/G (block 2) from five.
+        reading_index = If(Now.Year - CInt(Left(VstrBirthDate, 4)) <= 4, 1, 2)
         Try
             GfnGetEuropeName_Sex = nvcSexCD.GetValues(VstrCd)(reading_index)
         Catch ex As System.NullReferenceException

@@ -11,6 +11,10 @@ Public Class CodeInfTest
         Assert.Equal("500万円以下", GfnGetName_KyosoJoken("005", "20190531"))
         Assert.Equal("1勝クラス", GfnGetName_KyosoJoken("005", "20190601"))
         Assert.Equal("新馬   ", GfnGetName_KyosoJoken("701", "20190601"))
+        Assert.Equal("100,000,000 && LESS", GfnGetEuropeName_KyosoJoken("100"))
+        ' The English sex name reads the young (C/F) or the older (H/M) block by the horse's age.
+        Assert.Equal("F", GfnGetEuropeName_Sex("2", (Now.Year - 2).ToString() + "0401"))
+        Assert.Equal("M", GfnGetEuropeName_Sex("2", "20150401"))
     End Sub
 
     <Fact>
