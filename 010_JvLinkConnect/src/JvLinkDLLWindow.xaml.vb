@@ -89,8 +89,8 @@ Partial Public Class JvLinkDllWindow
         mblnCourse = pblnCourse
     End Sub
     ''' <summary>
-    ''' Set in Window_Loaded and shown in Window_ContentRendered: 1 means a blank path, 2 a missing
-    ''' folder, 3 a blank SID.
+    ''' Set in Window_Loaded and shown in Window_ContentRendered, which then closes the window: 1
+    ''' means a blank path, 2 a missing folder, 3 a blank SID.
     ''' </summary>
     Private mintErrNo As Integer
 
@@ -307,19 +307,19 @@ Partial Public Class JvLinkDllWindow
             'データベースパスがブランクだった場合
             If frmDllCommon.mstrDbPath.Trim() = "" Then
                 ' The error number is only recorded here. Window_ContentRendered shows the
-                ' matching warning once the window has drawn.
+                ' matching warning once the window has drawn, then closes the window.
                 mintErrNo = 1
-                Me.Close()
+                Exit Sub
             End If
             'データベースパスに指定したパスが存在しない場合
             If Not System.IO.Directory.Exists(frmDllCommon.mstrDbPath.Trim()) Then
                 mintErrNo = 2
-                Me.Close()
+                Exit Sub
             End If
             'Jv-LinkSIDがブランクだった場合
             If frmDllCommon.mstrJvLinkSid.Trim() = "" Then
                 mintErrNo = 3
-                Me.Close()
+                Exit Sub
             End If
 
             clsDbCreate.GsbSetDatabasePath(frmDllCommon.mstrDbPath)
@@ -381,8 +381,8 @@ Partial Public Class JvLinkDllWindow
     ''' <remarks></remarks>
     Private Sub Window_ContentRendered(sender As Object, e As EventArgs)
         Try
-            ' Runs after the first render, so the warning appears over a drawn window. mintErrNo 0
-            ' shows nothing.
+            ' Runs after the first render, so the warning appears over a drawn window, which then
+            ' closes. mintErrNo 0 shows nothing.
             Select Case mintErrNo
                 Case 1
                     'データベースパスがブランクだった場合
@@ -394,6 +394,10 @@ Partial Public Class JvLinkDllWindow
                     'Jv-LinkSIDがブランクだった場合
                     Call clsJvCommon.gMessageExclamationShow("ＳＩＤの指定がありません。", "警告")
             End Select
+            If mintErrNo <> 0 Then
+                mblnFormCloseFlg = True
+                Me.Close()
+            End If
 
         Catch ex As System.Exception
             Call clsJvCommon.gExceptionMessage(ex)
@@ -410,9 +414,9 @@ Partial Public Class JvLinkDllWindow
         Try
 
             ' Closing is refused unless mblnFormCloseFlg is set. Only the Close button in its idle
-            ' state, declining the transfer in data transfer mode, and the end of a job in that
-            ' mode set it. Other close requests, such as Alt+F4, are ignored whether or not a job
-            ' runs.
+            ' state, a Load warning, declining the transfer in data transfer mode, and the end of a
+            ' job in that mode set it. Other close requests, such as Alt+F4, are ignored whether or
+            ' not a job runs.
             If mblnFormCloseFlg = False Then
                 e.Cancel = True
             End If
@@ -934,6 +938,7 @@ Partial Public Class JvLinkDllWindow
             If intRecordCount = 0 AndAlso intDownLoadCnt = 0 AndAlso strOldFileName.Trim = "" Then
                 ' No records, no downloads and no file to resume from: this is reported as 5 and
                 ' returns False. MfnGetJvData treats 5 as an empty data space, not as a failure.
+                blnJvCloseFlg = True
                 If PlngResult >= 0 Then
                     PlngResult = 5
                 End If

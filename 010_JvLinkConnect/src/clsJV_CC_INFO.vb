@@ -55,7 +55,7 @@ Public Class clsJV_CC_INFO
             strFields(10) = GfnSetFieldInfo("Kyori1", 4, PRIMARY_KEY.MFD)
             strFields(11) = GfnSetFieldInfo("TruckCd1", 2, PRIMARY_KEY.MFD)
             strFields(12) = GfnSetFieldInfo("Kyori2", 4, PRIMARY_KEY.MFD)
-            strFields(13) = GfnSetFieldInfo("TruckCd3", 2, PRIMARY_KEY.MFD)
+            strFields(13) = GfnSetFieldInfo("TruckCd2", 2, PRIMARY_KEY.MFD)
             strFields(14) = GfnSetFieldInfo("JiyuCd", 1, PRIMARY_KEY.MFD)
             strFields(15) = GfnSetFieldInfo("crlf", 2, PRIMARY_KEY.MFD)
 

@@ -684,6 +684,7 @@ Public Class frmJvLink
             If intRecordCount = 0 AndAlso intDownLoadCnt = 0 _
                     AndAlso strOldFilename.Trim = "" Then
                 'DL対象がなし
+                blnJvCloseFlg = True
                 If PlngResult >= 0 Then PlngResult = 5
                 Return False
             End If

@@ -582,6 +582,7 @@ Public Class frmJvLinkDll
 
             'ダウンロードするデータが無い場合
             If intRecordCount = 0 And intDownLoadCnt = 0 And strOldFileName.Trim = "" Then
+                blnOpenFlg = True
                 If PlngResult >= 0 Then
                     PlngResult = 5
                 End If

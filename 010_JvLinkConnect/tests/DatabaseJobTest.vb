@@ -45,6 +45,15 @@ Public Class DatabaseJobTest
         Assert.Equal(40, names.Length)
     End Sub
 
+    ''' <summary>The course-change table pairs each distance with its track code.</summary>
+    <Fact>
+    Public Sub CourseChangeTableNamesBothTrackCodes()
+        NewDatabase()
+        Dim info() As DataFieldInfo = Nothing
+        Assert.True(clsDbCreate.gBriraRen.TableFieldInfoGet(clsJV_CC_INFO.gstrTNM_JvCcInfo, info))
+        Assert.Equal({"Kyori1", "TruckCd1", "Kyori2", "TruckCd2"}, info.Skip(10).Take(4).Select(Function(f) f.strFiledName))
+    End Sub
+
     <Fact>
     Public Sub OutOfDateDatabaseIsConvertedOnlyWhenConversionIsOn()
         Dim folder As String = NewDatabase()
