@@ -332,6 +332,12 @@ namespace AnalyzeUma
                 //--  ポイントチェック
                 if (_dt != null)
                 {
+                    //--  列名をコードで作成した場合は、名称をコードに読み替える
+                    if (_ColNameType == geColNameType.Code && Array.IndexOf(_ColNameData, pstrColName) >= 0)
+                    {
+                        pstrColName = _ColCodeData[Array.IndexOf(_ColNameData, pstrColName)];
+                    }
+
                     for (int i = 0; i < _dt.Rows.Count; i++)
                     {
                         if (int.TryParse(pstrUmaNo, out wintUma) && !wintUma.Equals(0)
@@ -700,7 +706,7 @@ namespace AnalyzeUma
                 if (_dt != null)
                 {
                     //--  ヘッダー名と差異がないこと
-                    if (_dt.Columns.Count >= ColNo)
+                    if (_dt.Columns.Count > ColNo)
                     {
                         if (_dt.Columns[ColNo].ColumnName == InitName)
                         {
@@ -737,7 +743,8 @@ namespace AnalyzeUma
                 {
                     while (true)
                     {
-                        for (int Column = 3; Column < _dt.Columns.Count; Column++)
+                        wOkFlg = true;
+                        for (int Column = 4; Column < _dt.Columns.Count; Column++)
                         {
                             //--  データが存在する列か
                             wOkFlg = false;
@@ -786,8 +793,11 @@ namespace AnalyzeUma
 
                             if (wDataDeleteNo > 3)
                             {
-                                _ColCodeData[wDataDeleteNo - 4] = "";
-                                _ColNameData[wDataDeleteNo - 4] = "";
+                                //--  削除した列以降の列情報を詰める
+                                Array.Copy(_ColCodeData, wDataDeleteNo - 3, _ColCodeData, wDataDeleteNo - 4, _ColCodeData.Length - wDataDeleteNo + 3);
+                                Array.Copy(_ColNameData, wDataDeleteNo - 3, _ColNameData, wDataDeleteNo - 4, _ColNameData.Length - wDataDeleteNo + 3);
+                                _ColCodeData[_ColCodeData.Length - 1] = "";
+                                _ColNameData[_ColNameData.Length - 1] = "";
                             }
                         }
                         else if (wOkFlg)
