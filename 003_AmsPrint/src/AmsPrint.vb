@@ -540,14 +540,15 @@ Partial Public Class AmsPrint
             If Not PrintMain() Then
 
                 ' After a failure or cancel, every .tmp file in the save directory whose name
-                ' starts with the document name is deleted.
+                ' starts with the document name (PrintDocument's "document" when none is set) is
+                ' deleted.
                 strFileNames = If(mstrSaveDirectoryName <> "", IO.Directory.GetFiles(mstrSaveDirectoryName), New String() {})
                 For Each strFile In strFileNames
 
                     strNowFileName = System.IO.Path.GetFileNameWithoutExtension(strFile)
                     strNowFileExt = System.IO.Path.GetExtension(strFile)
 
-                    If strNowFileName.IndexOf(mstrDocumentName) = 0 AndAlso strNowFileExt = TEMP_FILE_EXT Then
+                    If strNowFileName.IndexOf(If(mstrDocumentName.Trim <> "", mstrDocumentName.Trim, "document")) = 0 AndAlso strNowFileExt = TEMP_FILE_EXT Then
                         strTEMPFileList.Add(strFile)
                     End If
                 Next
@@ -578,7 +579,7 @@ Partial Public Class AmsPrint
                         ' The .tmp extension becomes the real one and the timestamp is inserted
                         ' right after the document name. Example: Report001.tmp becomes
                         ' Report<yyyyMMddHHmmssfff>001.png.
-                        strTmpName = mstrFileName(intLoop).Replace(TEMP_FILE_EXT, mstrFileExt).Replace(mstrDocumentName, mstrDocumentName + strDateTime)
+                        strTmpName = mstrFileNameBase & strDateTime & mstrFileName(intLoop).Substring(mstrFileNameBase.Length).Replace(TEMP_FILE_EXT, mstrFileExt)
                         IO.File.Move(mstrFileName(intLoop), strTmpName)
                         mstrFileName(intLoop) = strTmpName
                     Next
@@ -789,11 +790,11 @@ Partial Public Class AmsPrint
                 End If
             Next
 
-            '余白(mm * 0.1cm * 1cm = 10mm)
-            mPrintDocument.DefaultPageSettings.Margins.Top = Math.Round((MfnCInt(stcPageInfo.TopMargin) / 10 * 2.54) / 100)
-            mPrintDocument.DefaultPageSettings.Margins.Bottom = Math.Round((MfnCInt(stcPageInfo.BottomMargin) / 10 * 2.54) / 100)
-            mPrintDocument.DefaultPageSettings.Margins.Left = Math.Round((MfnCInt(stcPageInfo.LeftMargin) / 10 * 2.54) / 100)
-            mPrintDocument.DefaultPageSettings.Margins.Right = Math.Round((MfnCInt(stcPageInfo.RightMargin) / 10 * 2.54) / 100)
+            '余白(0.1mm単位を1/100インチへ。100 = 10mm = 39)
+            mPrintDocument.DefaultPageSettings.Margins.Top = Math.Round(MfnCInt(stcPageInfo.TopMargin) / 2.54)
+            mPrintDocument.DefaultPageSettings.Margins.Bottom = Math.Round(MfnCInt(stcPageInfo.BottomMargin) / 2.54)
+            mPrintDocument.DefaultPageSettings.Margins.Left = Math.Round(MfnCInt(stcPageInfo.LeftMargin) / 2.54)
+            mPrintDocument.DefaultPageSettings.Margins.Right = Math.Round(MfnCInt(stcPageInfo.RightMargin) / 2.54)
 
             '用紙の向き 0:縦,1:横,
             If MfnCInt(stcPageInfo.PrintDirection) = 0 Then
@@ -3353,7 +3354,7 @@ Partial Public Class AmsPrint
                         mHankakuStr = strValue(lngLoopX)
                         mGetStr = ""
                         Do While True
-                            If mAreaSize > Math.Ceiling((e.Graphics.MeasureString(mHankakuStr, mFont_Base, mStrSize, mStrFormat)).Width) Then
+                            If mAreaSize > Math.Ceiling((e.Graphics.MeasureString(mHankakuStr, mFont_Base, mStrSize, mStrFormat)).Width) OrElse mHankakuStr.Length <= 1 Then
                                 ReDim Preserve strConvResult(lngStartCutNo_loop)
                                 strConvResult(lngStartCutNo_loop) = mHankakuStr
                                 lngStartCutNo_loop = lngStartCutNo_loop + 1
@@ -3385,7 +3386,7 @@ Partial Public Class AmsPrint
                         lngStartCutNo_loop = 0
 
                         Do While True
-                            If mAreaSize > Math.Ceiling((e.Graphics.MeasureString(mHankakuStr, mFont_Base, mStrSize, mStrFormat)).Width) Then
+                            If mAreaSize > Math.Ceiling((e.Graphics.MeasureString(mHankakuStr, mFont_Base, mStrSize, mStrFormat)).Width) OrElse mHankakuStr.Length <= 1 Then
                                 ReDim Preserve strResult(lngStartCutNo_loop)
                                 strResult(lngStartCutNo_loop) = mHankakuStr
                                 lngStartCutNo_loop = lngStartCutNo_loop + 1
@@ -3420,7 +3421,7 @@ Partial Public Class AmsPrint
                         mHankakuStr = strValue(lngLoopX)
                         mGetStr = ""
                         Do While True
-                            If mAreaSize > Math.Ceiling((e.Graphics.MeasureString(mHankakuStr, mFont_Base, mStrSize, mStrFormat)).Width) Then
+                            If mAreaSize > Math.Ceiling((e.Graphics.MeasureString(mHankakuStr, mFont_Base, mStrSize, mStrFormat)).Width) OrElse mHankakuStr.Length <= 1 Then
                                 ReDim Preserve strConvResult(lngStartCutNo_loop)
                                 strConvResult(lngStartCutNo_loop) = mHankakuStr
                                 lngStartCutNo_loop = lngStartCutNo_loop + 1

@@ -42,6 +42,24 @@ Public Class AmsPrintTest
         Assert.Equal("", Ink(pg, 0, 1651, 2101, 2969))
     End Sub
 
+    <Theory>
+    <InlineData("Report")>
+    <InlineData("")>
+    Public Sub PagesAreRenamedInsideTheSaveFolderWhateverItsNameAndTheDocumentName(name As String)
+        Dim p = NewPrint(Page(0), Item("05", "lblA", 127, 127, 1016, 254, text:="A"))
+        Dim folder As String = Path.Combine(Dir, "Report") & Path.DirectorySeparatorChar
+        Directory.CreateDirectory(folder)
+        p.SaveDirectoryName = folder
+        p.DocumentName = name
+
+        Dim files As String() = p.PrintOut()
+
+        Assert.Equal(AmsPrint.AmsPrint.ERR_STATUS.NO_ERR, p.ErrCode)
+        Assert.Matches("^" & System.Text.RegularExpressions.Regex.Escape(folder & If(name = "", "document", name)) & "\d{17}001\.png$", files(0))
+        Pages(files, 1)
+        Directory.Delete(Dir)
+    End Sub
+
     <Fact>
     Public Sub VerticalListRunsOverThreePagesWithHeadersAndPageNumbers()
         Dim p = NewPrint(Page(1, maxRow:=10),
@@ -81,6 +99,20 @@ Public Class AmsPrintTest
     End Sub
 
     <Fact>
+    Public Sub BottomMarginInTenthsOfAMillimetreMovesTheBreakUp()
+        Dim p = NewPrint(Page(1).Remove(60, 10).Insert(60, "500".PadLeft(10)),
+            Item("03", "txtName", 127, 381, 1016, 508, field:="Name", repeat:=1, lineBold:=1))
+        p.PrintListData = Table({"Name"}, Enumerable.Range(0, 30).Select(Function(i) {"R" & i}).ToArray())
+
+        Dim pg As Bitmap() = Pages(p.PrintOut(), 2)
+
+        Assert.NotEqual("", Ink(pg(0), 127, 381 + 127 * 15, 1016, 508 + 127 * 15))
+        Assert.Equal("", Ink(pg(0), 0, 508 + 127 * 15 + 10, 2101, 2969))
+        Assert.NotEqual("", Ink(pg(1), 127, 381 + 127 * 13, 1016, 508 + 127 * 13))
+        Assert.Equal("", Ink(pg(1), 0, 508 + 127 * 13 + 10, 2101, 2969))
+    End Sub
+
+    <Fact>
     Public Sub AutoCrlfWrapsTextInsideItsBox()
         Dim p = NewPrint(Page(0),
             Item("05", "lblWrap", 127, 127, 508, 508, text:="ABCDEFGHIJKLMNOPQRSTUVWXYZ", autoCrlf:=1),
@@ -92,6 +124,19 @@ Public Class AmsPrintTest
         Dim cut As String() = Ink(pg, 1143, 127, 1524, 508).Split(CChar(vbLf))
         Assert.True(wrapped.Length > cut.Length * 1.8)
         Assert.Equal(cut(0).Substring(0, 20), wrapped(0).Substring(0, 20))
+    End Sub
+
+    <Fact>
+    Public Sub AutoCrlfInABoxNarrowerThanOneCharacterPutsOneOnEachLine()
+        Dim p = NewPrint(Page(0),
+            Item("05", "lblNarrow", 127, 127, 140, 508, text:="ABC", autoCrlf:=1))
+
+        Dim run = Threading.Tasks.Task.Run(Function() p.PrintOut())
+
+        Assert.True(run.Wait(TimeSpan.FromSeconds(20)))
+        Assert.Equal(AmsPrint.AmsPrint.ERR_STATUS.NO_ERR, p.ErrCode)
+        Dim pg As Bitmap = Pages(run.Result, 1)(0)
+        Assert.True(Ink(pg, 127, 127, 140, 508).Split(CChar(vbLf)).Length > 30)
     End Sub
 
     <Fact>
@@ -191,6 +236,21 @@ Public Class AmsPrintTest
         Assert.NotEqual("", p.ErrMessage)
         Assert.Empty(Directory.GetFiles(Dir))
         Directory.Delete(Dir)
+    End Sub
+
+    <Fact>
+    Public Sub AFailedRunWithoutDocumentNameKeepsOtherTempFilesOfTheFolder()
+        Dim p = NewPrint(Page(1), Item("03", "txtName", 127, 127, 1016, 254, field:="Name", repeat:=1))
+        p.DocumentName = ""
+        p.PrintListData = Table({"Name"}, {"R0"})
+        p.FrozenRowCnt = 1
+        File.WriteAllText(Path.Combine(Dir, "notes.tmp"), "keep")
+
+        Assert.Null(p.PrintOut())
+
+        Assert.Equal(AmsPrint.AmsPrint.ERR_STATUS.ERR_OVER_FROZEN_ROW, p.ErrCode)
+        Assert.True(File.Exists(Path.Combine(Dir, "notes.tmp")))
+        Directory.Delete(Dir, True)
     End Sub
 
     <Theory>
