@@ -517,6 +517,8 @@ Partial Public Class BriraRen
 				lngWriteTDPos = -1
 				lngWriteTDSize = -1
 				MbytTDBuffRead = bytWrite
+				' The cached bytes are now the new record's, so they no longer belong to the cached offset.
+				MlngTDDataPos = -1
 			End If
 			' In place, the offset and size are unchanged, so no index entry is rewritten.
 			If Not (blnDupe) Then

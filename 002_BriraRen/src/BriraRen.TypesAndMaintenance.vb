@@ -710,8 +710,8 @@ Partial Public Class BriraRen
                                 strReadLine = MidB(strReadLine, 1, 150)
 
                                 ' Every table record gets TABLE_INFO_SORT, whose tenth character
-                                ' is "1", the value IndexSort tests at flag position 10. The
-                                ' DbIndexSort call below then re-sorts every index. The header
+                                ' is "1", the value IndexSort tests at flag position 10, so every
+                                ' index is re-sorted on its first read. The header
                                 ' gets ten blanks instead.
                                 If i > 0 Then
                                     ' テーブル数チェック
@@ -731,7 +731,9 @@ Partial Public Class BriraRen
                                       MstrBriraRenPath & TBLNM)
 
                             ' 全インデックステーブルソート
-                            If Not DbIndexSort(True) Then
+                            ' Before the header is stamped the sort can only report ERR_DB_CONVERT,
+                            ' which leaves the sort to the flags set above.
+                            If Not DbIndexSort(True) AndAlso MstrErrCode <> ERR_STATUS.ERR_DB_CONVERT Then
                                 Exit Try
                             End If
 
@@ -743,7 +745,7 @@ Partial Public Class BriraRen
 
                         ' Any failure in this step stops the upgrade chain.
                         If MstrErrCode <> ERR_STATUS.NO_ERR Then
-                            Exit Do
+                            Exit Function
                         End If
 
                         strVersion = DBVERSION_050000
@@ -782,7 +784,7 @@ Partial Public Class BriraRen
                             MstrExErr = ex
                         End Try
                         If MstrErrCode <> ERR_STATUS.NO_ERR Then
-                            Exit Do
+                            Exit Function
                         End If
 
                         strVersion = DBVERSION_050100

@@ -27,6 +27,18 @@ Public Class BriraRenFaultTest
     End Sub
 
     <Fact>
+    Public Sub WriteAfterAnInsertComparesWithTheStoredRecord()
+        Dim db As BriraRen.BriraRen = NewDb()
+        Dim data As Object = ""
+        Write(db, Rec("A", "1"), Rec("A", "2"), Rec("B", "3"))
+        ' A is compared with its stored bytes, not with B's, which were written last.
+        Assert.False(db.DataWrite("T", Rec("A", "2"), False))
+        Assert.Equal(ERR_STATUS.ERR_WRITE_DATA_SAME, db.ErrCode)
+        Assert.True(db.DataReadOriginal(data))
+        Assert.Equal(Rec("A", "2"), data)
+    End Sub
+
+    <Fact>
     Public Sub WriteAfterADeletedIndexSlot()
         Dim db As BriraRen.BriraRen = NewDb()
         Assert.True(db.TableCreate("U", {Field("Key", 4, PRIMARY_KEY.PRIMARY_KEY)}))
@@ -57,5 +69,24 @@ Public Class BriraRenFaultTest
         Assert.True(db.DataSelectCount("T", 0, Sel("Key", "C"), COMPPARE.COMP_NEQ, count))
         Assert.Equal(2L, count)
         Assert.Equal("A B", Keys(db, 0, Sel("Key", "C"), COMPPARE.COMP_NEQ))
+    End Sub
+
+    <Fact>
+    Public Sub UpgradeFromV04RunsEveryStep()
+        Dim db As BriraRen.BriraRen = NewDb()
+        Dim name As String = "", version As String = "", apl As String = ""
+        Dim file As String = Path.Combine(db.BriraRenPath.TrimEnd("\"c), "TBLNM.adtl")
+        Write(db, Rec("A", "1"))
+        ' A V04.02.00 catalogue has 150-byte records, without the flag columns.
+        Dim records() As Byte = IO.File.ReadAllBytes(file)
+        Dim catalogue() As Byte = Enumerable.Range(0, records.Length \ 160).SelectMany(Function(i) records.Skip(i * 160).Take(150)).ToArray()
+        Text.Encoding.ASCII.GetBytes("V04.02.00").CopyTo(catalogue, 50)
+        IO.File.WriteAllBytes(file, catalogue)
+        Assert.True(db.DataConvert())
+        Assert.True(db.DBInfoGet(name, version, apl))
+        Assert.Equal({"V05.02.00", "test"}, {version, apl})
+        ' The V05.00.00 step gives the header its flag columns.
+        Assert.Equal("0000000000", IO.File.ReadAllText(file).Substring(150, 10))
+        Assert.Equal("A", Keys(db, 0, Sel("Key", "")))
     End Sub
 End Class
