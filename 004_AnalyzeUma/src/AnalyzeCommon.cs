@@ -333,9 +333,10 @@ namespace AnalyzeUma
                 if (_dt != null)
                 {
                     //--  列名をコードで作成した場合は、名称をコードに読み替える
-                    if (_ColNameType == geColNameType.Code && Array.IndexOf(_ColNameData, pstrColName) >= 0)
+                    int wNameNo = Array.IndexOf(_ColNameData, pstrColName);
+                    if (_ColNameType == geColNameType.Code && wNameNo >= 0)
                     {
-                        pstrColName = _ColCodeData[Array.IndexOf(_ColNameData, pstrColName)];
+                        pstrColName = _ColCodeData[wNameNo];
                     }
 
                     for (int i = 0; i < _dt.Rows.Count; i++)
