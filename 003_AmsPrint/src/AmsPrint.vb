@@ -1048,15 +1048,15 @@ Partial Public Class AmsPrint
         'プリンター余白がある場合（30,000件でテスト！）
         If e.PageSettings.HardMarginX <> 0 Or e.PageSettings.HardMarginY <> 0 Then
             'X座標の印刷可能サイズを計算
-            mLintRatioX = ConvPosMMtoPixel(MfnCInt(mstrPageInfo.Width) / 10, mGrp.DpiX)
+            mLintRatioX = ConvPosMMtoPixel(MfnCInt(mstrPageInfo.Width), mGrp.DpiX)
             ' This is the printable share of the page in percent, computed only when the printer
             ' reports hard margins. The smaller axis wins.
-            mLintRatioX = mLintRatioX - e.PageSettings.HardMarginX
-            mLintRatioX = Math.Round(mLintRatioX / ConvPosMMtoPixel(MfnCInt(mstrPageInfo.Width) / 10, mGrp.DpiX) * 100)
+            mLintRatioX = mLintRatioX - ConvPosInchtoPixel(e.PageSettings.HardMarginX, mGrp.DpiX)
+            mLintRatioX = Math.Round(mLintRatioX / ConvPosMMtoPixel(MfnCInt(mstrPageInfo.Width), mGrp.DpiX) * 100)
             'Y座標の印刷可能サイズを計算
-            mLintRatioY = ConvPosMMtoPixel(MfnCInt(mstrPageInfo.Height) / 10, mGrp.DpiY)
-            mLintRatioY = mLintRatioY - e.PageSettings.HardMarginY
-            mLintRatioY = Math.Round(mLintRatioY / ConvPosMMtoPixel(MfnCInt(mstrPageInfo.Height) / 10, mGrp.DpiY) * 100)
+            mLintRatioY = ConvPosMMtoPixel(MfnCInt(mstrPageInfo.Height), mGrp.DpiY)
+            mLintRatioY = mLintRatioY - ConvPosInchtoPixel(e.PageSettings.HardMarginY, mGrp.DpiY)
+            mLintRatioY = Math.Round(mLintRatioY / ConvPosMMtoPixel(MfnCInt(mstrPageInfo.Height), mGrp.DpiY) * 100)
 
 
             ' MintDispRatio is a field that is never reset. Its value carries over to later pages,
@@ -2441,14 +2441,14 @@ Partial Public Class AmsPrint
             ' a page break.
             If mLsngLineBold > 0 Then
 
-                If (mLintY1 + mLintY2) > ConvPosInchtoPixel(e.MarginBounds.Y + e.MarginBounds.Height, mGrp.DpiY) Then
+                If Math.Max(mLintY1, mLintY2) > ConvPosInchtoPixel(e.MarginBounds.Y + e.MarginBounds.Height, mGrp.DpiY) Then
                     mblnNewPageTateFlag = True
                     If CheckNewPage() Then
                         Exit Sub
                     End If
                 End If
 
-                If (mLintX1 + mLintWidth) > ConvPosInchtoPixel((e.MarginBounds.X + e.MarginBounds.Width), mGrp.DpiX) Then
+                If Math.Max(mLintX1, mLintX2) > ConvPosInchtoPixel((e.MarginBounds.X + e.MarginBounds.Width), mGrp.DpiX) Then
                     mblnNewPageYokoFlag = True
                     If CheckNewPage() Then
                         Exit Sub

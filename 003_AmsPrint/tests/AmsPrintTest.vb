@@ -64,6 +64,7 @@ Public Class AmsPrintTest
     Public Sub VerticalListRunsOverThreePagesWithHeadersAndPageNumbers()
         Dim p = NewPrint(Page(1, maxRow:=10),
             Item("05", "lblHead", 127, 127, 1016, 254, text:="Name"),
+            Item("01", "linFoot", 1270, 2540, 2032, 2540, lineBold:=3),
             Item("03", "txtName", 127, 254, 1016, 381, field:="Name", repeat:=1),
             Item("08", "pagNow", 127, 2667, 508, 2794),
             Item("09", "pagAll", 635, 2667, 1016, 2794),
@@ -78,6 +79,7 @@ Public Class AmsPrintTest
             Assert.Equal(Ink(pg(0), 127, 127, 1016, 254), Ink(pg(i), 127, 127, 1016, 254))
             Assert.Equal(three, Ink(pg(i), 635, 2667, 1016, 2794))
             Assert.Equal(i = 2, three = Ink(pg(i), 127, 2667, 508, 2794))
+            Assert.NotEqual("", Ink(pg(i), 1270, 2520, 2032, 2560))
         Next
         Assert.Equal(Ink(pg(0), 1143, 127, 2032, 254), Ink(pg(1), 127, 254, 1016, 381))
         Assert.NotEqual("", Ink(pg(2), 127, 254 + 127 * 4, 1016, 381 + 127 * 4))
@@ -143,6 +145,7 @@ Public Class AmsPrintTest
     Public Sub HorizontalListLaysRowsOutAsColumnBlocksOverPages()
         Dim p = NewPrint(Page(2, maxRow:=3),
             Item("05", "lblHead", 127, 127, 381, 254, text:="Name"),
+            Item("01", "linEdge", 1905, 762, 2032, 762, lineBold:=3),
             Item("03", "txtName", 127, 254, 381, 381, field:="Name", repeat:=1),
             Item("05", "lblRow6", 127, 508, 381, 635, text:="R6"))
         p.PrintListData = Table({"Name"}, Enumerable.Range(0, 7).Select(Function(i) {"R" & i}).ToArray())
@@ -152,6 +155,7 @@ Public Class AmsPrintTest
         For k As Integer = 0 To 2
             Assert.NotEqual("", Ink(pg(0), 127 + 254 * k, 254, 381 + 254 * k, 381))
             Assert.Equal(Ink(pg(0), 127, 127, 381, 254), Ink(pg(k), 127, 127, 381, 254))
+            Assert.NotEqual("", Ink(pg(k), 1905, 742, 2032, 782))
         Next
         Assert.Equal(Ink(pg(0), 127, 508, 381, 635), Ink(pg(2), 127, 254, 381, 381))
         Assert.Equal("", Ink(pg(2), 381, 254, 635, 381))
